@@ -1,0 +1,54 @@
+Partial Class FrmAdmOrdenesTrabajo
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmsOrdenes As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnModificarOrd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnAnularOrden As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnDeshacerLista As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprimirOrd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprOrden As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprComprobanteOrd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprOrdCliTaller As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprimirEnvio As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprimirRecepcion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdImprimirRemito As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnNuevaTareaOrden As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnTareaCliente As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnTareaTaller As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnComunicacionOrden As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnComClienteOrden As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnComTallerOrden As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnComInternaOrden As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdSuspension As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdNuevoPendiente As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdSituacion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdNuevaSituacion As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdControlCalidad As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FinalizarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ttp As System.Windows.Forms.ToolTip
+    Friend WithEvents tmrOrdenT As System.Windows.Forms.Timer
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents cmsFornituras As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnFornituraReal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents spcOrdenes As System.Windows.Forms.SplitContainer
+    Friend WithEvents tsOrdAcciones As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnOrdAcciones As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnOrdALogistica As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdASucursal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdDeSucursal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdAListas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdDialogos As System.Windows.Forms.Button
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents lblDeSuc As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents lblEnSuc As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents lblSuspendida As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents lblReingresada As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents lblSeñada As System.Windows.Forms.Label
+    Friend WithEvents spcOrdFiltros As System.Windows.Forms.SplitContainer
+    Friend WithEvents cbxOrdTaller As System.Windows.Forms.ComboBox
+End Class

@@ -1,0 +1,50 @@
+Partial Class FrmAdmOrdenesTrabajo
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DataGridViewTextBoxColumn29 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn30 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn31 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colOrdTrabObservacion As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lklEntregada As System.Windows.Forms.LinkLabel
+    Friend WithEvents btnOrdBuscar As System.Windows.Forms.Button
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents lklIngresada As System.Windows.Forms.LinkLabel
+    Friend WithEvents lklEnviada As System.Windows.Forms.LinkLabel
+    Friend WithEvents lklNoEntregadas As System.Windows.Forms.LinkLabel
+    Friend WithEvents lklLista As System.Windows.Forms.LinkLabel
+    Friend WithEvents lklTransito As System.Windows.Forms.LinkLabel
+    Friend WithEvents lklRecibida As System.Windows.Forms.LinkLabel
+    Friend WithEvents lklLogistica As System.Windows.Forms.LinkLabel
+    Friend WithEvents dtpDesdeOrd As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblDesdeOrd As System.Windows.Forms.Label
+    Friend WithEvents dtpHastaOrd As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblHastaOrd As System.Windows.Forms.Label
+    Friend WithEvents btnModificarOrden_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnSuspender_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdListaParaEntrega_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnDeshacerLista_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnReingresarOrden_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprimirOrden_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprimirOrdenCliente_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprimirOrdenTaller_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnImprimirAmbos_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOrdConstanciaRetiro_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnNuevaTarea_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnNuevaTareaCliente_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnNuevaTareaTaller_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnAgregarDialogo_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnEstadoPendiente_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnNuevoMotivoPendiente_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnSituacion_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnNuevaSituacion_Cli As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsOrdenes_Prov As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnModificarOrden_Prov As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnAnular_Prov As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnDeshacerLista_Prov As System.Windows.Forms.ToolStripMenuItem
+End Class

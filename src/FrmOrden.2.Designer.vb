@@ -1,0 +1,54 @@
+Partial Class FrmOrden
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblPreTot As System.Windows.Forms.Label
+    Friend WithEvents btnGuardar As System.Windows.Forms.Button
+    Friend WithEvents btnCancelar As System.Windows.Forms.Button
+    Friend WithEvents cmsTrabajos As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnEliminarTrabajo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsProducto As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnEliminarProd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents erpError As System.Windows.Forms.ErrorProvider
+    Friend WithEvents FotoContextMenuStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AgregarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuitarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents cmsMaterial As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btnEliminarMaterial As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbAgregarTrabajo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnModificarProd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnModifPropProd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnModifPropProdStk As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnModifPreguntas As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents spcOrden As System.Windows.Forms.SplitContainer
+    Friend WithEvents btnModificarMaterial As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents spcMatForn As System.Windows.Forms.SplitContainer
+    Friend WithEvents gbxMonedas As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvMateriales As System.Windows.Forms.DataGridView
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents dgvFornituras As System.Windows.Forms.DataGridView
+    Friend WithEvents spcTrabObs As System.Windows.Forms.SplitContainer
+    Friend WithEvents gbxTrabajos As System.Windows.Forms.GroupBox
+    Friend WithEvents btnBuscarTrab As System.Windows.Forms.Button
+    Friend WithEvents dgvTrabajosOrden As System.Windows.Forms.DataGridView
+    Friend WithEvents txtObservaciones As System.Windows.Forms.TextBox
+    Friend WithEvents lblObservaciones As System.Windows.Forms.Label
+    Friend WithEvents gbxProdPed As System.Windows.Forms.GroupBox
+    Friend WithEvents spcProductos As System.Windows.Forms.SplitContainer
+    Friend WithEvents dgvProdOrden As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvPropiedades As System.Windows.Forms.DataGridView
+    Friend WithEvents colPropiedadDescripcion As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colPropiedadValor As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents btnFornituras As System.Windows.Forms.Button
+    Friend WithEvents gbxDatos As System.Windows.Forms.GroupBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents cbxDepositoOrden As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lblSuc As System.Windows.Forms.Label
+    Friend WithEvents chkPresupuesto As System.Windows.Forms.CheckBox
+    Friend WithEvents txtNroOrden As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents gbxFechas As System.Windows.Forms.GroupBox
+End Class
