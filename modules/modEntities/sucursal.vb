@@ -1,0 +1,26 @@
+''' <summary>A branch of the empresa; its entidad holds its name and address.</summary>
+Partial Public Class sucursal
+    Inherits EntidadBase
+
+    Public Property nro As Integer
+    Public Property nombre As String = ""
+    Public Property entidad_id As Integer
+    Public Property activa As Boolean = True
+
+    Private _Entidad As entidad
+    Public Property Entidad As entidad
+        Get
+            If _Entidad Is Nothing Then _Entidad = Uno(Of entidad)(entidad_id)
+            Return _Entidad
+        End Get
+        Set(value As entidad)
+            _Entidad = value
+            If value IsNot Nothing Then entidad_id = value.id
+        End Set
+    End Property
+
+    Public Sub FillBysucursal(idBuscado As Integer, conn As MySqlConnection)
+        CargarPorId(idBuscado, conn)
+    End Sub
+
+End Class

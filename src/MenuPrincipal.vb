@@ -1,0 +1,39 @@
+''' <summary>The program's main menu: one entry per screen of the module.</summary>
+Public Class MenuPrincipal
+    Inherits Form
+
+    Private ReadOnly menu As New MenuStrip
+
+    Public Sub New()
+        Text = "Servicios - " & ClsVariablesSesion.Instancia.Sucursal.nombre & " - " & ClsVariablesSesion.Instancia.Usuario.nombre
+        Size = New Size(900, 600)
+        IsMdiContainer = True
+        MainMenuStrip = menu
+        Controls.Add(menu)
+        Dim pantallas = New ToolStripMenuItem("Pantallas")
+        menu.Items.Add(pantallas)
+        For Each entrada In Entradas()
+            Dim crear = entrada.Value
+            pantallas.DropDownItems.Add(entrada.Key, Nothing, Sub() Abrir(crear()))
+        Next
+        menu.Items.Add(New ToolStripMenuItem("Salir", Nothing, Sub() Close()))
+    End Sub
+
+    ''' <summary>Builds the session from My.Settings (another database where one is named).</summary>
+    Public Shared Function IniciarSesion(Optional db As String = Nothing) As ClsVariablesSesion
+        With My.Settings
+            Return ClsVariablesSesion.Iniciar(.host, If(db, .db), .user, .pass, CInt(.sucId), CInt(.usuId))
+        End With
+    End Function
+
+    ''' <summary>The screens, by menu text, each with the code that creates it.</summary>
+    Public Shared Function Entradas() As List(Of KeyValuePair(Of String, Func(Of Form)))
+        Dim lst As New List(Of KeyValuePair(Of String, Func(Of Form)))
+        Return lst
+    End Function
+
+    Private Sub Abrir(f As Form)
+        f.Show()
+    End Sub
+
+End Class

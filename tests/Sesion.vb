@@ -1,0 +1,38 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Opens the program's session once, as the start does (database from MODSERVICIOS_DB where set),
+''' and runs test code inside a transaction that is rolled back.
+''' </summary>
+Public Module Sesion
+
+    Public Function Abrir() As ClsVariablesSesion
+        If ClsVariablesSesion.Instancia Is Nothing Then
+            ' The test host is not the program, so its settings are read here from the program's app.config.
+            Dim seccion = CType(Configuration.ConfigurationManager.GetSection("userSettings/modServicios.My.MySettings"), Configuration.ClientSettingsSection)
+            For Each s As Configuration.SettingElement In seccion.Settings
+                Global.modServicios.My.MySettings.Default.Item(s.Name) = s.Value.ValueXml.InnerText
+            Next
+            MenuPrincipal.IniciarSesion(Environment.GetEnvironmentVariable("MODSERVICIOS_DB"))
+        End If
+        Return ClsVariablesSesion.Instancia
+    End Function
+
+    Public ReadOnly Property Conn As MySqlConnection
+        Get
+            Return Abrir().getConn
+        End Get
+    End Property
+
+    ''' <summary>Runs the code in a transaction of the session and rolls it back, leaving nothing written.</summary>
+    Public Sub EnTransaccion(codigo As Action(Of MySqlTransaction))
+        Abrir().IniciarTrn()
+        Dim trn = ClsVariablesSesion.Instancia.getTrn
+        Try
+            codigo(trn)
+        Finally
+            If ClsVariablesSesion.Instancia.getTrn IsNot Nothing Then trn.Rollback()
+        End Try
+    End Sub
+
+End Module
