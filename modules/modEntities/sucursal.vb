@@ -19,6 +19,14 @@ Partial Public Class sucursal
         End Set
     End Property
 
+    ''' <summary>The sucursal named with its company (its entidad's razón social): "Empresa - Sucursal".</summary>
+    Public ReadOnly Property v_EmpresaSucursal As String
+        Get
+            Dim empresa = Entidad.razon_social.Trim
+            Return If(empresa = "" OrElse empresa = nombre, nombre, empresa & " - " & nombre)
+        End Get
+    End Property
+
     Public Sub FillBysucursal(idBuscado As Integer, conn As MySqlConnection)
         CargarPorId(idBuscado, conn)
     End Sub
