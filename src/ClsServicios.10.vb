@@ -295,7 +295,7 @@ Partial Public Class ClsServicios
 
     Public Function ArmarListaProdStk()
         Dim lst As New List(Of producto_stk)
-        For Each orden_producto_stk In Orden.lst_OrdenProducto_stk
+        For Each orden_producto_stk As orden_producto_stk In Orden.lst_OrdenProducto_stk
             lst.Add(orden_producto_stk.Producto_stk.Clone)
         Next
         Return lst

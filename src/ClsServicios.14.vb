@@ -336,7 +336,7 @@ Partial Public Class ClsServicios
                 End If
                 ' Contains also matches "ENVIADA A SUCURSAL".
                 If nuevoEstado.Contains("ENVIADA") Then
-                    .nro_comprobante = Me(.sucursal_id)
+                    .nro_comprobante = nroEnvio(.sucursal_id)
                 ElseIf nuevoEstado.Contains("RECIBIDA") Then
                     .nro_comprobante = nroRecepcion
                 End If

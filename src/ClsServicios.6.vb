@@ -170,7 +170,7 @@ Partial Public Class ClsServicios
         precio = ""
         toPrice = 0
         '- Fornituras
-        For Each fornitura In ordenActual.lst_OrdenProducto_stk.FindAll(Function(x) x.tipo.ToUpper.Contains("FORNITURA"))
+        For Each fornitura As orden_producto_stk In ordenActual.lst_OrdenProducto_stk.FindAll(Function(x) x.tipo.ToUpper.Contains("FORNITURA"))
             If fornitura.EstadoFila <> "D" Then
                 ' The hyphen is written only when there is a barcode.
                 precio &= $"{fornitura.v_ProdCodBar}{IIf(String.IsNullOrWhiteSpace(fornitura.v_ProdCodBar), "", "-")}{fornitura.v_ProdDescripcion}: {String.Format("{0:N2}", Math.Round(fornitura.vSubTotal, 2))}{Environment.NewLine}"
@@ -178,7 +178,7 @@ Partial Public Class ClsServicios
             End If
         Next
 
-        For Each trabajo In ordenActual.lst_OrdenTrabajo
+        For Each trabajo As orden_trabajo In ordenActual.lst_OrdenTrabajo
             If trabajo.EstadoFila <> "D" Then
                 precio &= $"{trabajo.v_codigoTrab}-{trabajo.v_trabajoObservacion}: {String.Format("{0:N2}", Math.Round(trabajo.vSubTotalPrecio, 2))}{Environment.NewLine}"
                 toPrice += Math.Round(trabajo.vSubTotalPrecio, 2)
@@ -198,7 +198,7 @@ Partial Public Class ClsServicios
 
         Next
 
-        For Each fornitura In ordenActual.lst_OrdenFornitura
+        For Each fornitura As orden_fornitura In ordenActual.lst_OrdenFornitura
 
             If fornitura.EstadoFila <> "D" Then
                 precio &= $"{fornitura.v_ProdCodBar}{IIf(String.IsNullOrWhiteSpace(fornitura.v_ProdCodBar), "", "-")}{fornitura.v_ProdDescripcion}: {String.Format("{0:N2}", Math.Round(fornitura.vSubTotal, 2))}{Environment.NewLine}"
@@ -247,7 +247,7 @@ Partial Public Class ClsServicios
                 dialogoGeneral &= "." & vbCrLf
             End If
 
-            For Each ordenCaracteristica In .lst_OrdenCaracteristica
+            For Each ordenCaracteristica As orden_caracteristica In .lst_OrdenCaracteristica
                 If ordenCaracteristica.EstadoFila = "D" Then
                     dialogoGeneral &= "Se eliminó la característica " & ordenCaracteristica.Caracteristica.descripcion & "." & vbCrLf
                 ElseIf ordenCaracteristica.EstadoFila <> "" Then
@@ -262,7 +262,7 @@ Partial Public Class ClsServicios
             '- Productos
             Dim noOrden As String = ""
             Dim toPrice As Decimal = 0
-            For Each producto In .lst_OrdenProducto_stk
+            For Each producto As orden_producto_stk In .lst_OrdenProducto_stk
                 If producto.EstadoFila = "N" Then
                     dialogoGeneral &= "Se agregó el producto " & producto.v_ProdCodBar & " " & producto.v_ProdDescripcion & "." & vbCrLf
 
@@ -298,7 +298,7 @@ Partial Public Class ClsServicios
 
             '- Trabajos
             Dim ordenTrabajoBase As orden_trabajo
-            For Each trabajo In .lst_OrdenTrabajo
+            For Each trabajo As orden_trabajo In .lst_OrdenTrabajo
                 If trabajo.EstadoFila = "N" Then
                     dialogoGeneral &= "Se agregó el trabajo " & trabajo.vCodDescripcion & "." & vbCrLf
                 ElseIf trabajo.EstadoFila = "D" Then

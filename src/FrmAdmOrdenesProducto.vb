@@ -60,7 +60,7 @@ Partial Public Class FrmAdmOrdenesProducto
         ' default Date value.
         desde = Cls.FirstDay
         hasta = Cls.LastDay
-        m_usaEquipo = UsaEquipo
+        Me.usaEquipo = UsaEquipo
     End Sub
 
     ''' <summary>

@@ -7,7 +7,6 @@ Imports Telerik.WinControls.UI
 Partial Public Class FrmAdmOrdenesProducto
     Inherits System.Windows.Forms.Form
 
-    Private ClsEst As New ClsEstilo(Nothing)
     Private usaEquipo As Boolean = False
 
 
