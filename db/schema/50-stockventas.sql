@@ -37,3 +37,6 @@ CREATE TABLE movimiento_cantidad (
   fechahora DATETIME NULL,
   KEY (producto_id, deposito_id)
 );
+ALTER TABLE inventario_deposito ADD COLUMN IF NOT EXISTS inventario_id INT NOT NULL DEFAULT 0,
+  ADD COLUMN IF NOT EXISTS pertenece VARCHAR(30) NOT NULL DEFAULT '',
+  ADD COLUMN IF NOT EXISTS estado VARCHAR(20) NOT NULL DEFAULT '';

@@ -23,7 +23,7 @@ Partial Public Class inventario_diferencia
     ''' <summary>The order number or the product description.</summary>
     Public ReadOnly Property vProducto As String
         Get
-            If orden_id > 0 Then Return Uno(Of orden)(orden_id).nro_orden
+            If orden_id > 0 Then Return CStr(Escalar("SELECT nro_orden FROM orden WHERE id = @p0", Conexion, orden_id))
             Return Uno(Of producto)(producto_id).descripcion
         End Get
     End Property

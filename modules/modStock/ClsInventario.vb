@@ -30,7 +30,7 @@ Public Class ClsInventario
         Dim inv As New inventario With {.fechahora = FechaHora, .usuario_id = ClsVariablesSesion.Instancia.Usuario.id, .pertenece = pertenece,
             .grupo = If(tipoGrupos, ""), .observaciones = If(observaciones, ""), .EstadoFila = "N"}
         For Each d In lst
-            inv.lst_InventarioDeposito.Add(New inventario_deposito With {.deposito_id = d.id, .fechahora = inv.fechahora, .usuario_id = inv.usuario_id,
+            inv.lst_InventarioDeposito.Add(New inventario_deposito With {.deposito_id = d.id, .fecha_hora = inv.fechahora, .usuario_id = inv.usuario_id,
                                            .estado = "ABIERTO", .pertenece = pertenece, .EstadoFila = "N"})
         Next
         If persistir Then
@@ -47,7 +47,7 @@ Public Class ClsInventario
 
     ''' <summary>The deposit counts of the area between the dates (only the usuario's own when misInventarios).</summary>
     Public Function CargarInventariosDeposito(pertenece As String, desde As Date, hasta As Date, misInventarios As Boolean) As List(Of inventario_deposito)
-        Return EntidadBase.Lista(Of inventario_deposito)("WHERE t.pertenece = @p0 AND t.fechahora >= @p1 AND t.fechahora < @p2 AND (@p3 = 0 OR t.usuario_id = @p3) ORDER BY t.fechahora DESC",
+        Return EntidadBase.Lista(Of inventario_deposito)("WHERE t.pertenece = @p0 AND t.fecha_hora >= @p1 AND t.fecha_hora < @p2 AND (@p3 = 0 OR t.usuario_id = @p3) ORDER BY t.fecha_hora DESC",
                                                          getConn, pertenece, desde.Date, hasta.Date.AddDays(1), If(misInventarios, ClsVariablesSesion.Instancia.Usuario.id, 0))
     End Function
 

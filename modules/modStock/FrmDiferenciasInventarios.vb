@@ -148,7 +148,7 @@ Public Class FrmDiferenciasInventarios
         Public Sub New(i As inventario_deposito)
             Inventario = i
             vDeposito = i.Deposito.nombre
-            fechahora = i.fechahora
+            fechahora = i.fecha_hora
             estado = i.estado
             vCantidad = i.lst_InventarioDepositoProducto.Sum(Function(x) x.fisico)
         End Sub

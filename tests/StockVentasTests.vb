@@ -1,0 +1,61 @@
+Public Class StockVentasTests
+
+    Private Shared Function Contar(sql As String, id As Integer) As Integer
+        Using cmd As New MySqlCommand(sql, Sesion.Conn, ClsVariablesSesion.Instancia.getTrn)
+            cmd.Parameters.AddWithValue("@id", id)
+            Return CInt(cmd.ExecuteScalar())
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub UnPresupuestoGuardadoPorFrmFacturaExistenciaTieneSusLineas()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli As New entidad With {.nombre = "Cliente", .apellido = "Presupuesto"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 Using frm As New modVentas.FrmFacturaExistencia("PRESUPUESTO", True, False, cli, True, Nothing, "", False)
+                                     frm.Lineas.Add(New modVentas.LineaVenta With {.descripcion = "Cambio de aceite", .cantidad = 1, .precio = 100})
+                                     frm.Lineas.Add(New modVentas.LineaVenta With {.descripcion = "Filtro", .cantidad = 2, .precio = 30})
+                                     Dim p = CType(frm.Guardar(), presupuesto)
+                                     Assert.True(p.id > 0)
+                                     Assert.Equal(2, Contar("SELECT COUNT(*) FROM presupuesto_linea WHERE presupuesto_id = @id", p.id))
+                                     Assert.Equal(2D, p.lstPresupuestoLinea.Find(Function(l) l.descripcion = "Filtro").cantidad)
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ActualizarStockDescuentaUnEgreso()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim prod As New producto With {.descripcion = "Aceite"}
+                                 prod.Insert(Sesion.Conn, trn)
+                                 Dim pc As New producto_cantidad With {.producto_id = prod.id, .deposito_id = 77, .cantidad = 5}
+                                 pc.Insert(Sesion.Conn, trn)
+                                 Dim egreso As New List(Of producto_cantidad) From {New producto_cantidad With {.producto_id = prod.id, .deposito_id = 77, .cantidad = 2}}
+                                 modStock.ClsProductoCantidad.ActualizarStock("EGRESO", "EGRESO ORDEN", False, egreso, Nothing, Nothing, Nothing, True, 0, Nothing)
+                                 Assert.Equal(3D, modStock.ClsProductoCantidad.Existencia(prod.id, 77, Sesion.Conn, trn))
+                                 Assert.Equal(1, Contar("SELECT COUNT(*) FROM movimiento_cantidad WHERE producto_id = @id AND efecto = 'EGRESO'", prod.id))
+                                 Assert.Throws(Of ApplicationException)(Sub() modStock.ClsProductoCantidad.ActualizarStock("EGRESO", "EGRESO", True, egreso.Select(Function(x) New producto_cantidad With {.producto_id = prod.id, .deposito_id = 77, .cantidad = 9}).ToList, Nothing, Nothing, Nothing, False, 0, Nothing))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnRubroMarcadoDSeBorraConSusPropiedades()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim r As New rubro With {.descripcion = "Rubro a borrar"}
+                                 r.Insert(Sesion.Conn, trn)
+                                 Dim prop As New propiedad With {.nombre = "Color", .pertenece = "PRODUCTO", .rubro_id = r.id}
+                                 prop.Insert(Sesion.Conn, trn)
+                                 Dim pp As New propiedad_producto With {.producto_id = 1, .propiedad_id = prop.id, .valor = "Rojo"}
+                                 pp.Insert(Sesion.Conn, trn)
+                                 Dim cls As New modStock.ClsProductoRubro
+                                 cls.Rubro = New rubro
+                                 cls.Rubro.FillByrubro(r.id, Sesion.Conn)
+                                 cls.Rubro.EstadoFila = "D"
+                                 cls.PersistirRubro()
+                                 Assert.Equal(0, Contar("SELECT COUNT(*) FROM rubro WHERE id = @id", r.id))
+                                 Assert.Equal(0, Contar("SELECT COUNT(*) FROM propiedad WHERE rubro_id = @id", r.id))
+                                 Assert.Equal(0, Contar("SELECT COUNT(*) FROM propiedad_producto WHERE propiedad_id = @id", prop.id))
+                             End Sub)
+    End Sub
+
+End Class
