@@ -1,0 +1,158 @@
+''' <summary>
+''' A line of a quote: a job variation (trabajo_precio_id), a product (producto_id) or a promotion,
+''' with quantity, unit price and the discount of the whole line.
+''' </summary>
+Partial Public Class presupuesto_linea
+    Inherits EntidadBase
+
+    Public Property presupuesto_id As Integer
+    Public Property trabajo_precio_id As Integer
+    Public Property producto_id As Integer
+    Public Property promocion_linea_id As Integer
+    Public Property descripcion As String = ""
+    Public Property cantidad As Decimal
+    Public Property precio As Decimal
+    Public Property descuento As Decimal
+    Public Property moneda_id As Integer = 1
+
+    ''' <summary>Ticked in a selection grid; not stored.</summary>
+    Public Property vCheck As Boolean
+
+    Public Sub FillBypresupuesto_linea(idBuscado As Integer, conn As MySqlConnection)
+        CargarPorId(idBuscado, conn)
+    End Sub
+
+    Private _Presupuesto As presupuesto
+    Public Property Presupuesto As presupuesto
+        Get
+            If _Presupuesto Is Nothing Then _Presupuesto = Uno(Of presupuesto)(presupuesto_id)
+            Return _Presupuesto
+        End Get
+        Set(value As presupuesto)
+            _Presupuesto = value
+            If value IsNot Nothing AndAlso value.id <> 0 Then presupuesto_id = value.id
+        End Set
+    End Property
+
+    Private _TrabajoPrecio As trabajo_precio
+    Public Property TrabajoPrecio As trabajo_precio
+        Get
+            If _TrabajoPrecio Is Nothing Then _TrabajoPrecio = Uno(Of trabajo_precio)(trabajo_precio_id)
+            Return _TrabajoPrecio
+        End Get
+        Set(value As trabajo_precio)
+            _TrabajoPrecio = value
+            If value IsNot Nothing Then trabajo_precio_id = value.id
+        End Set
+    End Property
+
+    ''' <summary>The line itself, for grids whose rows are read as PresupuestoLinea.</summary>
+    Public ReadOnly Property PresupuestoLinea As presupuesto_linea
+        Get
+            Return Me
+        End Get
+    End Property
+
+    Public ReadOnly Property vNroPresupuesto As Integer
+        Get
+            Return Presupuesto.nro_presupuesto
+        End Get
+    End Property
+
+#Region "Pendiente"
+
+    ''' <summary>The quantity already taken to work orders: one unit per orden_trabajo, the quantity of each orden_producto_stk.</summary>
+    Public ReadOnly Property vCantidadEnOrdenes As Decimal
+        Get
+            If id = 0 Then Return 0
+            Return Convert.ToDecimal(Escalar("SELECT (SELECT COUNT(*) FROM orden_trabajo ot WHERE ot.presupuesto_linea_id = @p0) + " &
+                                             "(SELECT COALESCE(SUM(op.cantidad), 0) FROM orden_producto_stk op WHERE op.presupuesto_linea_id = @p0)", Conexion, id))
+        End Get
+    End Property
+
+    ''' <summary>The quantity not yet on a work order (never below 0).</summary>
+    Public ReadOnly Property vCantidadPendienteAOT As Decimal
+        Get
+            Return Math.Max(0, cantidad - vCantidadEnOrdenes)
+        End Get
+    End Property
+
+    Public ReadOnly Property vPendiente As Boolean
+        Get
+            Return vCantidadPendienteAOT > 0
+        End Get
+    End Property
+
+    ''' <summary>The quote lines of those quotes that still have quantity not on a work order.</summary>
+    Public Shared Function FillListPendientes(presupuestoIds As List(Of Integer), conn As MySqlConnection) As List(Of presupuesto_linea)
+        Return Lista(Of presupuesto_linea)("WHERE t.presupuesto_id IN (@p0) AND t.cantidad > (SELECT COUNT(*) FROM orden_trabajo ot WHERE ot.presupuesto_linea_id = t.id) + " &
+                                           "(SELECT COALESCE(SUM(op.cantidad), 0) FROM orden_producto_stk op WHERE op.presupuesto_linea_id = t.id) ORDER BY t.presupuesto_id, t.id", conn, presupuestoIds)
+    End Function
+
+#End Region
+
+#Region "Importes"
+
+    Public ReadOnly Property vDescuentoUnitario As Decimal
+        Get
+            If cantidad = 0 Then Return 0
+            Return descuento / cantidad
+        End Get
+    End Property
+
+    Public ReadOnly Property vTotalLinea As Decimal
+        Get
+            Return precio * cantidad - descuento
+        End Get
+    End Property
+
+    Public ReadOnly Property vDescuentoMostrar As Decimal
+        Get
+            Return vDescuentoUnitario
+        End Get
+    End Property
+
+    Public ReadOnly Property vDescuentoTotalMostrar As Decimal
+        Get
+            Return descuento
+        End Get
+    End Property
+
+#End Region
+
+#Region "Adicionales"
+
+    ''' <summary>The price list the line was priced with ("lista_precio_id" extra value, else the quote's).</summary>
+    Public ReadOnly Property vAdicListaPrecioId As Integer
+        Get
+            Dim v = getAdicional("lista_precio_id")
+            If v IsNot Nothing AndAlso IsNumeric(v) Then Return CInt(v)
+            Return Presupuesto.lista_precio_id
+        End Get
+    End Property
+
+    ''' <summary>The order number the line was entered for ("nro_orden" extra value).</summary>
+    Public ReadOnly Property vOrdenAdic As String
+        Get
+            Return Convert.ToString(getAdicional("nro_orden"))
+        End Get
+    End Property
+
+    ''' <summary>The promotion line applied ("promocion_linea_id" extra value, else promocion_linea_id).</summary>
+    Public ReadOnly Property vAdicPromocionLineaId As Integer
+        Get
+            Dim v = getAdicional("promocion_linea_id")
+            If v IsNot Nothing AndAlso IsNumeric(v) Then Return CInt(v)
+            Return promocion_linea_id
+        End Get
+    End Property
+
+#End Region
+
+    Public ReadOnly Property vTrabajoDescripcion As String
+        Get
+            Return TrabajoPrecio.v_trabajo_observacion
+        End Get
+    End Property
+
+End Class
