@@ -88,6 +88,12 @@ Public Class ClsProductoExistencia
         Return lst
     End Function
 
+    Public Shared Function RubroDe(rubroId As Integer) As rubro
+        Dim r As New rubro
+        If rubroId > 0 Then r.FillByrubro(rubroId, ClsVariablesSesion.Instancia.getConn)
+        Return r
+    End Function
+
     ''' <summary>The deposits a permission level lets the user take from: every one for Todos, else those of the session's sucursal.</summary>
     Public Shared Function DepositosPermitidos(nivel As ClsEnumerados.PermisoDeposito) As List(Of deposito)
         Dim ses = ClsVariablesSesion.Instancia

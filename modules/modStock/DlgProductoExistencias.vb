@@ -14,7 +14,7 @@ Public Class FilaExistencia
         If listaPrecioId > 0 Then p.listaPrecioId = listaPrecioId
         Codigo = p.cod_bar
         Descripcion = p.descripcion
-        Rubro = If(p.rubro_id > 0, p.Rubro.descripcion, "")
+        Rubro = If(p.rubro_id > 0, ClsProductoExistencia.RubroDe(p.rubro_id).descripcion, "")
         Deposito = If(pe.deposito_id > 0, pe.Deposito.nombre, "")
         Cantidad = pe.cantidad
         Precio = p.vPrecioVta
@@ -45,8 +45,8 @@ Public Class DlgProductoExistencias
         Me.soloDepositosSucursal = soloDepositosSucursal : Me.cerrarSiUnico = cerrarSiUnico : Me.listaPrecioId = listaPrecioId
         Me.rubroDescripcion = rubroDescripcion : Me.ordenarPorCodigo = ordenarPorCodigo : Me.buscarAlIniciar = buscarAlIniciar
         Text = "Existencias de productos"
-        If vehiculo IsNot Nothing AndAlso vehiculo.id > 0 Then Text &= " - " & vehiculo.vChapaMarcaModelo
-        If equipo IsNot Nothing AndAlso equipo.id > 0 Then Text &= " - " & equipo.vCodigoMarcaModelo
+        If vehiculo IsNot Nothing AndAlso vehiculo.id > 0 Then Text &= " - " & vehiculo.chapa
+        If equipo IsNot Nothing AndAlso equipo.id > 0 Then Text &= " - " & equipo.codigo
         txtBuscar.Text = textoInicial
         txtBuscar.Enabled = Not controlesInactivos
         dgv.MultiSelect = multiSeleccion

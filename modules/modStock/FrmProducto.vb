@@ -91,7 +91,6 @@ Public Class FrmProducto
         prod.descripcion = txtDescripcion.Text.Trim
         prod.detalles = txtDetalles.Text.Trim
         prod.rubro_id = r.id
-        prod.Rubro = r
         prod.es_producto_stk = chkStock.Checked
         If prod.id > 0 AndAlso prod.EstadoFila = "" Then prod.EstadoFila = "U"
         If propsPanel IsNot Nothing Then
@@ -129,7 +128,7 @@ Public Class FrmPropiedadesStk
         ps = productoStk
         Me.fecha = If(fecha = Date.MinValue, ClsMain.FechaHora, fecha)
         Dim tipos = pertenece.ToUpper.Split(","c).Select(Function(x) x.Trim).ToList
-        lstPropiedades = ps.Producto.Rubro.lst_Propiedad.FindAll(Function(p) tipos.Contains(p.pertenece.ToUpper))
+        lstPropiedades = ClsProductoExistencia.RubroDe(ps.Producto.rubro_id).lst_Propiedad.FindAll(Function(p) tipos.Contains(p.pertenece.ToUpper))
         Text = "Propiedades de " & ps.Producto.descripcion
         Size = New Size(Math.Max(2, cantCol) * 300 + 40, 400)
         StartPosition = FormStartPosition.CenterParent

@@ -22,10 +22,11 @@ Public Class ClsFacturaVta
         Return FrmCantidad.Pedir(texto, titulo, max, max, False)
     End Function
 
-    ''' <summary>Fills LstPreFacturas with the lines of the PREFACTURA facturas not annulled (of the session's sucursal when soloSucursal).</summary>
+    ''' <summary>Fills LstPreFacturas with the order lines of the PREFACTURA facturas not annulled (of the session's sucursal when soloSucursal).</summary>
     Public Sub CargarPrefacturasPendientes(soloSucursal As Boolean)
         LstPreFacturas = New List(Of PreFactura)
-        Using cmd As New MySqlCommand("SELECT f.id, fl.orden_id, f.entidad_id, f.fechahora, fl.cantidad * fl.precio - fl.descuento FROM factura f JOIN factura_linea fl ON fl.factura_id = f.id " &
+        Using cmd As New MySqlCommand("SELECT f.id, flo.orden_id, f.entidad_id, f.fecha_hora, fl.cantidad * fl.precio - fl.descuento FROM factura f JOIN factura_linea fl ON fl.factura_id = f.id " &
+                                      "JOIN factura_linea_orden flo ON flo.factura_linea_id = fl.id " &
                                       "WHERE f.tipo_factura = 'PREFACTURA' AND f.anulado = 0 AND (@s = 0 OR f.sucursal_id = @s) ORDER BY f.id", getConn)
             cmd.Parameters.AddWithValue("@s", If(soloSucursal, ClsVariablesSesion.Instancia.Sucursal.id, 0))
             Using r = cmd.ExecuteReader()

@@ -66,7 +66,7 @@ Public Class FrmFacturaExistencia
     Public Sub New(presupuesto As presupuesto, comoNuevo As Boolean, mostrarImportes As Boolean, soloLectura As Boolean)
         Me.New("PRESUPUESTO", mostrarImportes, Not soloLectura)
         Me.Presupuesto = presupuesto
-        Entidad = presupuesto.Cliente.Entidad
+        Entidad = EntidadDe(presupuesto.entidad_id)
         txtObservaciones.Text = presupuesto.observaciones
         For Each pl In presupuesto.lstPresupuestoLinea.FindAll(Function(x) x.EstadoFila <> "D")
             If comoNuevo Then pl = CType(pl.Clone, presupuesto_linea) : pl.id = 0 : pl.EstadoFila = "N"
@@ -84,7 +84,7 @@ Public Class FrmFacturaExistencia
         Me.New(tipo, mostrarImportes, permiteModificar)
         Me.ordenes = ordenes
         EsSenia = esSenia
-        Entidad = If(cliente, If(ordenes.Count > 0, ordenes(0).Cliente.Entidad, Nothing))
+        Entidad = If(cliente, If(ordenes.Count > 0, EntidadDe(ordenes(0).cliente_id), Nothing))
         Dim nros = String.Join(", ", ordenes.Select(Function(o) CStr(o.nro_orden)))
         If esSenia Then
             Text = "Seña de órdenes " & nros
@@ -100,13 +100,19 @@ Public Class FrmFacturaExistencia
     Public Sub New(presupuesto As presupuesto, mostrarImportes As Boolean, tipo As String, entidad As entidad)
         Me.New(tipo, mostrarImportes, True)
         presupuestoOrigenId = presupuesto.id
-        Me.Entidad = If(entidad, presupuesto.Cliente.Entidad)
+        Me.Entidad = If(entidad, EntidadDe(presupuesto.entidad_id))
         Text &= " del presupuesto " & presupuesto.nro_presupuesto
         For Each pl In presupuesto.lstPresupuestoLinea.FindAll(Function(x) x.EstadoFila <> "D" AndAlso x.vPendiente)
             Lineas.Add(New LineaVenta With {.descripcion = pl.descripcion, .cantidad = pl.cantidad, .precio = pl.precio, .descuento = pl.descuento,
                        .producto_id = pl.producto_id, .trabajo_precio_id = pl.trabajo_precio_id, .moneda_id = pl.moneda_id})
         Next
     End Sub
+
+    Private Shared Function EntidadDe(id As Integer) As entidad
+        Dim e As New entidad
+        e.FillByentidad(id, ClsVariablesSesion.Instancia.getConn)
+        Return e
+    End Function
 
     Private Sub New(tipo As String, mostrarImportes As Boolean, editable As Boolean)
         Me.Tipo = tipo.ToUpper
@@ -255,16 +261,18 @@ Public Class FrmFacturaExistencia
             p.EstadoFila = ""
             Return p
         End If
-        Dim f As New factura With {.tipo_factura = If(EsSenia, "SEÑA", "PREFACTURA"), .entidad_id = Entidad.id, .fechahora = ClsMain.FechaHora,
-            .sucursal_id = ses.Sucursal.id, .usuario_id = ses.Usuario.id, .presupuesto_id = presupuestoOrigenId, .observaciones = txtObservaciones.Text.Trim,
-            .total = Lineas.Sum(Function(l) l.Total)}
+        Dim f As New factura With {.tipo_factura = If(EsSenia, "SEÑA", "PREFACTURA"), .entidad_id = Entidad.id, .fecha_hora = ClsMain.FechaHora,
+            .sucursal_id = ses.Sucursal.id, .usuario_id = ses.Usuario.id, .presupuesto_id = presupuestoOrigenId, .observaciones = txtObservaciones.Text.Trim}
         ClsTransaccion.Ejecutar(
             Sub(trn)
                 f.Insert(conn, trn)
                 For Each l In Lineas
-                    Dim fl As New factura_linea With {.factura_id = f.id, .orden_id = l.orden_id, .producto_id = l.producto_id, .trabajo_precio_id = l.trabajo_precio_id,
-                        .descripcion = l.descripcion, .cantidad = l.cantidad, .precio = l.precio, .descuento = l.descuento}
+                    Dim fl As New factura_linea With {.factura_id = f.id, .descripcion = l.descripcion, .cantidad = l.cantidad, .precio = l.precio, .descuento = l.descuento}
                     fl.Insert(conn, trn)
+                    If l.orden_id > 0 Then
+                        Dim flo As New factura_linea_orden With {.factura_linea_id = fl.id, .orden_id = l.orden_id}
+                        flo.Insert(conn, trn)
+                    End If
                 Next
             End Sub)
         Return f
