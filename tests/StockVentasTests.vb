@@ -32,7 +32,7 @@ Public Class StockVentasTests
                                  pc.Insert(Sesion.Conn, trn)
                                  Dim egreso As New List(Of producto_cantidad) From {New producto_cantidad With {.producto_id = prod.id, .deposito_id = 77, .cantidad = 2}}
                                  modStock.ClsProductoCantidad.ActualizarStock("EGRESO", "EGRESO ORDEN", False, egreso, Nothing, Nothing, Nothing, True, 0, Nothing)
-                                 Assert.Equal(3D, modStock.ClsProductoCantidad.Existencia(prod.id, 77, Sesion.Conn, trn))
+                                 Assert.Equal(3D, CDec(modStock.ClsProductoCantidad.Existencia(prod.id, 77, Sesion.Conn, trn)))
                                  Assert.Equal(1, Contar("SELECT COUNT(*) FROM movimiento_cantidad WHERE producto_id = @id AND efecto = 'EGRESO'", prod.id))
                                  Assert.Throws(Of ApplicationException)(Sub() modStock.ClsProductoCantidad.ActualizarStock("EGRESO", "EGRESO", True, egreso.Select(Function(x) New producto_cantidad With {.producto_id = prod.id, .deposito_id = 77, .cantidad = 9}).ToList, Nothing, Nothing, Nothing, False, 0, Nothing))
                              End Sub)
