@@ -1,0 +1,106 @@
+Imports System.IO
+Imports System.Net.Sockets
+
+Public Class EntidadTests
+
+    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction)
+        Using cmd As New MySqlCommand("INSERT INTO parametro (nombre, valor) VALUES (@n, @v) ON DUPLICATE KEY UPDATE valor = @v", Sesion.Conn, trn)
+            cmd.Parameters.AddWithValue("@n", nombre)
+            cmd.Parameters.AddWithValue("@v", valor)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function PuertoLibre() As Integer
+        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim p = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Return p
+    End Function
+
+    Private Shared Function Temporal() As String
+        Return Path.Combine(Path.GetTempPath(), "modServicios_test_" & Guid.NewGuid.ToString("N"))
+    End Function
+
+    <Fact>
+    Public Sub EnviarPlantillaDejaElMailDelClienteEnLaCarpeta()
+        Dim carpeta = Temporal()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Parametro("CARPETA MAIL SALIENTE", carpeta, trn)
+                                 Parametro("SERVIDOR SMTP", "", trn)
+                                 Dim cat As New salutacion_categoria With {.descripcion = "Presupuestos", .adicionales = "tipo=PRESUPUESTO"}
+                                 cat.Insert(Sesion.Conn, trn)
+                                 Dim sal As New salutacion With {.asunto = "Su presupuesto", .cuerpo = "Hola {nombre} {apellido}, le enviamos su presupuesto.", .salutacion_categoria_id = cat.id}
+                                 sal.Insert(Sesion.Conn, trn)
+                                 Dim cli As New cliente With {.nombre = "Ana", .apellido = "Paz", .email = "ana.paz@example.com"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                 Dim rpt As New Telerik.Reporting.Report With {.DocumentName = "Presupuesto 15"}
+                                 rpt.Items.Add(New Telerik.Reporting.TextBox With {.Value = "Presupuesto 15"})
+                                 Dim enviado As Boolean
+                                 Try
+                                     modEntidad.ClsCampaniaComunicacion.EnviarPlantilla(cli.id, "PRESUPUESTO", New List(Of Telerik.Reporting.Report) From {rpt}, Nothing, enviado, False, Nothing, False, 0)
+                                 Finally
+                                     ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                 End Try
+                                 Assert.True(enviado)
+                                 Dim texto = File.ReadAllText(Directory.GetFiles(carpeta, "*.eml").Single)
+                                 Assert.Contains("ana.paz@example.com", texto)
+                                 Assert.Contains("Presupuesto 15.pdf", texto)
+                                 Assert.Contains("Hola Ana Paz, le enviamos su presupuesto.", Cuerpo(texto))
+                             End Sub)
+    End Sub
+
+    ''' <summary>The text of the mail's first part, decoded where it is in base64.</summary>
+    Private Shared Function Cuerpo(eml As String) As String
+        Dim m = Text.RegularExpressions.Regex.Match(eml, "(?i)Content-Transfer-Encoding: base64\r?\n(?:[^\r\n]+\r?\n)*?\r?\n([A-Za-z0-9+/=\r\n]+)")
+        If Not m.Success Then Return eml
+        Return Text.Encoding.UTF8.GetString(Convert.FromBase64String(m.Groups(1).Value.Replace(vbCr, "").Replace(vbLf, "")))
+    End Function
+
+    <Fact>
+    Public Sub SmsCuentaComoEnviadoSoloConCodigo202()
+        Dim puerto = PuertoLibre()
+        Dim registro = Temporal() & ".txt"
+        Dim gw As New SmsGateway.Servidor(puerto, registro)
+        gw.Iniciar()
+        Try
+            Sesion.EnTransaccion(Sub(trn)
+                                     Parametro("URL SMS ZENTANIX", "http://127.0.0.1:" & puerto & "/", trn)
+                                     Dim ok As Object = Newtonsoft.Json.JsonConvert.DeserializeObject(modWebServices.sms_zentanix.EnviarMensaje("3415551234", "Su orden está lista", "3", "100"))
+                                     Assert.Equal("202", CStr(ok("error_code")))
+                                     Assert.Contains("Su orden está lista", File.ReadAllText(registro))
+                                     Dim mal As Object = Newtonsoft.Json.JsonConvert.DeserializeObject(modWebServices.sms_zentanix.EnviarMensaje("sin numero", "Hola", "3", "100"))
+                                     Assert.NotEqual("202", CStr(mal("error_code")))
+                                 End Sub)
+        Finally
+            gw.Detener()
+        End Try
+        Assert.Equal(1, File.ReadAllLines(registro).Length)
+    End Sub
+
+    <Fact>
+    Public Sub FotoGuardadaPorElServicioWebVuelve()
+        Dim puerto = PuertoLibre()
+        Dim ws As New FotosWS.Servidor(puerto, Temporal())
+        ws.Iniciar()
+        Try
+            Sesion.EnTransaccion(Sub(trn)
+                                     Parametro("USA WEBSERVICE FOTOS", "1", trn)
+                                     Parametro("URL WEBSERVICE FOTOS", "http://127.0.0.1:" & puerto & "/", trn)
+                                     Dim bytes = Text.Encoding.ASCII.GetBytes("%PDF-1.4 comprobante de prueba")
+                                     Dim f As New foto With {.foto = bytes, .observacion = "OT 1", .EstadoFila = "N"}
+                                     Assert.True(New modImagenes.ClsImagenFoto().PersistirFotos(New List(Of foto) From {f}))
+                                     Dim leida As New foto
+                                     leida.FillByfoto(f.id, Sesion.Conn)
+                                     Assert.Null(leida.foto)
+                                     modWebServices.ClsFoto.GetWsFotoReal(leida)
+                                     Assert.Equal(bytes, leida.fotoReal)
+                                 End Sub)
+        Finally
+            ws.Detener()
+        End Try
+    End Sub
+
+End Class
