@@ -46,6 +46,18 @@ Partial Public Class cliente
         End Get
     End Property
 
+    Private _ListaPrecio As lista_precio
+    Public Property ListaPrecio As lista_precio
+        Get
+            If _ListaPrecio Is Nothing Then _ListaPrecio = Uno(Of lista_precio)(lista_precio_id)
+            Return _ListaPrecio
+        End Get
+        Set(value As lista_precio)
+            _ListaPrecio = value
+            If value IsNot Nothing Then lista_precio_id = value.id
+        End Set
+    End Property
+
     Private _lst_Cliente_sucursal As List(Of cliente_sucursal)
     Public Property lst_Cliente_sucursal As List(Of cliente_sucursal)
         Get

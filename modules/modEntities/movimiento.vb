@@ -50,6 +50,18 @@ Partial Public Class movimiento
         End Set
     End Property
 
+    Private _Factura As factura
+    Public Property Factura As factura
+        Get
+            If _Factura Is Nothing Then _Factura = Uno(Of factura)(factura_id)
+            Return _Factura
+        End Get
+        Set(value As factura)
+            _Factura = value
+            If value IsNot Nothing Then factura_id = value.id
+        End Set
+    End Property
+
     Public Sub FillBymovimiento(idBuscado As Integer, conn As MySqlConnection)
         CargarPorId(idBuscado, conn)
     End Sub

@@ -30,6 +30,33 @@ Partial Public Class producto
         End Get
     End Property
 
+    Private _Rubro As rubro
+    Public Property Rubro As rubro
+        Get
+            If _Rubro Is Nothing Then _Rubro = Uno(Of rubro)(rubro_id)
+            Return _Rubro
+        End Get
+        Set(value As rubro)
+            _Rubro = value
+            If value IsNot Nothing Then rubro_id = value.id
+        End Set
+    End Property
+
+    ''' <summary>The rubro with its parents: "Padre > Hijo".</summary>
+    Public ReadOnly Property StringRubro As String
+        Get
+            If rubro_id = 0 Then Return ""
+            Return Rubro.v_NombreRubrosPadres(" > ", " > ")
+        End Get
+    End Property
+
+    ''' <summary>Whether the product's cost is in a currency other than the peso (moneda 1).</summary>
+    Public ReadOnly Property vTieneCostosEnDolares As Boolean
+        Get
+            Return moneda_id > 1
+        End Get
+    End Property
+
     Public ReadOnly Property vCodDesc As String
         Get
             Return (cod_bar.Trim & " - " & descripcion.Trim).Trim(" "c, "-"c)
@@ -60,12 +87,19 @@ Partial Public Class producto
     End Property
 
     ''' <summary>
-    ''' The sale price in the list listaId (from lstCalculo), or the product's precio_vta where the
-    ''' list has no price for it; conRecargo adds recargo percent.
+    ''' The sale price in the list listaId: the product's price in the list it takes its prices from
+    ''' (from lstCalculo; the product's precio_vta where that list has none), plus the list's
+    ''' percentage where it depends on another; conRecargo adds recargo percent.
     ''' </summary>
     Public Function ObtenerPrecioVta(lstCalculo As List(Of lista_precio_producto), conRecargo As Boolean, recargo As Decimal, listaId As Integer) As Decimal
-        Dim lp = If(lstCalculo, lstProductoCalculo).Find(Function(x) x.lista_precio_id = listaId)
-        Dim precio = If(lp IsNot Nothing AndAlso listaId > 0, lp.precio, precio_vta)
+        Dim precio = precio_vta
+        If listaId > 0 Then
+            Dim lista = Uno(Of lista_precio)(listaId)
+            Dim baseId = lista.vListaPrecioDependeBase(Conexion, Nothing).id
+            Dim lp = If(lstCalculo, lstProductoCalculo).Find(Function(x) x.lista_precio_id = baseId)
+            If lp IsNot Nothing Then precio = lp.precio
+            If lista.lista_precio_depende_id <> 0 AndAlso lista.porcentaje <> 0 Then precio = Math.Round(precio * (1 + lista.porcentaje / 100), 2)
+        End If
         If conRecargo Then precio += precio * recargo / 100
         Return precio
     End Function
