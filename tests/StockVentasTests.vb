@@ -24,6 +24,29 @@ Public Class StockVentasTests
     End Sub
 
     <Fact>
+    Public Sub CargarPresupuestosPendientesDejaFueraLasLineasYaEnUnaOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli As New entidad With {.nombre = "Cliente", .apellido = "Pendientes"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 Dim p As New presupuesto With {.entidad_id = cli.id, .nro_presupuesto = 1, .fechahora = Date.Now}
+                                 p.Insert(Sesion.Conn, trn)
+                                 Dim enOrden As New presupuesto_linea With {.presupuesto_id = p.id, .descripcion = "En orden", .cantidad = 1, .precio = 10}
+                                 enOrden.Insert(Sesion.Conn, trn)
+                                 Dim pendiente As New presupuesto_linea With {.presupuesto_id = p.id, .descripcion = "Pendiente", .cantidad = 1, .precio = 20}
+                                 pendiente.Insert(Sesion.Conn, trn)
+                                 Using cmd As New MySqlCommand("INSERT INTO orden_trabajo (presupuesto_linea_id) VALUES (@id)", Sesion.Conn, trn)
+                                     cmd.Parameters.AddWithValue("@id", enOrden.id)
+                                     cmd.ExecuteNonQuery()
+                                 End Using
+                                 Dim cls As New modVentas.ClsPresupuesto
+                                 cls.Cliente = New cliente With {.id = cli.id}
+                                 cls.CargarPresupuestosPendientes()
+                                 Dim lineas = cls.lst_Presupuesto.Single.lstPresupuestoLinea
+                                 Assert.Equal({"Pendiente"}, lineas.Select(Function(l) l.descripcion).ToArray)
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ActualizarStockDescuentaUnEgreso()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim prod As New producto With {.descripcion = "Aceite"}

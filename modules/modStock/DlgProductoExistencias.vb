@@ -45,8 +45,8 @@ Public Class DlgProductoExistencias
         Me.soloDepositosSucursal = soloDepositosSucursal : Me.cerrarSiUnico = cerrarSiUnico : Me.listaPrecioId = listaPrecioId
         Me.rubroDescripcion = rubroDescripcion : Me.ordenarPorCodigo = ordenarPorCodigo : Me.buscarAlIniciar = buscarAlIniciar
         Text = "Existencias de productos"
-        If vehiculo IsNot Nothing AndAlso vehiculo.id > 0 Then Text &= " - " & vehiculo.chapa
-        If equipo IsNot Nothing AndAlso equipo.id > 0 Then Text &= " - " & equipo.codigo
+        If vehiculo IsNot Nothing AndAlso vehiculo.id > 0 Then Text &= " - " & vehiculo.vChapaMarcaModelo
+        If equipo IsNot Nothing AndAlso equipo.id > 0 Then Text &= " - " & equipo.vCodigoMarcaModelo
         txtBuscar.Text = textoInicial
         txtBuscar.Enabled = Not controlesInactivos
         dgv.MultiSelect = multiSeleccion
