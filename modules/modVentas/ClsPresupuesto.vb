@@ -221,13 +221,20 @@ Public Class ClsPresupuesto
         End Try
     End Sub
 
-    ''' <summary>Records on the quote that it was mailed (characteristic PRESUPUESTO.MAIL_ENVIADO, by this usuario, now).</summary>
+    ''' <summary>Records on the quote that it was mailed (characteristic PRESUPUESTO.MAIL_ENVIADO, created where missing, by this usuario, now).</summary>
     Public Sub ActualizarCaracteristicaEnvioMail(presupuestoId As Integer)
         Dim usu = ClsVariablesSesion.Instancia.Usuario.id
-        Dim pc As New presupuesto_caracteristica With {.presupuesto_id = presupuestoId, .inicio = FechaHora, .fin = FechaHora, .usuario_inicio_id = usu,
-            .usuario_fin_id = usu, .observacion_inicio = "Mail enviado",
-            .caracteristica_id = caracteristica.getCaracteristicaId("MAIL ENVIADO", "PRESUPUESTO.MAIL_ENVIADO")}
-        ClsTransaccion.Ejecutar(Sub(trn) pc.Insert(getConn, trn))
+        ClsTransaccion.Ejecutar(
+            Sub(trn)
+                Dim carId = caracteristica.getCaracteristicaId("MAIL ENVIADO", "PRESUPUESTO.MAIL_ENVIADO")
+                If carId = 0 Then
+                    Dim car As New caracteristica With {.descripcion = "MAIL ENVIADO", .tipo = "PRESUPUESTO.MAIL_ENVIADO", .activa = True}
+                    carId = car.Insert(getConn, trn)
+                End If
+                Dim pc As New presupuesto_caracteristica With {.presupuesto_id = presupuestoId, .caracteristica_id = carId, .inicio = FechaHora, .fin = FechaHora,
+                    .usuario_inicio_id = usu, .usuario_fin_id = usu, .observacion_inicio = "Mail enviado"}
+                pc.Insert(getConn, trn)
+            End Sub)
     End Sub
 
     ''' <summary>Saves the vehicle's walk-around state given (new, changed or marked "D") in the open transaction.</summary>
