@@ -85,12 +85,14 @@ Public Class FrmProductoRubro
         Text = "Rubros de Productos"
         Size = New Size(760, 450)
         Dim pnl As New Panel With {.Dock = DockStyle.Fill}
+        Controls.AddRange({pnl, tvRubros})
         pnl.Controls.AddRange({New Label With {.Text = "Descripción", .Left = 12, .Top = 15}, txtDescripcion,
                                New Label With {.Text = "Rubro padre", .Left = 12, .Top = 45}, cbxPadre,
                                New Label With {.Text = "Propiedades", .Left = 12, .Top = 80}, dgvPropiedades, btnNuevo, btnGuardar, btnBorrar, btnQuitarPropiedad})
         dgvPropiedades.Columns.Add(New DataGridViewTextBoxColumn With {.DataPropertyName = "nombre", .HeaderText = "Propiedad"})
-        dgvPropiedades.Columns.Add(New DataGridViewTextBoxColumn With {.DataPropertyName = "pertenece", .HeaderText = "Pertenece"})
-        Controls.AddRange({pnl, tvRubros})
+        Dim colPertenece As New DataGridViewComboBoxColumn With {.DataPropertyName = "pertenece", .HeaderText = "Pertenece"}
+        colPertenece.Items.AddRange("PRODUCTO", "PRODUCTO_STK", "ESTADO", "PREGUNTA")
+        dgvPropiedades.Columns.Add(colPertenece)
         tvRubros.ContextMenuStrip = New ContextMenuStrip
         tvRubros.ContextMenuStrip.Items.Add(btnBorrarMenu)
         If ClsVariablesSesion.Instancia IsNot Nothing Then permiteBorrar = ClsVariablesSesion.Instancia.Usuario.vTienePermiso("ELIMINAR RUBRO")
