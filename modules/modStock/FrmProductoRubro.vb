@@ -91,7 +91,7 @@ Public Class FrmProductoRubro
                                New Label With {.Text = "Propiedades", .Left = 12, .Top = 80}, dgvPropiedades, btnNuevo, btnGuardar, btnBorrar, btnQuitarPropiedad})
         dgvPropiedades.Columns.Add(New DataGridViewTextBoxColumn With {.DataPropertyName = "nombre", .HeaderText = "Propiedad"})
         Dim colPertenece As New DataGridViewComboBoxColumn With {.DataPropertyName = "pertenece", .HeaderText = "Pertenece"}
-        colPertenece.Items.AddRange("PRODUCTO", "PRODUCTO_STK", "ESTADO", "PREGUNTA")
+        colPertenece.Items.AddRange("", "PRODUCTO", "PRODUCTO_STK", "ESTADO", "PREGUNTA")
         dgvPropiedades.Columns.Add(colPertenece)
         tvRubros.ContextMenuStrip = New ContextMenuStrip
         tvRubros.ContextMenuStrip.Items.Add(btnBorrarMenu)
