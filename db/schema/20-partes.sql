@@ -97,6 +97,7 @@ CREATE TABLE producto (
   detalles VARCHAR(500) NOT NULL DEFAULT '',
   marca VARCHAR(100) NOT NULL DEFAULT '',
   rubro_id INT NOT NULL DEFAULT 0,
+  producto_codigo_id INT NOT NULL DEFAULT 0,
   tipo VARCHAR(30) NOT NULL DEFAULT 'PRODUCTO',
   es_producto_stk TINYINT NOT NULL DEFAULT 0,
   externo TINYINT NOT NULL DEFAULT 0,
@@ -105,6 +106,11 @@ CREATE TABLE producto (
   precio_vta DECIMAL(18,4) NOT NULL DEFAULT 0,
   activo TINYINT NOT NULL DEFAULT 1,
   KEY (cod_bar)
+);
+CREATE TABLE producto_codigo (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  codigo VARCHAR(60) NOT NULL DEFAULT '',
+  es_repuesto TINYINT NOT NULL DEFAULT 0
 );
 -- A product's sale price in a price list (where none, the product's precio_vta).
 CREATE TABLE lista_precio_producto (

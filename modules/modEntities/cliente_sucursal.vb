@@ -24,6 +24,12 @@ Partial Public Class cliente_sucursal
         End Get
     End Property
 
+    Public ReadOnly Property v_NombreDireccion As String
+        Get
+            Return If(direccion.Trim = "", nombre, nombre & " - " & direccion.Trim)
+        End Get
+    End Property
+
     Public Sub FillBycliente_sucursal(idBuscado As Integer, conn As MySqlConnection)
         CargarPorId(idBuscado, conn)
     End Sub

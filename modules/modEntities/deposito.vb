@@ -44,6 +44,12 @@ Partial Public Class deposito
         End Get
     End Property
 
+    Public ReadOnly Property v_NroNombre As String
+        Get
+            Return nro_deposito & " - " & nombre
+        End Get
+    End Property
+
     Public Sub FillBydeposito(idBuscado As Integer, conn As MySqlConnection)
         CargarPorId(idBuscado, conn)
     End Sub

@@ -7,6 +7,7 @@ Partial Public Class producto
     Public Property detalles As String = ""
     Public Property marca As String = ""
     Public Property rubro_id As Integer
+    Public Property producto_codigo_id As Integer
     Public Property tipo As String = "PRODUCTO"
     Public Property es_producto_stk As Boolean
     Public Property externo As Boolean
@@ -39,6 +40,19 @@ Partial Public Class producto
         Set(value As rubro)
             _Rubro = value
             If value IsNot Nothing Then rubro_id = value.id
+        End Set
+    End Property
+
+    Private _producto_codigo As producto_codigo
+    ''' <summary>The product's code class (whether it is a spare part).</summary>
+    Public Property producto_codigo As producto_codigo
+        Get
+            If _producto_codigo Is Nothing Then _producto_codigo = Uno(Of producto_codigo)(producto_codigo_id)
+            Return _producto_codigo
+        End Get
+        Set(value As producto_codigo)
+            _producto_codigo = value
+            If value IsNot Nothing Then producto_codigo_id = value.id
         End Set
     End Property
 
