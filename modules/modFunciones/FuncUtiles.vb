@@ -186,7 +186,7 @@ Public Module FuncUtiles
         Next
         Dim nombreHoja = Text.RegularExpressions.Regex.Replace(If(String.IsNullOrEmpty(hoja), "Hoja1", hoja), "[\[\]:*?/\\]", "")
         Dim libro As New XDocument(New XProcessingInstruction("mso-application", "progid=""Excel.Sheet"""),
-            New XElement(ss + "Workbook", New XAttribute(XNamespace.Xmlns + "ss", ss),
+            New XElement(ss + "Workbook", New XAttribute(XNamespace.Xmlns + "ss", ss), New XAttribute("xmlns", ss.NamespaceName),
                 New XElement(ss + "Styles", New XElement(ss + "Style", New XAttribute(ss + "ID", "t"), New XElement(ss + "Font", New XAttribute(ss + "Bold", "1")))),
                 New XElement(ss + "Worksheet", New XAttribute(ss + "Name", Left(nombreHoja, 31)), tabla)))
         libro.Save(ruta)

@@ -1,0 +1,38 @@
+Imports modFunciones
+
+Public Class FuncionesTests
+
+    <Fact>
+    Public Sub CerosAIzqRellenaHastaElLargo()
+        Assert.Equal("0012", CerosAIzq(12, 4, "0", True))
+        Assert.Equal("00000345", CerosAIzq(" 345 ", 8, "0", True))
+        Assert.Equal("7xx", CerosAIzq("7", 3, "x", False))
+        Assert.Equal("123456", CerosAIzq(123456, 4, "0", True))
+    End Sub
+
+    <Fact>
+    Public Sub DataGridView2ExcelEscribeLasFilasYColumnasVisibles()
+        Using dgv As New DataGridView With {.AllowUserToAddRows = False}
+            dgv.Columns.Add("nro", "Nro")
+            dgv.Columns.Add("oculta", "Oculta")
+            dgv.Columns.Add("cliente", "Cliente")
+            dgv.Columns("oculta").Visible = False
+            dgv.Rows.Add(1501, "x", "Pérez & Hijos")
+            dgv.Rows.Add(1502.5D, "y", "Gómez")
+            Dim ruta = IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString("N") & ".xml")
+            Try
+                GuardarGrillaExcel(dgv, ruta, "Órdenes")
+                Dim ss As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
+                Dim filas = XDocument.Load(ruta).Descendants(ss + "Row").Select(Function(r) r.Elements(ss + "Cell").Select(Function(c) c.Value).ToList).ToList
+                Assert.Equal(3, filas.Count)
+                Assert.Equal({"Nro", "Cliente"}, filas(0))
+                Assert.Equal({"1501", "Pérez & Hijos"}, filas(1))
+                Assert.Equal({"1502.5", "Gómez"}, filas(2))
+                Assert.Equal("Number", XDocument.Load(ruta).Descendants(ss + "Data").ElementAt(2).Attribute(ss + "Type").Value)
+            Finally
+                IO.File.Delete(ruta)
+            End Try
+        End Using
+    End Sub
+
+End Class
