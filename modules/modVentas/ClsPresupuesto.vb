@@ -177,7 +177,7 @@ Public Class ClsPresupuesto
                 R = rep
             Case Else
                 Dim rep As New modReportes.rptPresupuesto
-                rep.CargarDatos(Presupuesto, Not mostrarImportes)
+                rep.CargarDatos(Presupuesto, False)
                 R = rep
         End Select
         If Not enviarPorMail Then
