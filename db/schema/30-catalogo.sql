@@ -4,11 +4,6 @@ CREATE TABLE rubro (
   descripcion VARCHAR(150) NOT NULL DEFAULT '',
   rubro_padre_id INT NOT NULL DEFAULT 0
 );
-CREATE TABLE rubro_propiedad (
-  id INT AUTO_INCREMENT PRIMARY KEY,
-  rubro_id INT NOT NULL DEFAULT 0,
-  propiedad_id INT NOT NULL DEFAULT 0
-);
 CREATE TABLE trabajo_categoria (
   id INT AUTO_INCREMENT PRIMARY KEY,
   nombre VARCHAR(150) NOT NULL DEFAULT '',
@@ -121,6 +116,7 @@ CREATE TABLE presupuesto (
   vehiculo_id INT NOT NULL DEFAULT 0,
   lista_precio_id INT NOT NULL DEFAULT 0,
   punto_venta_id INT NOT NULL DEFAULT 0,
+  comunicacion_linea_id INT NOT NULL DEFAULT 0,
   condicion_venta VARCHAR(100) NOT NULL DEFAULT '',
   forma_pago VARCHAR(100) NOT NULL DEFAULT '',
   vencimiento DATETIME NULL,

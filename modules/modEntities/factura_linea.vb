@@ -24,6 +24,30 @@ Partial Public Class factura_linea
         End Set
     End Property
 
+    Private _Producto_stk As producto_stk
+    Public Property Producto_stk As producto_stk
+        Get
+            If _Producto_stk Is Nothing Then _Producto_stk = Uno(Of producto_stk)(producto_stk_id)
+            Return _Producto_stk
+        End Get
+        Set(value As producto_stk)
+            _Producto_stk = value
+            If value IsNot Nothing Then producto_stk_id = value.id
+        End Set
+    End Property
+
+    Public ReadOnly Property v_CodigoBarra As String
+        Get
+            Return Producto_stk.cod_bar
+        End Get
+    End Property
+
+    Public ReadOnly Property v_ProdDescripcion As String
+        Get
+            Return Producto_stk.descripcion
+        End Get
+    End Property
+
     Public ReadOnly Property v_FacturaNro As String
         Get
             Return Factura.nro_factura

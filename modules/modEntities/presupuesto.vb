@@ -16,6 +16,7 @@ Partial Public Class presupuesto
     Public Property vehiculo_id As Integer
     Public Property lista_precio_id As Integer
     Public Property punto_venta_id As Integer
+    Public Property comunicacion_linea_id As Integer
     Public Property condicion_venta As String = ""
     Public Property forma_pago As String = ""
     Public Property vencimiento As Date
@@ -246,5 +247,116 @@ Partial Public Class presupuesto
         Next
         Return lst
     End Function
+
+#Region "Cliente y producto"
+
+    Private _Cliente As cliente
+    Public Property Cliente As cliente
+        Get
+            If _Cliente Is Nothing Then _Cliente = Uno(Of cliente)(entidad_id)
+            Return _Cliente
+        End Get
+        Set(value As cliente)
+            _Cliente = value
+            If value IsNot Nothing Then entidad_id = value.id
+        End Set
+    End Property
+
+    Private _ClienteSucursal As cliente_sucursal
+    Public Property ClienteSucursal As cliente_sucursal
+        Get
+            If _ClienteSucursal Is Nothing Then _ClienteSucursal = Uno(Of cliente_sucursal)(cliente_sucursal_id)
+            Return _ClienteSucursal
+        End Get
+        Set(value As cliente_sucursal)
+            _ClienteSucursal = value
+            If value IsNot Nothing Then cliente_sucursal_id = value.id
+        End Set
+    End Property
+
+    Private _Equipo As equipo
+    Public Property Equipo As equipo
+        Get
+            If _Equipo Is Nothing Then _Equipo = Uno(Of equipo)(equipo_id)
+            Return _Equipo
+        End Get
+        Set(value As equipo)
+            _Equipo = value
+            If value IsNot Nothing Then equipo_id = value.id
+        End Set
+    End Property
+
+    Private _Vehiculo As vehiculo
+    Public Property Vehiculo As vehiculo
+        Get
+            If _Vehiculo Is Nothing Then _Vehiculo = Uno(Of vehiculo)(vehiculo_id)
+            Return _Vehiculo
+        End Get
+        Set(value As vehiculo)
+            _Vehiculo = value
+            If value IsNot Nothing Then vehiculo_id = value.id
+        End Set
+    End Property
+
+    Public ReadOnly Property vCliente As String
+        Get
+            Return Cliente.ApeyNom
+        End Get
+    End Property
+
+    Public ReadOnly Property vClienteSucursal As String
+        Get
+            Return ClienteSucursal.nombre
+        End Get
+    End Property
+
+    ''' <summary>"código - descripción" of the equipment ("" when none).</summary>
+    Public ReadOnly Property vEquipo As String
+        Get
+            If equipo_id = 0 Then Return ""
+            Return (Equipo.codigo.Trim & " - " & Equipo.descripcion.Trim).Trim(" "c, "-"c)
+        End Get
+    End Property
+
+    ''' <summary>Plate and model of the vehicle ("" when none).</summary>
+    Public ReadOnly Property vVehiculo As String
+        Get
+            If vehiculo_id = 0 Then Return ""
+            Return (Vehiculo.chapa.Trim & " " & Uno(Of modelo)(Vehiculo.modelo_id).nombre.Trim).Trim
+        End Get
+    End Property
+
+#End Region
+
+#Region "Situaciones y comunicaciones"
+
+    Private _Comunicacion_linea As comunicacion_linea
+    ''' <summary>The communication line that recorded the quote (id 0 when none); new situations join its communication.</summary>
+    Public Property Comunicacion_linea As comunicacion_linea
+        Get
+            If _Comunicacion_linea Is Nothing Then _Comunicacion_linea = Uno(Of comunicacion_linea)(comunicacion_linea_id)
+            Return _Comunicacion_linea
+        End Get
+        Set(value As comunicacion_linea)
+            _Comunicacion_linea = value
+            If value IsNot Nothing Then comunicacion_linea_id = value.id
+        End Set
+    End Property
+
+    ''' <summary>The characteristic that marks an expired quote (VENCIDO of tipo PRESUPUESTO.SITUACION; id 0 when not set up).</summary>
+    Public Shared ReadOnly Property vCaracteristicaVencimiento As caracteristica
+        Get
+            Return caracteristica.getCaracteristica("VENCIDO", "PRESUPUESTO.SITUACION", False, True, False)
+        End Get
+    End Property
+
+    ''' <summary>The open situations, one a line.</summary>
+    Public ReadOnly Property v_Situaciones As String
+        Get
+            Return String.Join(vbCrLf, lst_PresupuestoCaracteristica.FindAll(Function(c) Not c.vFinalizada).Select(Function(c) c.Caracteristica.descripcion.Trim & If(c.observacion_inicio.Trim = "", "", ": " & c.observacion_inicio.Trim)))
+        End Get
+    End Property
+
+#End Region
 
 End Class

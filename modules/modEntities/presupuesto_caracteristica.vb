@@ -45,4 +45,16 @@ Partial Public Class presupuesto_caracteristica
         End Get
     End Property
 
+    Private _Caracteristica As caracteristica
+    Public Property Caracteristica As caracteristica
+        Get
+            If _Caracteristica Is Nothing OrElse _Caracteristica.id <> caracteristica_id Then _Caracteristica = Uno(Of caracteristica)(caracteristica_id)
+            Return _Caracteristica
+        End Get
+        Set(value As caracteristica)
+            _Caracteristica = value
+            If value IsNot Nothing Then caracteristica_id = value.id
+        End Set
+    End Property
+
 End Class

@@ -155,4 +155,86 @@ Partial Public Class presupuesto_linea
         End Get
     End Property
 
+#Region "Cliente y producto"
+
+    Private _Producto As producto
+    Public Property Producto As producto
+        Get
+            If _Producto Is Nothing Then _Producto = Uno(Of producto)(producto_id)
+            Return _Producto
+        End Get
+        Set(value As producto)
+            _Producto = value
+            If value IsNot Nothing Then producto_id = value.id
+        End Set
+    End Property
+
+    Private _v_lstProductoStock As List(Of producto_stk)
+    ''' <summary>The stock units chosen for the line when it was entered (not stored; empty when none).</summary>
+    Public Property v_lstProductoStock As List(Of producto_stk)
+        Get
+            If _v_lstProductoStock Is Nothing Then _v_lstProductoStock = New List(Of producto_stk)
+            Return _v_lstProductoStock
+        End Get
+        Set(value As List(Of producto_stk))
+            _v_lstProductoStock = value
+        End Set
+    End Property
+
+    Private _v_ProductoCantidad As List(Of producto_cantidad)
+    ''' <summary>The stock quantities chosen for the line when it was entered (not stored; empty when none).</summary>
+    Public Property v_ProductoCantidad As List(Of producto_cantidad)
+        Get
+            If _v_ProductoCantidad Is Nothing Then _v_ProductoCantidad = New List(Of producto_cantidad)
+            Return _v_ProductoCantidad
+        End Get
+        Set(value As List(Of producto_cantidad))
+            _v_ProductoCantidad = value
+        End Set
+    End Property
+
+    Public ReadOnly Property vProductoDescripcion As String
+        Get
+            If producto_id = 0 Then Return descripcion
+            Return Producto.descripcion
+        End Get
+    End Property
+
+    ''' <summary>The catalogue's name of what the line sells: the product's or the job variation's.</summary>
+    Public ReadOnly Property vDescripcionOriginal As String
+        Get
+            If producto_id > 0 Then Return Producto.descripcion
+            If trabajo_precio_id > 0 Then Return vTrabajoDescripcion
+            Return descripcion
+        End Get
+    End Property
+
+    ''' <summary>The code of what the line sells: the job variation's code or the product's barcode.</summary>
+    Public ReadOnly Property v_Codigo As String
+        Get
+            If trabajo_precio_id > 0 Then Return TrabajoPrecio.nro_trabajo
+            If producto_id > 0 Then Return Producto.cod_bar
+            Return ""
+        End Get
+    End Property
+
+    ''' <summary>The line's text and, where it differs, the catalogue's name.</summary>
+    Public ReadOnly Property vDescripcionAmbas As String
+        Get
+            Dim original = vDescripcionOriginal.Trim
+            If original = "" OrElse original.Equals(descripcion.Trim, StringComparison.OrdinalIgnoreCase) Then Return descripcion.Trim
+            Return descripcion.Trim & " (" & original & ")"
+        End Get
+    End Property
+
+#End Region
+
+    ''' <summary>The unit price without the VAT it includes (parameter PORCENTAJE IVA).</summary>
+    Public ReadOnly Property vPrecioSinIva As Decimal
+        Get
+            Dim iva = CDec(Val(parametro.GetValor("PORCENTAJE IVA", "21", "Porcentaje de IVA que incluyen los precios de venta.")))
+            Return Math.Round(precio / (1 + iva / 100), 2)
+        End Get
+    End Property
+
 End Class

@@ -35,6 +35,18 @@ Partial Public Class rubro
         End Set
     End Property
 
+    Private _lst_Propiedad As List(Of propiedad)
+    ''' <summary>The properties asked about the products of this rubro.</summary>
+    Public Property lst_Propiedad As List(Of propiedad)
+        Get
+            If _lst_Propiedad Is Nothing Then _lst_Propiedad = Lista(Of propiedad)("WHERE t.rubro_id = @p0 ORDER BY t.orden, t.id", Conexion, id)
+            Return _lst_Propiedad
+        End Get
+        Set(value As List(Of propiedad))
+            _lst_Propiedad = value
+        End Set
+    End Property
+
     ''' <summary>Whether any job is filed under this rubro (read from the database each time).</summary>
     Public ReadOnly Property ExistenTrabajos As Boolean
         Get

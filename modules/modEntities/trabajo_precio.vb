@@ -245,4 +245,113 @@ Partial Public Class trabajo_precio
 
 #End Region
 
+#Region "Columnas de las grillas"
+
+    ''' <summary>The characteristic (image) of the variation: the "caracteristica_id" extra value where one was set ("" clears it), else the stored one.</summary>
+    Public ReadOnly Property vCaracteristica As caracteristica
+        Get
+            Return Uno(Of caracteristica)(vCaracteristicaId)
+        End Get
+    End Property
+
+    Private ReadOnly Property vCaracteristicaId As Integer
+        Get
+            Dim adic = getAdicional("caracteristica_id")
+            If adic Is Nothing Then Return caracteristica_id
+            Return CInt(Val(adic))
+        End Get
+    End Property
+
+    Public Overrides Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
+        caracteristica_id = vCaracteristicaId
+        Return MyBase.Insert(conn, trn)
+    End Function
+
+    Public Overrides Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+        caracteristica_id = vCaracteristicaId
+        MyBase.Update(conn, trn)
+    End Sub
+
+    Public ReadOnly Property vImagenes As Image
+        Get
+            If vCaracteristicaId = 0 Then Return Nothing
+            Return vCaracteristica.vImagen(True, False)
+        End Get
+    End Property
+
+    Public ReadOnly Property vListaPrecios As String
+        Get
+            Return ListaPrecio.nombre
+        End Get
+    End Property
+
+    Public ReadOnly Property vMonedaSimb As String
+        Get
+            Return Moneda.simbolo
+        End Get
+    End Property
+
+    Public ReadOnly Property v_monedaTrabajo As String
+        Get
+            Return Moneda.nombre
+        End Get
+    End Property
+
+    Public ReadOnly Property vTrabajo As String
+        Get
+            Return Trabajo.trabajo
+        End Get
+    End Property
+
+    Public ReadOnly Property v_Categoria As String
+        Get
+            Return Trabajo.vCategoria
+        End Get
+    End Property
+
+    Public ReadOnly Property v_Rubro As String
+        Get
+            Return Trabajo.v_rubro_completo
+        End Get
+    End Property
+
+    Public ReadOnly Property v_costoPesos As Decimal
+        Get
+            Return Moneda.Cotizar(costo)
+        End Get
+    End Property
+
+    Public ReadOnly Property v_precioPesos As Decimal
+        Get
+            Return Moneda.Cotizar(precio)
+        End Get
+    End Property
+
+    ''' <summary>The price without the VAT it includes (parameter PORCENTAJE IVA).</summary>
+    Public ReadOnly Property vPrecioSinIVA As Decimal
+        Get
+            Dim iva = CDec(Val(parametro.GetValor("PORCENTAJE IVA", "21", "Porcentaje de IVA que incluyen los precios de venta.")))
+            Return Math.Round(precio / (1 + iva / 100), 2)
+        End Get
+    End Property
+
+    ''' <summary>The cost in the staff's cost code (the code of FuncUtiles.codJulioCesar: digit 0 → D … 9 → M, two decimals).</summary>
+    Public ReadOnly Property v_costoJC As String
+        Get
+            Return CodigoJC(costo)
+        End Get
+    End Property
+
+    Public ReadOnly Property v_costoPesosJC As String
+        Get
+            Return CodigoJC(v_costoPesos)
+        End Get
+    End Property
+
+    Private Shared Function CodigoJC(importe As Decimal) As String
+        Return String.Concat(importe.ToString("0.00").Select(Function(c) If(Char.IsDigit(c), ChrW(AscW("D"c) + AscW(c) - AscW("0"c)), c)))
+    End Function
+
+#End Region
+
 End Class
