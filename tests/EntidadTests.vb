@@ -103,4 +103,32 @@ Public Class EntidadTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PersistirComunicacionGuardaLaComunicacionYSuLineaConElMotivoDeLaCategoria()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim raiz As New motivo With {.descripcion = "ORDEN DE TRABAJO PRUEBA"}
+                                 raiz.Insert(Sesion.Conn, trn)
+                                 Dim hijo As New motivo With {.descripcion = "ORDEN ENVIADA", .motivo_padre_id = raiz.id, .pertenece = "PROVEEDOR"}
+                                 hijo.Insert(Sesion.Conn, trn)
+                                 Dim cli As New cliente With {.nombre = "Luis"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 Dim com As New modComunicacion.ClsComunicacion(ClsVariablesSesion.Instancia)
+                                 Assert.Equal(hijo.id, com.getMotivoId("ORDEN ENVIADA", "ORDEN DE TRABAJO PRUEBA"))
+                                 Assert.Equal(0, com.getMotivoId("ORDEN ENVIADA", "OTRA CATEGORIA"))
+                                 com.Comunicacion_linea = Nothing
+                                 With com.Comunicacion_linea
+                                     .Comunicacion = New comunicacion With {.entidad_id = cli.id}
+                                     .motivo_id = com.getMotivoId("ORDEN ENVIADA", raiz.id)
+                                     .observaciones = "Enviada al taller"
+                                 End With
+                                 com.PersistirComunicacion(2)
+                                 Dim guardada As New comunicacion_linea
+                                 guardada.FillBycomunicacion_linea(com.Comunicacion_linea.id, Sesion.Conn)
+                                 Assert.True(guardada.comunicacion_id > 0)
+                                 Assert.Equal(cli.id, guardada.entidad_id)
+                                 Assert.Equal(hijo.id, guardada.motivo_id)
+                                 Assert.Equal(ClsVariablesSesion.Instancia.Usuario.id, guardada.usuario_id)
+                             End Sub)
+    End Sub
+
 End Class

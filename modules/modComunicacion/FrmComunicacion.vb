@@ -27,7 +27,9 @@ Public Class FrmComunicacion
         Controls.Add(t)
         Controls.Add(Botones(Me, AddressOf Aceptar))
 
-        Dim motivos = EntidadBase.Lista(Of motivo)("WHERE t.pertenece IN (@p0, '') OR t.id = @p1 ORDER BY t.descripcion", ClsVariablesSesion.Instancia.getConn, pertenece, linea.motivo_id)
+        ' The line's motive and the active ones of the party below or beside it (all of the party where it has none).
+        Dim motivos = EntidadBase.Lista(Of motivo)("WHERE t.id = @p1 OR (t.activo = 1 AND t.pertenece IN (@p0, '') AND (@p1 = 0 OR t.motivo_padre_id = @p1 OR " &
+            "t.motivo_padre_id = (SELECT m.motivo_padre_id FROM motivo m WHERE m.id = @p1))) ORDER BY t.orden, t.descripcion", ClsVariablesSesion.Instancia.getConn, pertenece, linea.motivo_id)
         cboMotivo.DataSource = motivos
         cboMotivo.SelectedItem = motivos.Find(Function(m) m.id = linea.motivo_id)
         cboMotivo.Enabled = elegirMotivo OrElse linea.motivo_id = 0

@@ -19,6 +19,7 @@ Public Class FrmDialogos
     Private ReadOnly mostrarTareas As Boolean
     Private colorEncabezado As Color = Color.DarkBlue
     Private colorTexto As Color = Color.Black
+    Private ReadOnly negrita As New Font(SystemFonts.DefaultFont, FontStyle.Bold)
 
     Public Sub New(com As comunicacion, recientesPrimero As Boolean, mostrarTareas As Boolean)
         Me.recientesPrimero = recientesPrimero
@@ -61,18 +62,16 @@ Public Class FrmDialogos
         Dim grupos = clbGrupos.CheckedItems.Cast(Of String).ToList
         Dim lineas = comunicacion.lst_ComunicacionLinea.Where(Function(l) grupos.Contains(l.MotivoLinea.pertenece))
         lineas = If(recientesPrimero, lineas.OrderByDescending(Function(l) l.fechahora), lineas.OrderBy(Function(l) l.fechahora))
-        Using negrita As New Font(rtbDialogos.Font, FontStyle.Bold)
-            For Each l In lineas
-                Escribir(String.Format("{0:dd/MM/yyyy HH:mm}  {1}  [{2}] {3}", l.fechahora, Nombre(l.Usuario), l.MotivoLinea.pertenece, l.MotivoLinea.descripcion), colorEncabezado, negrita)
-                Escribir(l.observaciones, colorTexto, rtbDialogos.Font)
-                If mostrarTareas AndAlso l.id > 0 Then
-                    For Each t In l.lst_Tarea
-                        Escribir(String.Format("   Tarea ({0}) {1:dd/MM/yyyy HH:mm}: {2}", t.estado, t.fecha_hora_tarea, t.descripcion), colorTexto, rtbDialogos.Font)
-                    Next
-                End If
-                rtbDialogos.AppendText(vbLf)
-            Next
-        End Using
+        For Each l In lineas
+            Escribir(String.Format("{0:dd/MM/yyyy HH:mm}  {1}  [{2}] {3}", l.fechahora, Nombre(l.Usuario), l.MotivoLinea.pertenece, l.MotivoLinea.descripcion), colorEncabezado, negrita)
+            Escribir(l.observaciones, colorTexto, rtbDialogos.Font)
+            If mostrarTareas AndAlso l.id > 0 Then
+                For Each t In l.lst_Tarea
+                    Escribir(String.Format("   Tarea ({0}) {1:dd/MM/yyyy HH:mm}: {2}", t.estado, t.fecha_hora_tarea, t.descripcion), colorTexto, rtbDialogos.Font)
+                Next
+            End If
+            rtbDialogos.AppendText(vbLf)
+        Next
     End Sub
 
     Private Sub Escribir(texto As String, color As Color, fuente As Font)

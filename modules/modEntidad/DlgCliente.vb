@@ -23,6 +23,7 @@ Public Class DlgCliente
         Controls.Add(Botones(Me, AddressOf Aceptar))
         AcceptButton = btnBuscar
         AddHandler btnBuscar.Click, Sub() Buscar()
+        AddHandler Load, Sub() Buscar()
         AddHandler btnNuevo.Click, AddressOf Nuevo
         AddHandler dgvClientes.CellDoubleClick, Sub(s, e) If e.RowIndex >= 0 Then Aceptar()
     End Sub
