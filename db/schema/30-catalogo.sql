@@ -229,3 +229,5 @@ CREATE TABLE libro_diario (
 );
 INSERT INTO moneda (id, nombre, simbolo, cotizacion) VALUES (1, 'PESO', '$', 1), (2, 'DOLAR', 'U$S', 1);
 INSERT INTO lista_precio (id, nombre) VALUES (1, 'GENERAL');
+-- The marks a job variation may carry (FrmTrabajoPrecio; the order rules read them).
+INSERT INTO caracteristica (descripcion, tipo, activa) VALUES ('REEMPLAZARSE', 'TRABAJO.MARCA', 1), ('PRECIO MODIFICABLE', 'TRABAJO.MARCA', 1);
