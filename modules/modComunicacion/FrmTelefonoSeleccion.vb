@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Picks phone numbers of a party (the default ones come checked); Tag gets the chosen ones as a
-''' List(Of String) of area code and number. With seleccionUnica only one can be chosen.
+''' List(Of String) of area code and number (the party's own mobile and phone are offered too).
+''' With seleccionUnica only one can be chosen.
 ''' </summary>
 Public Class FrmTelefonoSeleccion
     Inherits Form
@@ -15,6 +16,10 @@ Public Class FrmTelefonoSeleccion
         Controls.Add(Botones(Me, AddressOf Aceptar))
         For Each t In If(telefonos, New List(Of telefono))
             clbTelefonos.Items.Add(t.cod_area & t.numero, t.vAdicPredeterminado AndAlso (Not seleccionUnica OrElse clbTelefonos.CheckedItems.Count = 0))
+        Next
+        ' The party's own mobile and phone, where they are not among the listed ones.
+        For Each n In {ent?.celular, ent?.telefono}.Select(Function(x) System.Text.RegularExpressions.Regex.Replace(If(x, ""), "[^\d+]", ""))
+            If n <> "" AndAlso Not clbTelefonos.Items.Contains(n) Then clbTelefonos.Items.Add(n, False)
         Next
         If seleccionUnica Then
             AddHandler clbTelefonos.ItemCheck, Sub(s, e)

@@ -44,15 +44,13 @@ Public Class ClsImagenFoto
         Try
             For Each f In lst.ToList
                 Select Case f.EstadoFila
-                    Case "N"
+                    Case "N", "U"
                         Dim bytes = f.foto
                         If ws Then f.foto = Nothing
-                        f.Insert(getConn, gettrn)
+                        f.InsertUpdate(getConn, gettrn)
                         f.foto = bytes
-                        If ws Then ClsFoto.SetWsFoto(f)
+                        If ws AndAlso bytes IsNot Nothing Then ClsFoto.SetWsFoto(f)
                         GuardarArchivo(f)
-                    Case "U"
-                        f.Update(getConn, gettrn)
                     Case "D"
                         If f.id > 0 Then f.Delete(getConn, gettrn)
                         lst.Remove(f)
