@@ -67,6 +67,8 @@ Public Module Programa
         Dim srv As New Servidor(CInt(args(0)), If(args.Length > 1, args(1), "fotos_ws"))
         srv.Iniciar()
         Console.WriteLine("Servicio de fotos local en http://127.0.0.1:" & args(0) & "/  (Enter para terminar)")
+        ' Without a console (started in the background) it runs until the process is ended.
+        If Console.IsInputRedirected Then Threading.Thread.Sleep(Threading.Timeout.Infinite)
         Console.ReadLine()
         srv.Detener()
     End Sub
