@@ -100,7 +100,8 @@ Public MustInherit Class RptOrdenTrabajo
         Iniciar(orden, "ORDEN DE TRABAJO", "OT " & orden.nro_orden)
         DatosOrden(orden, TrabajosVigentes(orden), False)
         If vueltaAuto AndAlso orden.vVehiculoEstado.id > 0 Then
-            Linea("Vuelta al auto del {Fields.vVehiculoEstado.fechahora:dd/MM/yyyy HH:mm}     Vehículo: {Fields.Vehiculo.vChapaMarcaModelo}")
+            Linea("Vuelta al auto del {Fields.vVehiculoEstado.fecha_hora:dd/MM/yyyy HH:mm}     Vehículo: {Fields.Vehiculo.vChapaMarcaModelo}",
+                  "  {Fields.vVehiculoEstado.observaciones}")
         End If
         Linea("", "Firma del cliente: ____________________")
     End Sub

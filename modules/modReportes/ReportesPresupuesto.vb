@@ -26,7 +26,8 @@ Public MustInherit Class RptPresupuestoBase
         Linea(String.Format("{0," & (Ancho - 2) & "}", "Total" & If(dolar Is Nothing, "", " " & dolar.nombre) & ": " & filas.Sum(Function(f) CDec(f.importe)).ToString("N2")))
         If Not String.IsNullOrEmpty(tipoIva) Then Linea("Precios: " & tipoIva)
         If vueltaAuto AndAlso p.VehiculoEstadoPresupuesto.presupuesto_id > 0 Then
-            Linea("Vuelta al auto del {Fields.VehiculoEstadoPresupuesto.Vehiculo_estado.fechahora:dd/MM/yyyy HH:mm}")
+            Linea("Vuelta al auto del {Fields.VehiculoEstadoPresupuesto.Vehiculo_estado.fecha_hora:dd/MM/yyyy HH:mm}",
+                  "  {Fields.VehiculoEstadoPresupuesto.Vehiculo_estado.observaciones}")
         End If
         Linea("Observaciones: {Fields.observaciones}")
     End Sub
