@@ -269,7 +269,7 @@ Namespace Telerik.WinControls.UI
     Public Class RadDropDownList
         Inherits ListaRadBase
 
-        Protected ReadOnly Editor As Control
+        Protected Friend ReadOnly Editor As Control
         Public ReadOnly Property DropDownListElement As RadDropDownListElement
         Public Property AutoCompleteMode As AutoCompleteMode
         Public Property FormattingEnabled As Boolean
@@ -414,8 +414,32 @@ Namespace Telerik.WinControls.UI
         Private ayudante As AutoCompleteSuggestHelper
         Private ReadOnly sugerencias As New ListBox With {.Visible = False, .IntegralHeight = False}
 
-        Public Property DropDownHeight As Integer = 106
+        Private alto As Integer = 106
+        Private ancho As Integer
+
+        ''' <summary>Height of the drop-down (and of the suggestions), also the ComboBox's.</summary>
+        Public Property DropDownHeight As Integer
+            Get
+                Return alto
+            End Get
+            Set(value As Integer)
+                alto = value
+                Dim c = TryCast(lista.Editor, ComboBox)
+                If c IsNot Nothing AndAlso value > 0 Then c.DropDownHeight = value
+            End Set
+        End Property
+
+        ''' <summary>Width of the drop-down (and of the suggestions), also the ComboBox's.</summary>
         Public Property DropDownWidth As Integer
+            Get
+                Return ancho
+            End Get
+            Set(value As Integer)
+                ancho = value
+                Dim c = TryCast(lista.Editor, ComboBox)
+                If c IsNot Nothing AndAlso value > 0 Then c.DropDownWidth = value
+            End Set
+        End Property
 
         Friend Sub New(l As RadDropDownList)
             lista = l
