@@ -35,4 +35,25 @@ Public Class FuncionesTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FrmIngresarDevuelveElValorYValidaMaximoYObligatorio()
+        Using f As New FrmIngresar("Cantidad de trabajos", "Cantidad", "3", "I", 2, True, True)
+            Assert.NotEqual("", f.Validar())
+        End Using
+        Using f As New FrmIngresar("Cantidad de trabajos", "Cantidad", "2", "I", 2, True, True)
+            Assert.Equal("", f.Validar())
+            Assert.Equal(2, f.Tag)
+        End Using
+        Using f As New FrmIngresar("Motivo", "Motivo", " ", "V", 0, True, True)
+            Assert.NotEqual("", f.Validar())
+        End Using
+        Using f As New FrmIngresar("Observaciones", "Observaciones", "", "V", 0, False, True)
+            Assert.Equal("", f.Validar())
+        End Using
+        Dim lista As New List(Of FuncUtiles.datoEntero) From {New FuncUtiles.datoEntero With {.id = 0, .valor = "IVA INCLUIDO"}, New FuncUtiles.datoEntero With {.id = 1, .valor = "SIN IVA"}}
+        Using f As New FrmIngresar("Tipo de reporte", "Imprimir", lista, "id", "valor", 1)
+            Assert.Same(lista(1), f.Tag)
+        End Using
+    End Sub
+
 End Class

@@ -34,7 +34,7 @@ Public Class FrmIngresar
                 entrada = New TextBox With {.Text = Convert.ToString(valor), .Multiline = True, .Height = 60, .ScrollBars = ScrollBars.Vertical}
         End Select
         Armar(mensaje, titulo, cancelable)
-        Tag = Valor()
+        Tag = ValorIngresado()
     End Sub
 
     ''' <summary>Asks for one item of lista, showing displayMember and preselecting the one whose valueMember equals seleccionado.</summary>
@@ -45,7 +45,7 @@ Public Class FrmIngresar
         LlenarCombo(cbx, lista, valueMember, displayMember, seleccionado)
         entrada = cbx
         Armar(mensaje, titulo, True)
-        Tag = Valor()
+        Tag = ValorIngresado()
     End Sub
 
     Private Sub Armar(mensaje As String, titulo As String, cancelable As Boolean)
@@ -70,7 +70,7 @@ Public Class FrmIngresar
     End Sub
 
     ''' <summary>The value entered: String, Integer, Decimal, Date or the list item (Nothing when it is not valid).</summary>
-    Private Function Valor() As Object
+    Private Function ValorIngresado() As Object
         Select Case tipo
             Case "F" : Return CType(entrada, DateTimePicker).Value.Date
             Case "L" : Return CType(entrada, ComboBox).SelectedItem
@@ -87,7 +87,7 @@ Public Class FrmIngresar
 
     ''' <summary>Why the value cannot be accepted, or "" when it can.</summary>
     Public Function Validar() As String
-        Dim v = Valor()
+        Dim v = ValorIngresado()
         If v Is Nothing Then Return If(tipo = "L", "Seleccione un elemento de la lista.", "Ingrese un número válido.")
         If tipo = "I" OrElse tipo = "D" Then
             If maximo <> 0 AndAlso CDec(v) > maximo Then Return "El valor no puede superar " & maximo & "."
@@ -104,7 +104,7 @@ Public Class FrmIngresar
             entrada.Focus()
             Return
         End If
-        Tag = Valor()
+        Tag = ValorIngresado()
         DialogResult = DialogResult.OK
     End Sub
 
