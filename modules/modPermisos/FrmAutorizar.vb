@@ -1,7 +1,8 @@
 ''' <summary>
 ''' A supervisor authorises an action the session's usuario may not do himself: his login and
 ''' password are checked, and he must hold the authorisation (or be superusuario). On success
-''' DialogResult is OK and Tag holds the authorising usuario.
+''' the authorisation is written to the log, DialogResult is OK and Tag holds that log entry,
+''' whose Usuario is the authorising usuario.
 ''' </summary>
 Public Class FrmAutorizar
     Inherits Form
@@ -39,7 +40,10 @@ Public Class FrmAutorizar
             txtLogin.Focus()
             Return
         End If
-        Tag = supervisor
+        Dim ses = ClsVariablesSesion.Instancia
+        Dim registro As New log("AUTORIZACION", "permiso", autorizacion & ": autorizado por " & supervisor.login & " a " & ses.Usuario.login) With {.Usuario = supervisor}
+        registro.Insert(ses.getConn, ses.getTrn)
+        Tag = registro
         DialogResult = DialogResult.OK
     End Sub
 
