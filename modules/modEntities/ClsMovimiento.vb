@@ -4,17 +4,18 @@ Public Class ClsMovimiento
 
     ''' <summary>
     ''' Releases the units an order holds blocked: those whose last movement is an ingreso written
-    ''' for a line of the order but that are no longer items of it. Each goes back (an egreso and an
+    ''' for a line of the order but that are no longer items of it (or are annulled, or the order is). Each goes back (an egreso and an
     ''' ingreso) to the deposit of its last ingreso from before the order. Runs in its own transaction.
     ''' </summary>
-    Public Shared Sub ArreglarProductosBloqueadosOT(ot As Object)
-        Dim ordenId As Integer = ot.id
+    Public Shared Sub ArreglarProductosBloqueadosOT(ot As orden)
+        Dim ordenId = ot.id
         Dim ses = ClsVariablesSesion.Instancia
         Dim bloqueados = EntidadBase.Lista(Of movimiento)(
             "JOIN movimiento_estado me ON me.id = t.movimiento_estado_id AND me.efecto = 'INGRESO' " &
             "WHERE t.id = (SELECT m2.id FROM movimiento m2 WHERE m2.producto_stk_id = t.producto_stk_id ORDER BY m2.fechahora DESC, m2.id DESC LIMIT 1) " &
             "AND t.orden_linea_id IN (SELECT ol.id FROM orden_linea ol WHERE ol.orden_id = @p0) " &
-            "AND t.producto_stk_id NOT IN (SELECT ops.producto_stk_id FROM orden_producto_stk ops WHERE ops.orden_id = @p0)", ses.getConn, ordenId)
+            "AND t.producto_stk_id NOT IN (SELECT ops.producto_stk_id FROM orden_producto_stk ops JOIN orden o ON o.id = ops.orden_id " &
+            "WHERE ops.orden_id = @p0 AND o.anulado = 0 AND ops.anulado <= @p1)", ses.getConn, ordenId, orden_trabajo.SinAnular)
         If bloqueados.Count = 0 Then Return
         ses.IniciarTrn()
         Dim trn = ses.getTrn

@@ -11,6 +11,18 @@ Partial Public Class inventario_deposito_producto
     Public Property sistema As Decimal
     Public Property posicion As Integer
 
+    Private _Orden As orden
+    Public Property Orden As orden
+        Get
+            If _Orden Is Nothing Then _Orden = Uno(Of orden)(orden_id)
+            Return _Orden
+        End Get
+        Set(value As orden)
+            _Orden = value
+            If value IsNot Nothing Then orden_id = value.id
+        End Set
+    End Property
+
     ''' <summary>The line's position in the count.</summary>
     Public ReadOnly Property vOrden As Integer
         Get

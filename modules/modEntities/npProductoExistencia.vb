@@ -72,10 +72,10 @@ Public Class npProductoExistencia
     End Property
 
     ''' <summary>What the order already holds (its units and quantities not marked "D"), for the stock dialogs to leave out.</summary>
-    Public Shared Function GetBlackList(orden As Object) As List(Of npProductoExistencia)
+    Public Shared Function GetBlackList(orden As orden) As List(Of npProductoExistencia)
         Dim lst As New List(Of npProductoExistencia)
-        For Each ops In orden.lst_OrdenProducto_stk
-            If CStr(ops.EstadoFila) = "D" Then Continue For
+        For Each ops As orden_producto_stk In orden.lst_OrdenProducto_stk
+            If ops.EstadoFila = "D" Then Continue For
             If ops.producto_stk_id > 0 Then
                 lst.Add(New npProductoExistencia(ops.Producto_stk, ops.cantidad))
             ElseIf ops.producto_id > 0 AndAlso ops.deposito_id > 0 Then

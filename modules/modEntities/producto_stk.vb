@@ -214,7 +214,7 @@ Partial Public Class producto_stk
 
     ''' <summary>The units that came into the client's orders (each once).</summary>
     Public Shared Function FillListByOrdenesCliente(clienteId As Integer, conn As MySqlConnection) As List(Of producto_stk)
-        Return ListaStk("WHERE t.id IN (SELECT ops.producto_stk_id FROM orden_producto_stk ops JOIN orden o ON o.id = ops.orden_id WHERE o.cliente_id = @p0) ORDER BY t.id DESC", conn, clienteId)
+        Return ListaStk("WHERE t.id IN (SELECT ops.producto_stk_id FROM orden_producto_stk ops JOIN orden o ON o.id = ops.orden_id WHERE o.cliente_id = @p0 AND o.anulado = 0) ORDER BY t.id DESC", conn, clienteId)
     End Function
 
 #End Region

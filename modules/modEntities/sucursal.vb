@@ -19,6 +19,12 @@ Partial Public Class sucursal
         End Set
     End Property
 
+    Public ReadOnly Property descripcion As String
+        Get
+            Return nombre
+        End Get
+    End Property
+
     ''' <summary>The sucursal named with its company (its entidad's razón social): "Empresa - Sucursal".</summary>
     Public ReadOnly Property v_EmpresaSucursal As String
         Get

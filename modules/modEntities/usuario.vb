@@ -29,6 +29,13 @@ Partial Public Class usuario
         End Set
     End Property
 
+    ''' <summary>The name the screens show for the usuario: his login.</summary>
+    Public ReadOnly Property usuario As String
+        Get
+            Return login
+        End Get
+    End Property
+
     Public Sub FillByusuario(idBuscado As Integer, conn As MySqlConnection)
         CargarPorId(idBuscado, conn)
     End Sub
