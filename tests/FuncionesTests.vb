@@ -1,13 +1,11 @@
-Imports modFunciones
-
 Public Class FuncionesTests
 
     <Fact>
     Public Sub CerosAIzqRellenaHastaElLargo()
-        Assert.Equal("0012", CerosAIzq(12, 4, "0", True))
-        Assert.Equal("00000345", CerosAIzq(" 345 ", 8, "0", True))
-        Assert.Equal("7xx", CerosAIzq("7", 3, "x", False))
-        Assert.Equal("123456", CerosAIzq(123456, 4, "0", True))
+        Assert.Equal("0012", modFunciones.FuncUtiles.CerosAIzq(12, 4, "0", True))
+        Assert.Equal("00000345", modFunciones.FuncUtiles.CerosAIzq(" 345 ", 8, "0", True))
+        Assert.Equal("7xx", modFunciones.FuncUtiles.CerosAIzq("7", 3, "x", False))
+        Assert.Equal("123456", modFunciones.FuncUtiles.CerosAIzq(123456, 4, "0", True))
     End Sub
 
     <Fact>
@@ -21,7 +19,7 @@ Public Class FuncionesTests
             dgv.Rows.Add(1502.5D, "y", "Gómez")
             Dim ruta = IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString("N") & ".xml")
             Try
-                GuardarGrillaExcel(dgv, ruta, "Órdenes")
+                modFunciones.FuncUtiles.GuardarGrillaExcel(dgv, ruta, "Órdenes")
                 Dim ss As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
                 Dim filas = XDocument.Load(ruta).Descendants(ss + "Row").Select(Function(r) r.Elements(ss + "Cell").Select(Function(c) c.Value).ToList).ToList
                 Assert.Equal(3, filas.Count)
@@ -37,21 +35,21 @@ Public Class FuncionesTests
 
     <Fact>
     Public Sub FrmIngresarDevuelveElValorYValidaMaximoYObligatorio()
-        Using f As New FrmIngresar("Cantidad de trabajos", "Cantidad", "3", "I", 2, True, True)
+        Using f As New modFunciones.FrmIngresar("Cantidad de trabajos", "Cantidad", "3", "I", 2, True, True)
             Assert.NotEqual("", f.Validar())
         End Using
-        Using f As New FrmIngresar("Cantidad de trabajos", "Cantidad", "2", "I", 2, True, True)
+        Using f As New modFunciones.FrmIngresar("Cantidad de trabajos", "Cantidad", "2", "I", 2, True, True)
             Assert.Equal("", f.Validar())
             Assert.Equal(2, f.Tag)
         End Using
-        Using f As New FrmIngresar("Motivo", "Motivo", " ", "V", 0, True, True)
+        Using f As New modFunciones.FrmIngresar("Motivo", "Motivo", " ", "V", 0, True, True)
             Assert.NotEqual("", f.Validar())
         End Using
-        Using f As New FrmIngresar("Observaciones", "Observaciones", "", "V", 0, False, True)
+        Using f As New modFunciones.FrmIngresar("Observaciones", "Observaciones", "", "V", 0, False, True)
             Assert.Equal("", f.Validar())
         End Using
-        Dim lista As New List(Of FuncUtiles.datoEntero) From {New FuncUtiles.datoEntero With {.id = 0, .valor = "IVA INCLUIDO"}, New FuncUtiles.datoEntero With {.id = 1, .valor = "SIN IVA"}}
-        Using f As New FrmIngresar("Tipo de reporte", "Imprimir", lista, "id", "valor", 1)
+        Dim lista As New List(Of modFunciones.FuncUtiles.datoEntero) From {New modFunciones.FuncUtiles.datoEntero With {.id = 0, .valor = "IVA INCLUIDO"}, New modFunciones.FuncUtiles.datoEntero With {.id = 1, .valor = "SIN IVA"}}
+        Using f As New modFunciones.FrmIngresar("Tipo de reporte", "Imprimir", lista, "id", "valor", 1)
             Assert.Same(lista(1), f.Tag)
         End Using
     End Sub

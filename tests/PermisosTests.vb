@@ -1,5 +1,3 @@
-Imports modPermisos
-
 Public Class PermisosTests
 
     ''' <summary>A usuario that is not superusuario, with password "secreta", inside the transaction.</summary>
@@ -28,22 +26,22 @@ Public Class PermisosTests
     Public Sub LoadFormRechazaAlUsuarioSinPermisoYAbreParaElQueLoTiene()
         Dim ses = Sesion.Abrir()
         Dim admin = ses.Usuario
-        Dim avisar = ClsPermisos.Avisar
+        Dim avisar = modPermisos.ClsPermisos.Avisar
         Dim avisos As New List(Of String)
         Sesion.EnTransaccion(
             Sub(trn)
                 Dim nombre = "FrmPrueba" & Guid.NewGuid.ToString("N")
                 ses.Usuario = NuevoUsuario(trn)
-                ClsPermisos.Avisar = Sub(m) avisos.Add(m)
+                modPermisos.ClsPermisos.Avisar = Sub(m) avisos.Add(m)
                 Try
-                    Assert.Equal(DialogResult.Cancel, ClsPermisos.loadForm(FormAceptado(nombre), True).ShowDialog())
+                    Assert.Equal(DialogResult.Cancel, modPermisos.ClsPermisos.loadForm(FormAceptado(nombre), True).ShowDialog())
                     Assert.Single(avisos)
                     Otorgar(ses.Usuario, nombre, trn)
-                    Assert.Equal(DialogResult.OK, ClsPermisos.loadForm(FormAceptado(nombre), True).ShowDialog())
+                    Assert.Equal(DialogResult.OK, modPermisos.ClsPermisos.loadForm(FormAceptado(nombre), True).ShowDialog())
                     Assert.Single(avisos)
                 Finally
                     ses.Usuario = admin
-                    ClsPermisos.Avisar = avisar
+                    modPermisos.ClsPermisos.Avisar = avisar
                 End Try
             End Sub)
     End Sub
@@ -54,13 +52,13 @@ Public Class PermisosTests
             Sub(trn)
                 Dim usu = NuevoUsuario(trn)
                 Dim nombre = "PRUEBA AUTORIZACION " & Guid.NewGuid.ToString("N")
-                Assert.False(ClsPermisos.EstaAutorizadoPara(usu, nombre, False, "", "Creada por la prueba"))
+                Assert.False(modPermisos.ClsPermisos.EstaAutorizadoPara(usu, nombre, False, "", "Creada por la prueba"))
                 Using cmd As New MySqlCommand("SELECT descripcion FROM permiso WHERE nombre = @n", Sesion.Conn, trn)
                     cmd.Parameters.AddWithValue("@n", nombre)
                     Assert.Equal("Creada por la prueba", cmd.ExecuteScalar())
                 End Using
                 Otorgar(usu, nombre, trn)
-                Assert.True(ClsPermisos.EstaAutorizadoPara(usu, nombre, False, "", "Creada por la prueba"))
+                Assert.True(modPermisos.ClsPermisos.EstaAutorizadoPara(usu, nombre, False, "", "Creada por la prueba"))
             End Sub)
     End Sub
 
@@ -70,11 +68,11 @@ Public Class PermisosTests
             Sub(trn)
                 Dim usu = NuevoUsuario(trn)
                 Dim nombre = "PRUEBA SUPERVISAR " & Guid.NewGuid.ToString("N")
-                Assert.Null(FrmAutorizar.Autorizar(usu.login, "secreta", nombre))
+                Assert.Null(modPermisos.FrmAutorizar.Autorizar(usu.login, "secreta", nombre))
                 Otorgar(usu, nombre, trn)
-                Assert.Equal(usu.id, FrmAutorizar.Autorizar(usu.login, "secreta", nombre).id)
-                Assert.Null(FrmAutorizar.Autorizar(usu.login, "otra", nombre))
-                Assert.Equal(2, FrmAutorizar.Autorizar("admin", "admin", nombre).id)
+                Assert.Equal(usu.id, modPermisos.FrmAutorizar.Autorizar(usu.login, "secreta", nombre).id)
+                Assert.Null(modPermisos.FrmAutorizar.Autorizar(usu.login, "otra", nombre))
+                Assert.Equal(2, modPermisos.FrmAutorizar.Autorizar("admin", "admin", nombre).id)
             End Sub)
     End Sub
 
