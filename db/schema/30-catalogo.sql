@@ -231,3 +231,5 @@ INSERT INTO moneda (id, nombre, simbolo, cotizacion) VALUES (1, 'PESO', '$', 1),
 INSERT INTO lista_precio (id, nombre) VALUES (1, 'GENERAL');
 -- The marks a job variation may carry (FrmTrabajoPrecio; the order rules read them).
 INSERT INTO caracteristica (descripcion, tipo, activa) VALUES ('REEMPLAZARSE', 'TRABAJO.MARCA', 1), ('PRECIO MODIFICABLE', 'TRABAJO.MARCA', 1);
+-- The accounts the workshop entries post to (ClsServicios.ContableOrdenTaller).
+INSERT INTO cuenta (id, codigo, descripcion) VALUES (21100001, '2.1.1.00001', 'PROVEEDORES'), (62100001, '6.2.1.00001', 'INSUMOS'), (62100002, '6.2.1.00002', 'GASTO TALLER');

@@ -17,7 +17,7 @@ Partial Public Class libro_diario
         Dim debe = Math.Round(lst.Sum(Function(l) l.debe), 2)
         Dim haber = Math.Round(lst.Sum(Function(l) l.haber), 2)
         If debe <> haber Then Throw New InvalidOperationException(String.Format("El asiento no balancea: debe {0:N2}, haber {1:N2}.", debe, haber))
-        For Each l In lst.Where(Function(x) x.debe <> 0 OrElse x.haber <> 0)
+        For Each l In lst
             l.Insert(conn, trn)
         Next
     End Sub

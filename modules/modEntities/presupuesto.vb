@@ -156,21 +156,21 @@ Partial Public Class presupuesto
         End Get
     End Property
 
-    ''' <summary>Some line still has quantity not on a work order.</summary>
+    ''' <summary>Not expired and some line still has quantity not on a work order.</summary>
     Public ReadOnly Property vPendiente As Boolean
         Get
-            Return LineasVigentes.Exists(Function(l) l.vPendiente)
+            Return Not vVencido AndAlso LineasVigentes.Exists(Function(l) l.vPendiente)
         End Get
     End Property
 
-    ''' <summary>Nothing of it is on a work order yet.</summary>
+    ''' <summary>Not expired and nothing of it is on a work order yet.</summary>
     Public ReadOnly Property vPendienteTotal As Boolean
         Get
-            Return LineasVigentes.Count > 0 AndAlso LineasVigentes.All(Function(l) l.vCantidadPendienteAOT = l.cantidad)
+            Return Not vVencido AndAlso LineasVigentes.Count > 0 AndAlso LineasVigentes.All(Function(l) l.vCantidadPendienteAOT = l.cantidad)
         End Get
     End Property
 
-    ''' <summary>Part of it is on work orders and part is still pending.</summary>
+    ''' <summary>Not expired, part of it on work orders and part still pending.</summary>
     Public ReadOnly Property vAsignadoParcial As Boolean
         Get
             Return vPendiente AndAlso Not vPendienteTotal
@@ -180,7 +180,7 @@ Partial Public Class presupuesto
     ''' <summary>All of it is on work orders.</summary>
     Public ReadOnly Property vAsignado As Boolean
         Get
-            Return LineasVigentes.Count > 0 AndAlso Not vPendiente
+            Return LineasVigentes.Count > 0 AndAlso Not LineasVigentes.Exists(Function(l) l.vPendiente)
         End Get
     End Property
 

@@ -61,12 +61,12 @@ Partial Public Class presupuesto_linea
 
 #Region "Pendiente"
 
-    ''' <summary>The quantity already taken to work orders: one unit per orden_trabajo, the quantity of each orden_producto_stk.</summary>
+    ''' <summary>The quantity already on work orders that are not annulled: one unit per orden_trabajo, the quantity of each orden_producto_stk.</summary>
     Public ReadOnly Property vCantidadEnOrdenes As Decimal
         Get
             If id = 0 Then Return 0
-            Return Convert.ToDecimal(Escalar("SELECT (SELECT COUNT(*) FROM orden_trabajo ot WHERE ot.presupuesto_linea_id = @p0) + " &
-                                             "(SELECT COALESCE(SUM(op.cantidad), 0) FROM orden_producto_stk op WHERE op.presupuesto_linea_id = @p0)", Conexion, id))
+            Return Convert.ToDecimal(Escalar("SELECT (SELECT COUNT(*) FROM orden_trabajo ot JOIN orden o ON o.id = ot.orden_id WHERE ot.presupuesto_linea_id = @p0 AND o.anulado = 0) + " &
+                "(SELECT COALESCE(SUM(op.cantidad), 0) FROM orden_producto_stk op JOIN orden o ON o.id = op.orden_id WHERE op.presupuesto_linea_id = @p0 AND o.anulado = 0)", Conexion, id))
         End Get
     End Property
 
@@ -82,12 +82,6 @@ Partial Public Class presupuesto_linea
             Return vCantidadPendienteAOT > 0
         End Get
     End Property
-
-    ''' <summary>The quote lines of those quotes that still have quantity not on a work order.</summary>
-    Public Shared Function FillListPendientes(presupuestoIds As List(Of Integer), conn As MySqlConnection) As List(Of presupuesto_linea)
-        Return Lista(Of presupuesto_linea)("WHERE t.presupuesto_id IN (@p0) AND t.cantidad > (SELECT COUNT(*) FROM orden_trabajo ot WHERE ot.presupuesto_linea_id = t.id) + " &
-                                           "(SELECT COALESCE(SUM(op.cantidad), 0) FROM orden_producto_stk op WHERE op.presupuesto_linea_id = t.id) ORDER BY t.presupuesto_id, t.id", conn, presupuestoIds)
-    End Function
 
 #End Region
 
