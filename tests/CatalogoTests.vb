@@ -94,4 +94,36 @@ Public Class CatalogoTests
                              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub LineasPendientesDeUnPresupuesto()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim p As New presupuesto With {.nro_presupuesto = 999001, .fechahora = Now}
+                                 p.Insert(Sesion.Conn, trn)
+                                 Dim trab As New presupuesto_linea With {.presupuesto_id = p.id, .descripcion = "TRABAJO", .cantidad = 2, .precio = 10}
+                                 trab.Insert(Sesion.Conn, trn)
+                                 Dim prod As New presupuesto_linea With {.presupuesto_id = p.id, .descripcion = "PRODUCTO", .cantidad = 3, .precio = 5}
+                                 prod.Insert(Sesion.Conn, trn)
+                                 Assert.True(p.vPendienteTotal)
+
+                                 Dim o As New orden With {.nro_orden = "999001", .fecha_hora = Now}
+                                 o.Insert(Sesion.Conn, trn)
+                                 Dim ot As New orden_trabajo With {.orden_id = o.id, .presupuesto_linea_id = trab.id}
+                                 ot.Insert(Sesion.Conn, trn)
+                                 Dim ops As New orden_producto_stk With {.orden_id = o.id, .presupuesto_linea_id = prod.id, .cantidad = 3}
+                                 ops.Insert(Sesion.Conn, trn)
+
+                                 ' One of the two jobs is on an order; the product line is taken whole.
+                                 Assert.Equal(1D, trab.vCantidadPendienteAOT)
+                                 Assert.False(prod.vPendiente)
+                                 Assert.True(p.vAsignadoParcial)
+                                 Assert.Single(trab.lstOrdenTrabajo)
+
+                                 ' A line on an annulled order is pending again.
+                                 o.anulado = True
+                                 o.Update(Sesion.Conn, trn)
+                                 Assert.True(prod.vPendiente)
+                                 Assert.True(p.vPendienteTotal)
+                             End Sub)
+    End Sub
+
 End Class

@@ -231,4 +231,32 @@ Partial Public Class presupuesto_linea
         End Get
     End Property
 
+#Region "Órdenes"
+
+    Private _lstOrdenTrabajo As List(Of orden_trabajo)
+    ''' <summary>The order jobs made from this line (annulled orders included).</summary>
+    Public Property lstOrdenTrabajo As List(Of orden_trabajo)
+        Get
+            If _lstOrdenTrabajo Is Nothing Then _lstOrdenTrabajo = If(id = 0, New List(Of orden_trabajo), Muchos(Of orden_trabajo)("presupuesto_linea_id", id))
+            Return _lstOrdenTrabajo
+        End Get
+        Set(value As List(Of orden_trabajo))
+            _lstOrdenTrabajo = value
+        End Set
+    End Property
+
+    Private _lstOrdenProducto As List(Of orden_producto_stk)
+    ''' <summary>The order products made from this line (annulled orders included).</summary>
+    Public Property lstOrdenProducto As List(Of orden_producto_stk)
+        Get
+            If _lstOrdenProducto Is Nothing Then _lstOrdenProducto = If(id = 0, New List(Of orden_producto_stk), Muchos(Of orden_producto_stk)("presupuesto_linea_id", id))
+            Return _lstOrdenProducto
+        End Get
+        Set(value As List(Of orden_producto_stk))
+            _lstOrdenProducto = value
+        End Set
+    End Property
+
+#End Region
+
 End Class
