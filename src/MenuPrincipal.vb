@@ -29,6 +29,15 @@ Public Class MenuPrincipal
     ''' <summary>The screens, by menu text, each with the code that creates it.</summary>
     Public Shared Function Entradas() As List(Of KeyValuePair(Of String, Func(Of Form)))
         Dim lst As New List(Of KeyValuePair(Of String, Func(Of Form)))
+        Dim agregar = Sub(texto As String, crear As Func(Of Form)) lst.Add(New KeyValuePair(Of String, Func(Of Form))(texto, crear))
+        ' Órdenes de trabajo
+
+        ' Órdenes de producto
+
+        ' Presupuestos, trabajos y precios
+
+        ' Rubros e inventarios de servicio
+
         Return lst
     End Function
 
