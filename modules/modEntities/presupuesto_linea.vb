@@ -61,12 +61,12 @@ Partial Public Class presupuesto_linea
 
 #Region "Pendiente"
 
-    ''' <summary>The quantity already taken to work orders: one unit per orden_trabajo, the quantity of each orden_producto_stk.</summary>
+    ''' <summary>The quantity already on work orders that are not annulled: one unit per orden_trabajo, the quantity of each orden_producto_stk.</summary>
     Public ReadOnly Property vCantidadEnOrdenes As Decimal
         Get
             If id = 0 Then Return 0
-            Return Convert.ToDecimal(Escalar("SELECT (SELECT COUNT(*) FROM orden_trabajo ot WHERE ot.presupuesto_linea_id = @p0) + " &
-                                             "(SELECT COALESCE(SUM(op.cantidad), 0) FROM orden_producto_stk op WHERE op.presupuesto_linea_id = @p0)", Conexion, id))
+            Return Convert.ToDecimal(Escalar("SELECT (SELECT COUNT(*) FROM orden_trabajo ot JOIN orden o ON o.id = ot.orden_id WHERE ot.presupuesto_linea_id = @p0 AND o.anulado = 0) + " &
+                "(SELECT COALESCE(SUM(op.cantidad), 0) FROM orden_producto_stk op JOIN orden o ON o.id = op.orden_id WHERE op.presupuesto_linea_id = @p0 AND o.anulado = 0)", Conexion, id))
         End Get
     End Property
 
@@ -82,12 +82,6 @@ Partial Public Class presupuesto_linea
             Return vCantidadPendienteAOT > 0
         End Get
     End Property
-
-    ''' <summary>The quote lines of those quotes that still have quantity not on a work order.</summary>
-    Public Shared Function FillListPendientes(presupuestoIds As List(Of Integer), conn As MySqlConnection) As List(Of presupuesto_linea)
-        Return Lista(Of presupuesto_linea)("WHERE t.presupuesto_id IN (@p0) AND t.cantidad > (SELECT COUNT(*) FROM orden_trabajo ot WHERE ot.presupuesto_linea_id = t.id) + " &
-                                           "(SELECT COALESCE(SUM(op.cantidad), 0) FROM orden_producto_stk op WHERE op.presupuesto_linea_id = t.id) ORDER BY t.presupuesto_id, t.id", conn, presupuestoIds)
-    End Function
 
 #End Region
 
@@ -236,5 +230,33 @@ Partial Public Class presupuesto_linea
             Return Math.Round(precio / (1 + iva / 100), 2)
         End Get
     End Property
+
+#Region "Órdenes"
+
+    Private _lstOrdenTrabajo As List(Of orden_trabajo)
+    ''' <summary>The order jobs made from this line (annulled orders included).</summary>
+    Public Property lstOrdenTrabajo As List(Of orden_trabajo)
+        Get
+            If _lstOrdenTrabajo Is Nothing Then _lstOrdenTrabajo = If(id = 0, New List(Of orden_trabajo), Muchos(Of orden_trabajo)("presupuesto_linea_id", id))
+            Return _lstOrdenTrabajo
+        End Get
+        Set(value As List(Of orden_trabajo))
+            _lstOrdenTrabajo = value
+        End Set
+    End Property
+
+    Private _lstOrdenProducto As List(Of orden_producto_stk)
+    ''' <summary>The order products made from this line (annulled orders included).</summary>
+    Public Property lstOrdenProducto As List(Of orden_producto_stk)
+        Get
+            If _lstOrdenProducto Is Nothing Then _lstOrdenProducto = If(id = 0, New List(Of orden_producto_stk), Muchos(Of orden_producto_stk)("presupuesto_linea_id", id))
+            Return _lstOrdenProducto
+        End Get
+        Set(value As List(Of orden_producto_stk))
+            _lstOrdenProducto = value
+        End Set
+    End Property
+
+#End Region
 
 End Class
