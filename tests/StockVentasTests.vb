@@ -34,7 +34,10 @@ Public Class StockVentasTests
                                  enOrden.Insert(Sesion.Conn, trn)
                                  Dim pendiente As New presupuesto_linea With {.presupuesto_id = p.id, .descripcion = "Pendiente", .cantidad = 1, .precio = 20}
                                  pendiente.Insert(Sesion.Conn, trn)
-                                 Using cmd As New MySqlCommand("INSERT INTO orden_trabajo (presupuesto_linea_id) VALUES (@id)", Sesion.Conn, trn)
+                                 Dim o As New orden With {.cliente_id = cli.id}
+                                 o.Insert(Sesion.Conn, trn)
+                                 Using cmd As New MySqlCommand("INSERT INTO orden_trabajo (orden_id, presupuesto_linea_id) VALUES (@o, @id)", Sesion.Conn, trn)
+                                     cmd.Parameters.AddWithValue("@o", o.id)
                                      cmd.Parameters.AddWithValue("@id", enOrden.id)
                                      cmd.ExecuteNonQuery()
                                  End Using
