@@ -22,7 +22,7 @@ Public MustInherit Class RptEnvioBase
             Linea("OT Nº " & l.Orden.nro_orden & "   " & l.Orden.Cliente.ApeyNom & "   " & l.Orden.v_Productos)
             Dim extra = l.lst_orden_extraordinaria.Where(Function(x) x.EstadoFila <> "D").ToList()
             Tabla(Nothing, extra.Where(Function(x) x.orden_trabajo_id > 0).Select(Function(x) x.Orden_trabajo), "    Trabajo: {Fields.vCodDescripcion}")
-            Tabla(Nothing, extra.Where(Function(x) x.orden_material_id > 0).Select(Function(x) x.Orden_material), "    Material: {Fields.cantidad} {Fields.v_material}")
+            Tabla(Nothing, extra.Where(Function(x) x.orden_material_id > 0).Select(Function(x) x.Orden_material), "    Material: {Fields.cantidad:0.##} {Fields.v_material}")
         Next
         Separador()
         Linea("", "Entregó: ____________________     Recibió: ____________________")

@@ -21,10 +21,10 @@ Public MustInherit Class RptOrdenBase
         Dim materiales = orden.lst_OrdenMaterial.Where(Function(m) m.EstadoFila <> "D")
         If paraTaller Then
             Tabla("Trabajos", trabajos, "  {Fields.vCodDescripcion,-60} {Fields.costo_pactado,12:N2}")
-            Tabla("Materiales", materiales, "  {Fields.cantidad,6} {Fields.v_material}")
+            Tabla("Materiales", materiales, "  {Fields.cantidad,6:0.##} {Fields.v_material}")
         Else
             Tabla("Trabajos", trabajos, "  {Fields.vCodDescripcion,-60} {Fields.precio_pactado,12:N2}")
-            Tabla("Materiales", materiales, "  {Fields.cantidad,6} {Fields.v_material,-53} {Fields.vSubTotal,12:N2}")
+            Tabla("Materiales", materiales, "  {Fields.cantidad,6:0.##} {Fields.v_material,-53} {Fields.vSubTotal,12:N2}")
             Linea(New String(" "c, Ancho - 22) & "Total: {Fields.v_precioTotal,12:N2}")
         End If
         Separador()
