@@ -235,7 +235,11 @@ Public Class FrmFacturaExistencia
             Dim p = Presupuesto
             p.entidad_id = Entidad.id
             p.observaciones = txtObservaciones.Text.Trim
-            If p.id = 0 Then p.fechahora = ClsMain.FechaHora
+            If p.id = 0 Then
+                p.fechahora = ClsMain.FechaHora
+                p.sucursal_id = ses.Sucursal.id
+                p.usuario_id = ses.Usuario.id
+            End If
             ClsTransaccion.Ejecutar(
                 Sub(trn)
                     If p.id = 0 Then
