@@ -24,6 +24,28 @@ Public Class StockVentasTests
     End Sub
 
     <Fact>
+    Public Sub UnaPrefacturaDeOrdenesQuedaPendienteYUnaSeniaNo()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli As New entidad With {.nombre = "Cliente", .apellido = "Prefactura"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 Dim conPrefactura As New orden With {.cliente_id = cli.id}
+                                 conPrefactura.Insert(Sesion.Conn, trn)
+                                 Dim conSenia As New orden With {.cliente_id = cli.id}
+                                 conSenia.Insert(Sesion.Conn, trn)
+                                 For Each o In {conPrefactura, conSenia}
+                                     Using frm As New modVentas.FrmFacturaExistencia(New List(Of orden) From {o}, "PREFACTURA", True, True, Nothing, o Is conSenia)
+                                         frm.Lineas(0).precio = 100
+                                         Assert.NotNull(frm.Guardar())
+                                     End Using
+                                 Next
+                                 Dim vta As New modVentas.ClsFacturaVta
+                                 vta.CargarPrefacturasPendientes(False)
+                                 Assert.True(vta.LstPreFacturas.Exists(Function(x) x.nro_orden = conPrefactura.id AndAlso x.entidad_id = cli.id))
+                                 Assert.False(vta.LstPreFacturas.Exists(Function(x) x.nro_orden = conSenia.id))
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CargarPresupuestosPendientesDejaFueraLasLineasYaEnUnaOrden()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim cli As New entidad With {.nombre = "Cliente", .apellido = "Pendientes"}

@@ -56,7 +56,7 @@ Public Class FrmFacturaExistencia
                    vehiculo As vehiculo, observaciones As String, esSenia As Boolean)
         Me.New(tipo, mostrarImportes, Not soloLectura)
         Me.Entidad = entidad
-        EsSenia = esSenia
+        Me.EsSenia = esSenia
         btnCliente.Visible = permiteCambiarCliente
         Presupuesto = New presupuesto With {.EstadoFila = "N", .entidad_id = If(entidad Is Nothing, 0, entidad.id), .vehiculo_id = If(vehiculo Is Nothing, 0, vehiculo.id)}
         txtObservaciones.Text = If(observaciones, "")
@@ -83,7 +83,7 @@ Public Class FrmFacturaExistencia
     Public Sub New(ordenes As List(Of orden), tipo As String, mostrarImportes As Boolean, permiteModificar As Boolean, cliente As entidad, esSenia As Boolean)
         Me.New(tipo, mostrarImportes, permiteModificar)
         Me.ordenes = ordenes
-        EsSenia = esSenia
+        Me.EsSenia = esSenia
         Entidad = If(cliente, If(ordenes.Count > 0, EntidadDe(ordenes(0).cliente_id), Nothing))
         Dim nros = String.Join(", ", ordenes.Select(Function(o) CStr(o.nro_orden)))
         If esSenia Then
