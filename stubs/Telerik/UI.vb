@@ -46,7 +46,7 @@ Namespace Telerik.WinControls.UI
         End Property
 
         Public Overrides Function ToString() As String
-            Return Text
+            Return If(Text, "")
         End Function
     End Class
 
