@@ -11,7 +11,7 @@ Public Class PartesTests
         Sesion.EnTransaccion(Sub(trn)
                                  Dim u = NuevoUsuario(trn)
                                  Dim nombre = "AUTORIZACION PRUEBA " & Now.Ticks
-                                 Assert.False(usuario_autorizado.TieneAutorizacion(nombre, "Permite probar.", u.id))
+                                 Assert.False(usuario_autorizado.EstaAutorizado(nombre, "Permite probar.", u.id))
                                  Using cmd As New MySqlCommand("INSERT INTO usuario_permiso (usuario_id, permiso_id) SELECT @u, id FROM permiso WHERE nombre = @n", Sesion.Conn, trn)
                                      cmd.Parameters.AddWithValue("@u", u.id)
                                      cmd.Parameters.AddWithValue("@n", nombre)
@@ -26,7 +26,7 @@ Public Class PartesTests
         Sesion.EnTransaccion(Sub(trn)
                                  Dim u = NuevoUsuario(trn)
                                  Dim nombre = "AUTORIZACION NUEVA " & Now.Ticks
-                                 Assert.False(usuario_autorizado.TieneAutorizacion(nombre, "Permite algo nuevo.", u.id))
+                                 Assert.False(usuario_autorizado.EstaAutorizado(nombre, "Permite algo nuevo.", u.id))
                                  Using cmd As New MySqlCommand("SELECT CONCAT(tipo, '|', descripcion) FROM permiso WHERE nombre = @n", Sesion.Conn, trn)
                                      cmd.Parameters.AddWithValue("@n", nombre)
                                      Assert.Equal("AUTORIZACION|Permite algo nuevo.", cmd.ExecuteScalar())

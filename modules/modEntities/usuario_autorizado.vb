@@ -1,7 +1,6 @@
 ''' <summary>
-''' Authorisations: a permiso of tipo AUTORIZACION, by name. The session usuario either holds it or
-''' another usuario who holds it authorises him in modPermisos.FrmAutorizar (reached late-bound,
-''' as modPermisos builds on this module).
+''' Authorisations: a permiso of tipo AUTORIZACION, by name. Where the session usuario does not hold
+''' it, the callers themselves ask modPermisos.FrmAutorizar for a usuario who does.
 ''' </summary>
 Public Class usuario_autorizado
 
@@ -10,16 +9,11 @@ Public Class usuario_autorizado
     End Function
 
     ''' <summary>
-    ''' Whether the usuario (0: the session's) holds the authorisation; where he does not, FrmAutorizar
-    ''' asks for one who does. A missing authorisation is created with its description.
+    ''' Whether the usuario (0: the session's) holds the authorisation. A missing authorisation is
+    ''' created with its description.
     ''' </summary>
     Public Shared Function EstaAutorizado(nombre As String, descripcion As String, usuarioId As Integer) As Boolean
-        If TieneAutorizacion(nombre, descripcion, usuarioId) Then Return True
-        Dim tipoForm = Type.GetType("modPermisos.FrmAutorizar, modPermisos")
-        If tipoForm Is Nothing Then Return False
-        Using frm As Form = Activator.CreateInstance(tipoForm, ClsVariablesSesion.Instancia, nombre, descripcion)
-            Return frm.ShowDialog() = DialogResult.OK
-        End Using
+        Return TieneAutorizacion(nombre, descripcion, usuarioId)
     End Function
 
     ''' <summary>The lookup part of EstaAutorizado: whether the usuario (0: the session's) holds it, creating it where missing.</summary>
