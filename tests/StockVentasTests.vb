@@ -87,6 +87,28 @@ Public Class StockVentasTests
     End Sub
 
     <Fact>
+    Public Sub LasExistenciasSonLasUnidadesCuyoUltimoMovimientoEsUnIngreso()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim prod As New producto With {.descripcion = "Taladro", .es_producto_stk = True}
+                                 prod.Insert(Sesion.Conn, trn)
+                                 Dim enStock As New producto_stk With {.producto_id = prod.id}
+                                 enStock.Insert(Sesion.Conn, trn)
+                                 Dim vendida As New producto_stk With {.producto_id = prod.id}
+                                 vendida.Insert(Sesion.Conn, trn)
+                                 Dim t0 = New Date(2026, 1, 1, 10, 0, 0)
+                                 For Each m In {(enStock.id, "INGRESO", t0), (vendida.id, "INGRESO", t0), (vendida.id, "EGRESO", t0.AddSeconds(1))}
+                                     Dim mov As New movimiento With {.producto_stk_id = m.Item1, .deposito_id = 55, .fechahora = m.Item3,
+                                         .movimiento_estado_id = movimiento_estado.getIdEstado(m.Item2, m.Item2)}
+                                     mov.Insert(Sesion.Conn, trn)
+                                 Next
+                                 Dim prods = New List(Of producto) From {prod}
+                                 Dim lst = modStock.ClsProductoExistencia.Existencias(prods, New List(Of Integer) From {55}, Nothing)
+                                 Assert.Equal({enStock.id}, lst.Select(Function(x) x.producto_stk_id).ToArray)
+                                 Assert.Empty(modStock.ClsProductoExistencia.Existencias(prods, Nothing, lst))
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub UnRubroMarcadoDSeBorraConSusPropiedades()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim r As New rubro With {.descripcion = "Rubro a borrar"}

@@ -59,8 +59,10 @@ Public Class DlgProductoExistencias
     End Sub
 
     Protected Overrides Sub Buscar()
-        If Not buscarAlIniciar AndAlso Not Visible Then Return
-        buscarAlIniciar = True
+        If Not buscarAlIniciar Then
+            buscarAlIniciar = True
+            Return
+        End If
         Dim prods = ClsProductoExistencia.BuscarProductos(txtBuscar.Text, txtBuscar.Text, rubroDescripcion)
         If soloUnidadesStk Then prods = prods.FindAll(Function(p) p.es_producto_stk)
         Dim deps As List(Of Integer) = Nothing
