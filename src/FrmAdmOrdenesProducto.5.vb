@@ -198,6 +198,25 @@ Partial Public Class FrmAdmOrdenesProducto
         End If
     End Sub
 
+    Private Sub btnCorregirStockAsignado_Click(sender As Object, e As EventArgs)
+        Dim frmA As New FrmAutorizar(ClsVariablesSesion.Instancia, ClsServicios.AUTORIZACION_CORREGIR_STOCK, "")
+        If usuario_autorizado.EstaAutorizado(ClsServicios.AUTORIZACION_CORREGIR_STOCK, ClsServicios.AUTORIZACION_CORREGIR_STOCK_DESC, 0) OrElse frmA.ShowDialog() = DialogResult.OK Then
+            Try
+                Dim lst As List(Of ClsServicios.CorreccionStockOT) = Cls.DiagnosticarStockAsignado()
+                If lst.Count = 0 Then
+                    MessageBox.Show("El stock asignado de la orden no requiere correcciones.", "Corregir Stock Asignado")
+                ElseIf MessageBox.Show(String.Join(vbCrLf, lst.Select(Function(x) x.Descripcion)) & vbCrLf & vbCrLf & "¿Desea aplicar las correcciones?", "Corregir Stock Asignado",
+                                       MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+                    Cls.CorregirStockAsignado(lst)
+                    MessageBox.Show(My.Resources.EXITO_GUARDAR, "Éxito")
+                    RefrescarOrdenes()
+                End If
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, My.Resources.ATENCION, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End Try
+        End If
+    End Sub
+
 
     Private Sub dgvOTrabLinea_SelectionChanged(sender As Object, e As EventArgs) Handles dgvOTrabLinea.SelectionChanged
         If dgvOTrabLinea.CurrentRow IsNot Nothing Then

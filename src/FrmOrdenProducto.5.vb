@@ -106,6 +106,7 @@ Partial Public Class FrmOrdenProducto
     Private Sub btnAnularTrabajo_Click(sender As Object, e As EventArgs) Handles btnAnularTrabajo.Click
         Dim dlgMotivoAnulacion As Form = New FrmIngresar("Indique el motivo de la anulación.", "Motivo", "", "V"c, 0D, True, True)
         ClsEstilo.AplicarEstilo(dlgMotivoAnulacion, ClsVariablesSesion.Instancia)
+        If dlgMotivoAnulacion.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim motivoanulacion As String = CType(dlgMotivoAnulacion, FrmIngresar).Tag
         ' This timestamp is taken once, so every unit voided in this action gets the same anulado
         ' value.

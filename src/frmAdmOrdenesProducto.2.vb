@@ -192,6 +192,7 @@ Partial Public Class FrmAdmOrdenesProducto
         If ClsEnumerados.Instancia.lstSalutacionPlantillaActiva.Exists(Function(x) x.Salutacion_categoria.vTipoAdic = "ORDEN DE TRABAJO SUPERVISADA") = False Then cmsOTrabajo.Items.Remove(btnEnviarMailOTSup)
 
         GridFinder1.Grilla = dgvOTrabajo
+        cmsOTrabajo.Items.Add("Corregir Stock Asignado", Nothing, AddressOf btnCorregirStockAsignado_Click)
     End Sub
 
     Private Sub trabajaConEquipo()
