@@ -46,7 +46,7 @@ Public Class FrmInventarioDeposito
     Public Sub DibujarControles(p As inventario_deposito_producto)
         If p Is Nothing Then
             pnlProductos.Controls.Clear()
-            topFila = 5
+            topFila = 10
             For Each l In Cls.InventarioDeposito.lst_InventarioDepositoProducto.FindAll(Function(x) x.EstadoFila <> "D")
                 DibujarFila(l)
             Next
@@ -66,9 +66,15 @@ Public Class FrmInventarioDeposito
             .Text = p.fisico.ToString("0.##"), .TextAlign = ContentAlignment.MiddleRight, .Name = "lblFisico" & p.GetHashCode}
         Dim btnQuitar As New Button With {.Left = 372, .Top = topFila, .Width = 60, .Height = 23, .Text = "Quitar", .Tag = p, .Name = "btnQuitar" & p.GetHashCode}
         AddHandler btnQuitar.Click, AddressOf btnQuitar_Click
-        pnlProductos.Controls.AddRange({lblDescripcion, lblFisico, btnQuitar})
+        pnlProductos.Controls.Add(lblDescripcion)
+        Dim antes = pnlProductos.Controls.Count - 1
         DibujarOtrosControles(p, lblDescripcion)
-        topFila += 30 - pnlProductos.AutoScrollPosition.Y
+        ' The count and Quitar go to the right of the extra controls; the row is as tall as its highest control.
+        Dim fila = pnlProductos.Controls.Cast(Of Control).Skip(antes).ToList
+        lblFisico.Left = Math.Max(lblFisico.Left, fila.Max(Function(c) c.Right) + 5)
+        btnQuitar.Left = lblFisico.Right + 4
+        pnlProductos.Controls.AddRange({lblFisico, btnQuitar})
+        topFila += Math.Max(30, fila.Max(Function(c) c.Bottom) - fila.Min(Function(c) c.Top) + 7) - pnlProductos.AutoScrollPosition.Y
     End Sub
 
     Private Function Descripcion(productoId As Integer) As String
