@@ -126,9 +126,9 @@ Partial Public Class presupuesto_linea
     End Property
 
     ''' <summary>The order number the line was entered for ("nro_orden" extra value).</summary>
-    Public ReadOnly Property vOrdenAdic As String
+    Public ReadOnly Property vOrdenAdic As Integer
         Get
-            Return Convert.ToString(getAdicional("nro_orden"))
+            Return CInt(Val(Convert.ToString(getAdicional("nro_orden"))))
         End Get
     End Property
 
