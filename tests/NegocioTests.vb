@@ -99,4 +99,186 @@ Public Class NegocioTests
         Assert.Equal(0, unidad.id)
     End Sub
 
+    Private Shared Function Cargar(id As Integer) As orden
+        Dim o As New orden
+        o.FillByorden(id, Sesion.Conn)
+        Return o
+    End Function
+
+    ''' <summary>
+    ''' The body CambiarEstadoOrdenes runs for each order, on the caller's transaction (the method
+    ''' itself owns its transaction and ends in a message box).
+    ''' </summary>
+    Private Shared Sub CambiarEstado(lst As List(Of orden), estado As String, taller As proveedor)
+        Dim s As New ClsServicios With {.lst_Orden = lst}
+        For Each o In s.lst_Orden
+            s.Orden = o
+            s.PersistirOrden(False, Date.MinValue)
+            s.CambiarEstadoOrden(estado, False, taller, Nothing)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EnvioATallerNumeraYAsignaLosTrabajosYLaRecepcionEscribeRecibida()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim dep = NuevoDeposito(trn), depTaller = NuevoDeposito(trn)
+                                 Dim taller As New proveedor With {.razon_social = "Taller Uno", .fnombre = "Taller Uno"}
+                                 taller.Insert(Sesion.Conn, trn)
+                                 Dim ids = {OrdenNueva(trn, dep).Orden.id, OrdenNueva(trn, dep).Orden.id}
+                                 Dim nroEnvio = orden_linea.nuevoNroEnvio(Suc(), Sesion.Conn)
+                                 ' As FrmTratarOrden prepares each order: its shipment line with the works to send, and the deposit.
+                                 Dim lst As New List(Of orden)
+                                 For Each id In ids
+                                     Dim tratar As New ClsServicios With {.Proveedor = taller, .Orden = Cargar(id)}
+                                     Assert.True(tratar.AdecuarEnvio())
+                                     tratar.Orden.v_Deposito = depTaller
+                                     lst.Add(tratar.Orden)
+                                 Next
+                                 CambiarEstado(lst, "ENVIADA", taller)
+                                 For Each id In ids
+                                     Dim o = Cargar(id)
+                                     Dim envio = o.vUltimaLinea
+                                     Assert.Equal("ENVIADA", envio.estado)
+                                     Assert.Equal(nroEnvio, envio.nro_comprobante)
+                                     Assert.Equal(taller.id, envio.proveedor_id)
+                                     Assert.Equal(o.lst_OrdenTrabajo.Single.id, envio.lst_orden_extraordinaria.Single.orden_trabajo_id)
+                                     Assert.Equal(depTaller.id, o.v_Deposito.id)
+                                 Next
+                                 Assert.Equal(nroEnvio + 1, orden_linea.nuevoNroEnvio(Suc(), Sesion.Conn))
+
+                                 Dim nroRecepcion = orden_linea.nuevoNroRecepcion(Suc(), Sesion.Conn)
+                                 lst.Clear()
+                                 For Each id In ids
+                                     Dim tratar As New ClsServicios With {.Proveedor = taller, .Orden = Cargar(id)}
+                                     Assert.True(tratar.AdecuarRecepcion())
+                                     tratar.Orden.v_Deposito = dep
+                                     lst.Add(tratar.Orden)
+                                 Next
+                                 CambiarEstado(lst, "RECIBIDA", taller)
+                                 For Each id In ids
+                                     Dim o = Cargar(id)
+                                     Dim recepcion = o.vUltimaLinea
+                                     Assert.Equal("RECIBIDA", recepcion.estado)
+                                     Assert.Equal(nroRecepcion, recepcion.nro_comprobante)
+                                     Assert.Equal(o.lst_OrdenTrabajo.Single.id, recepcion.lst_orden_extraordinaria.Single.orden_trabajo_id)
+                                     Assert.Equal(dep.id, o.v_Deposito.id)
+                                 Next
+                             End Sub)
+    End Sub
+
+
+    ''' <summary>A new product order with one job and, where given, a product line, saved as FrmOrdenProducto saves it.</summary>
+    Private Shared Function OrdenProductoNueva(trn As MySqlTransaction, Optional prod As producto = Nothing) As ClsOrdenProducto
+        Dim cli As New cliente With {.nombre = "Luis", .apellido = "Producto"}
+        cli.Insert(Sesion.Conn, trn)
+        Dim cls As New ClsOrdenProducto
+        With cls.Orden
+            .Cliente = cli
+            .cliente_id = cli.id
+            .sucursal_id = Suc()
+            .nro_orden = "P-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        End With
+        Dim tp = NuevoPrecio(trn, "Service", 200, 25)
+        cls.Orden.lst_OrdenTrabajo.Add(New orden_trabajo With {.Trabajo_precio = tp, .costo_pactado = tp.costo, .precio_pactado = tp.precio, .EstadoFila = "N"})
+        If prod IsNot Nothing Then
+            cls.Orden.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto = prod, .tipo = "PRODUCTO", .precio_pactado = 10, .EstadoFila = "N"})
+        End If
+        cls.PersistirOrdenProductoBasica()
+        Return cls
+    End Function
+
+    <Fact>
+    Public Sub OrdenDeProductoPasaPorEnCursoFinalizadaYSupervisada()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cls = OrdenProductoNueva(trn)
+                                 Dim id = cls.Orden.id
+                                 Assert.Equal("INGRESADA", Cargar(id).v_Estado)
+                                 cls.IniciarOrden()
+                                 Assert.Equal("EN CURSO", Cargar(id).v_Estado)
+                                 Dim respuesta = ""
+                                 Assert.True(cls.sePuedenFinalizar(New List(Of orden) From {Cargar(id)}, False, respuesta))
+                                 cls.FinalizarOrden(New List(Of orden) From {Cargar(id)})
+                                 Assert.Equal("FINALIZADA", Cargar(id).v_Estado)
+                                 Dim admin As New usuario
+                                 admin.FillByusuario(Sesion.Abrir().Usuario.id, Sesion.Conn)
+                                 cls.SupervisarOrden(New List(Of orden) From {Cargar(id)}, admin)
+                                 Dim o = Cargar(id)
+                                 Assert.Equal("SUPERVISADA", o.v_Estado)
+                                 Assert.Equal(admin.id, o.vUltimaLinea.usuario_id)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NoSeFinalizaUnaOrdenConProductosSinStockAsignadoNiSinEmpezar()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim prod As New producto With {.descripcion = "Filtro", .cod_bar = "F" & Now.Ticks}
+                                 prod.Insert(Sesion.Conn, trn)
+                                 Dim cls = OrdenProductoNueva(trn, prod)
+                                 Dim id = cls.Orden.id
+                                 Dim respuesta = ""
+                                 Assert.False(cls.sePuedenFinalizar(New List(Of orden) From {Cargar(id)}, False, respuesta))
+                                 Assert.Equal("No se puede finalizar una orden en estado INGRESADA.", respuesta)
+                                 cls.IniciarOrden()
+                                 Assert.False(cls.sePuedenFinalizar(New List(Of orden) From {Cargar(id)}, False, respuesta))
+                                 Assert.Equal("La orden aún tiene productos sin stock asignado.", respuesta)
+                                 Dim ex = Assert.ThrowsAny(Of Exception)(Sub() cls.FinalizarOrden(New List(Of orden) From {Cargar(id)}))
+                                 Assert.Equal(respuesta, ex.Message)
+                                 Assert.Equal("EN CURSO", Cargar(id).v_Estado)
+                             End Sub)
+    End Sub
+
+
+    <Fact>
+    Public Sub VolverEstadoAnteriorCopiaLaLineaDelEstadoPrevio()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cls = OrdenProductoNueva(trn)
+                                 cls.IniciarOrden()
+                                 cls.Orden = Cargar(cls.Orden.id)
+                                 cls.VolverEstadoAnterior()
+                                 Dim o = Cargar(cls.Orden.id)
+                                 Assert.Equal("INGRESADA", o.v_Estado)
+                                 Assert.Equal(3, o.lst_OrdenLinea.Count)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub VolverEstadoAnteriorRechazaUnaOrdenFacturadaYUnaDeOtraSucursal()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cls = OrdenProductoNueva(trn)
+                                 Dim id = cls.Orden.id
+                                 ' Entered, supervised and delivered in the last minutes.
+                                 Dim ingreso = Cargar(id).vUltimaLinea
+                                 ingreso.fechahora = ClsMain.FechaHora.AddMinutes(-3)
+                                 ingreso.Update(Sesion.Conn, trn)
+                                 Call New orden_linea With {.orden_id = id, .estado = "SUPERVISADA", .fechahora = ClsMain.FechaHora.AddMinutes(-2), .sucursal_id = Suc()}.Insert(Sesion.Conn, trn)
+                                 Call New orden_linea With {.orden_id = id, .estado = "ENTREGADA", .fechahora = ClsMain.FechaHora.AddMinutes(-1), .sucursal_id = Suc()}.Insert(Sesion.Conn, trn)
+                                 Dim pro As New proceso With {.tipo = "VENTA", .fechahora = ClsMain.FechaHora}
+                                 pro.Insert(Sesion.Conn, trn)
+                                 Dim fac As New factura With {.tipo_factura = "VENTA", .proceso_id = pro.id}
+                                 fac.Insert(Sesion.Conn, trn)
+                                 Dim fl As New factura_linea With {.factura_id = fac.id, .descripcion = "Service", .cantidad = 1, .precio = 250}
+                                 fl.Insert(Sesion.Conn, trn)
+                                 Call New factura_linea_orden With {.factura_linea_id = fl.id, .orden_id = id}.Insert(Sesion.Conn, trn)
+                                 cls.Orden = Cargar(id)
+                                 Dim ex = Assert.ThrowsAny(Of Exception)(Sub() cls.VolverEstadoAnterior())
+                                 Assert.StartsWith("No se puede volver atrás el estado porque la orden ya fue facturada.", ex.Message)
+                                 Assert.Equal("ENTREGADA", Cargar(id).v_Estado)
+                                 ' Once the invoice is annulled the order goes back to SUPERVISADA.
+                                 fac.anulado = True
+                                 fac.Update(Sesion.Conn, trn)
+                                 cls.Orden = Cargar(id)
+                                 cls.VolverEstadoAnterior()
+                                 Assert.Equal("SUPERVISADA", Cargar(id).v_Estado)
+
+                                 Dim otra = OrdenProductoNueva(trn)
+                                 otra.Orden.sucursal_id = Suc() + 1000
+                                 otra.Orden.Update(Sesion.Conn, trn)
+                                 otra.IniciarOrden()
+                                 otra.Orden = Cargar(otra.Orden.id)
+                                 ex = Assert.ThrowsAny(Of Exception)(Sub() otra.VolverEstadoAnterior())
+                                 Assert.Equal("No se puede modificar una orden de otra sucursal.", ex.Message)
+                                 Assert.Equal("EN CURSO", Cargar(otra.Orden.id).v_Estado)
+                             End Sub)
+    End Sub
+
 End Class
