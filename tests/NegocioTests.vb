@@ -281,4 +281,117 @@ Public Class NegocioTests
                              End Sub)
     End Sub
 
+
+    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction)
+        Using cmd As New MySqlCommand("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES (@n, @v, 0) ON DUPLICATE KEY UPDATE valor = @v", Sesion.Conn, trn)
+            cmd.Parameters.AddWithValue("@n", nombre)
+            cmd.Parameters.AddWithValue("@v", valor)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PersistirTrabajoCopiaUnPrecioNuevoATodasLasListasActivas()
+        Try
+            Sesion.EnTransaccion(Sub(trn)
+                                     Parametro("LISTA PRECIO DEFECTO", "1", trn)
+                                     Dim mayorista As New lista_precio With {.nombre = "MAYORISTA NEGOCIO"}
+                                     mayorista.Insert(Sesion.Conn, trn)
+                                     Dim retirada As New lista_precio With {.nombre = "RETIRADA NEGOCIO", .baja = ClsMain.FechaHora.AddDays(-1)}
+                                     retirada.Insert(Sesion.Conn, trn)
+                                     ClsEnumerados.Instancia.lstListaPrecio = Nothing
+                                     ' As FrmTrabajo saves a new job with its price in the GENERAL list.
+                                     Dim cls As New ClsServicios
+                                     cls.Trabajo = New trabajo With {.trabajo = "Pulido", .EstadoFila = "N"}
+                                     cls.Trabajo.lst_TrabajoPrecio.Add(New trabajo_precio With {.lista_precio_id = 1, .costo = 80, .utilidad = 25, .nro_trabajo = "PU-1", .EstadoFila = "N"})
+                                     cls.PersistirTrabajo()
+
+                                     Dim precios = trabajo_precio.FillListByTrabajo(cls.Trabajo.id, Sesion.Conn)
+                                     Dim activas = ClsEnumerados.Instancia.lstListaPrecioActivas.Select(Function(l) l.id).OrderBy(Function(i) i).ToList
+                                     Assert.Contains(mayorista.id, activas)
+                                     Assert.Equal(activas, precios.Select(Function(p) p.lista_precio_id).OrderBy(Function(i) i).ToList)
+                                     Dim general = precios.Single(Function(p) p.lista_precio_id = 1)
+                                     Assert.Equal(100D, general.precio)
+                                     For Each p In precios.FindAll(Function(x) x.lista_precio_id <> 1)
+                                         Assert.Equal(80D, p.costo)
+                                         Assert.Equal(0D, p.utilidad)
+                                         Assert.Equal("PU-1", p.nro_trabajo)
+                                         ' Every copy points at the price of the default list.
+                                         Assert.Equal(general.id, p.vTrabajoPrecioIdAdic)
+                                     Next
+                                 End Sub)
+        Finally
+            ClsEnumerados.Instancia.lstListaPrecio = Nothing
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PersistirPreciosActualizadosAplicaElIncrementoRedondeado()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim rub As New rubro With {.descripcion = "Relojeria " & Guid.NewGuid.ToString("N").Substring(0, 6)}
+                                 rub.Insert(Sesion.Conn, trn)
+                                 Dim t As New trabajo With {.trabajo = "Limpieza", .rubro_id = rub.id}
+                                 t.Insert(Sesion.Conn, trn)
+                                 Dim calculado As New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .costo = 123, .utilidad = 50}
+                                 calculado.Insert(Sesion.Conn, trn)
+                                 Dim t2 As New trabajo With {.trabajo = "Ajuste", .rubro_id = rub.id}
+                                 t2.Insert(Sesion.Conn, trn)
+                                 Dim fijo As New trabajo_precio With {.trabajo_id = t2.id, .lista_precio_id = 1, .costo = 200, .precio_vta = 300, .es_precio_calculado = False}
+                                 fijo.Insert(Sesion.Conn, trn)
+
+                                 ' As Frm.ActualizacionTrabPrecios does for "Incrementar Costo" by 10% rounded up, in list 1.
+                                 Dim cls As New ClsServicios
+                                 cls.CargarTrabajosPrecios(rub, Nothing, 1)
+                                 Assert.Equal(2, cls.lstTrabajoPrecio.Count)
+                                 For Each tp In cls.lstTrabajoPrecio
+                                     tp.v_costoActualizado = CDec(tp.costo + (tp.costo * CDbl("10")) / 100)
+                                     tp.v_costoActualizado = IIf(tp.v_costoActualizado > Int(tp.v_costoActualizado), Int(tp.v_costoActualizado) + 1, Int(tp.v_costoActualizado))
+                                 Next
+                                 cls.PersistirPreciosActualizados("Incrementar Costo", 1)
+
+                                 Dim leidos = trabajo_precio.FillListByTrabajo(t.id, Sesion.Conn).Concat(trabajo_precio.FillListByTrabajo(t2.id, Sesion.Conn)).ToList
+                                 Dim c = leidos.Single(Function(p) p.id = calculado.id)
+                                 ' 123 + 10% = 135.3, up to 136; the calculated price keeps its margin.
+                                 Assert.Equal(136D, c.costo)
+                                 Assert.Equal(50D, c.utilidad)
+                                 Assert.Equal(204D, c.precio)
+                                 Dim f = leidos.Single(Function(p) p.id = fijo.id)
+                                 ' 200 + 10% = 220; the fixed price stays and its margin follows the cost.
+                                 Assert.Equal(220D, f.costo)
+                                 Assert.Equal(300D, f.precio)
+                                 Assert.Equal(trabajo_precio.calcularUtilidad(220, 300), f.utilidad)
+                             End Sub)
+    End Sub
+
+
+    <Fact>
+    Public Sub AgregarOrdenesCompletaElNumeroYAgregaLaOrdenUnaVez()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim dep = NuevoDeposito(trn)
+                                 Dim numero = (100000 + CInt(Now.Ticks Mod 900000)).ToString
+                                 Dim sucNro = modFunciones.FuncUtiles.CerosAIzq(Sesion.Abrir().Sucursal.nro, 4, "0", True)
+                                 Dim ord As New orden With {.nro_orden = sucNro & "-00" & numero, .sucursal_id = Suc(), .fecha_hora = ClsMain.FechaHora}
+                                 ord.Insert(Sesion.Conn, trn)
+                                 ' A count with a line at position 3 already.
+                                 Dim inv As New inventario_deposito With {.deposito_id = dep.id}
+                                 inv.lst_InventarioDepositoProducto.Add(New inventario_deposito_producto With {.deposito_id = dep.id, .posicion = 3, .fisico = 1})
+
+                                 Dim nro = numero
+                                 Dim nuevas = ClsInventarioServicio.AgregarOrdenes(nro, inv, False)
+                                 Assert.Equal(ord.nro_orden, nro)
+                                 Dim linea = nuevas.Single
+                                 Assert.Equal(ord.id, linea.orden_id)
+                                 Assert.Equal(dep.id, linea.deposito_id)
+                                 Assert.Equal(4, linea.vOrden)
+                                 Assert.Equal("N", linea.EstadoFila)
+                                 Assert.Equal(2, inv.lst_InventarioDepositoProducto.Count)
+
+                                 ' Written with its sucursal, the same order is already in the count.
+                                 nro = Sesion.Abrir().Sucursal.nro & "-" & numero
+                                 Assert.Empty(ClsInventarioServicio.AgregarOrdenes(nro, inv, False))
+                                 Assert.Equal(ord.nro_orden, nro)
+                                 Assert.Equal(2, inv.lst_InventarioDepositoProducto.Count)
+                             End Sub)
+    End Sub
+
 End Class
