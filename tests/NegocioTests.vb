@@ -394,4 +394,27 @@ Public Class NegocioTests
                              End Sub)
     End Sub
 
+
+    <Fact>
+    Public Sub UnaOrdenSupervisadaSeFacturaSoloConSusTrabajosInformados()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cls = OrdenProductoNueva(trn)
+                                 Dim id = cls.Orden.id
+                                 cls.IniciarOrden()
+                                 cls.FinalizarOrden(New List(Of orden) From {Cargar(id)})
+                                 Dim admin As New usuario
+                                 admin.FillByusuario(Sesion.Abrir().Usuario.id, Sesion.Conn)
+                                 cls.SupervisarOrden(New List(Of orden) From {Cargar(id)}, admin)
+                                 Dim respuesta = ""
+                                 Assert.False(cls.sePuedeFacturar(Cargar(id), respuesta))
+                                 Assert.Equal("La orden aún tiene trabajos sin informar.", respuesta)
+                                 ' As FrmTrabajosUsuario reports who did the job.
+                                 Dim o = Cargar(id)
+                                 o.lst_OrdenTrabajo.Single.usuario_id = admin.id
+                                 cls.PersistirTrabajosOrden(o.lst_OrdenTrabajo)
+                                 respuesta = ""
+                                 Assert.True(cls.sePuedeFacturar(Cargar(id), respuesta), respuesta)
+                             End Sub)
+    End Sub
+
 End Class
