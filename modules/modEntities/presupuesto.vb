@@ -228,7 +228,7 @@ Partial Public Class presupuesto
 
     ''' <summary>A copy with copies of its lines and situations (ids kept; the caller clears them to make a new quote).</summary>
     Public Function CloneAll() As presupuesto
-        Dim c = DirectCast(Clone(), presupuesto)
+        Dim c = Clone()
         c.lstPresupuestoLinea = lstPresupuestoLinea.Select(Function(l)
                                                                  Dim cl = DirectCast(l.Clone(), presupuesto_linea)
                                                                  cl.Presupuesto = c
@@ -358,5 +358,10 @@ Partial Public Class presupuesto
     End Property
 
 #End Region
+
+    ''' <summary>A copy of the column values (typed, so that the screens' constructors taking a presupuesto are chosen).</summary>
+    Public Shadows Function Clone() As presupuesto
+        Return DirectCast(MyBase.Clone(), presupuesto)
+    End Function
 
 End Class
