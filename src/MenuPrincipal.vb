@@ -42,7 +42,7 @@ Public Class MenuPrincipal
     End Function
 
     Private Sub Abrir(f As Form)
-        f.Show()
+        If f IsNot Nothing Then f.Show()
     End Sub
 
 End Class
