@@ -35,6 +35,12 @@ Public Class MenuPrincipal
         ' Órdenes de producto
 
         ' Presupuestos, trabajos y precios
+        agregar("Presupuestos", Function() New FrmAdmPresupuestosProductos())
+        agregar("Trabajos, costos y precios", Function() New FrmTrabajo(ClsVariablesSesion.Instancia))
+        agregar("Buscar trabajos", Function() New DlgTrabajos())
+        agregar("Tipos de trabajos", Function() New FrmTrabajoCategoria())
+        agregar("Actualización de precios de trabajos", Function() New FrmActualizacionTrabajos())
+        agregar("Actualización de precios de trabajos por lista", Function() New FrmActualizacionTrabajosListaPrecios())
 
         ' Rubros e inventarios de servicio
 

@@ -17,8 +17,8 @@ Public Class ClsPermisos
     End Function
 
     ''' <summary>
-    ''' The form, ready to show where the session's usuario may open it (as a child of the
-    ''' program's main window when it is not modal). Where he may not, the form's own event code
+    ''' The form, ready to show where the session's usuario may open it (a window of its own: the
+    ''' callers show it modally, and Mono fails on a form taken back out of an MDI parent). Where he may not, the form's own event code
     ''' is dropped, and showing it only tells him so and gives DialogResult.Cancel.
     ''' </summary>
     Public Shared Function loadForm(frm As Form, Optional modal As Boolean = True) As Form
@@ -31,13 +31,11 @@ Public Class ClsPermisos
                                      frm.DialogResult = DialogResult.Cancel
                                      frm.Close()
                                  End Sub
-        ElseIf Not modal AndAlso Not frm.IsMdiContainer Then
-            frm.MdiParent = Application.OpenForms.OfType(Of Form).FirstOrDefault(Function(f) f.IsMdiContainer)
         End If
         Return frm
     End Function
 
-    ''' <summary>loadForm for a screen that opens inside the program's main window.</summary>
+    ''' <summary>loadForm for a screen its caller shows.</summary>
     Public Shared Function loadMForm(frm As Form) As Form
         Return loadForm(frm, False)
     End Function
