@@ -220,7 +220,7 @@ Public Class FrmActualizacionTrabajos
         End If
 
         bgsTrabajoPrecio.ResetBindings(False)
-        erpAdvertencia.Dispose()
+        erpAdvertencia.Clear()
     End Sub
 
     Protected Friend Overridable Sub btnBuscar_Click(sender As Object, e As EventArgs) Handles btnBuscar.Click
@@ -524,7 +524,7 @@ Public Class FrmActualizacionTrabajos
         gbxResultados.Enabled = False
         lblCantTrabajos.Text = ""
         gbxResultados.Text = "Modificar Trabajos"
-        ErrorProvider1.Dispose()
+        ErrorProvider1.Clear()
     End Sub
 
     Private Sub btnCerrar_Click(sender As Object, e As EventArgs) Handles btnCerrar.Click

@@ -223,7 +223,7 @@ Public Class FrmTrabajoCategoria
         ' BeforeSelect cancels every tree selection.
         Habilitar(False)
 
-        ErrorProvider1.Dispose()
+        ErrorProvider1.Clear()
 
         If Cls.TrabajoCategoria.id > 0 Then
             'Está modificando

@@ -45,9 +45,27 @@ Public Class ClsEstilo
                 dgv.DefaultCellStyle.SelectionBackColor = colores("colorSeleccion")
                 dgv.DefaultCellStyle.SelectionForeColor = Color.White
                 dgv.AlternatingRowsDefaultCellStyle.BackColor = colores("colorAlternado")
+                AddHandler dgv.DataSourceChanged, AddressOf EnlazarCuandoTengaLista
             End If
             Estilar(c)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Mono reads a grid's columns from its source once, when it is bound: a grid bound to a
+    ''' BindingSource that gets its list only later is bound again then, or its cells stay empty.
+    ''' </summary>
+    Private Shared Sub EnlazarCuandoTengaLista(sender As Object, e As EventArgs)
+        Dim dgv = CType(sender, DataGridView)
+        Dim bs = TryCast(dgv.DataSource, BindingSource)
+        If bs Is Nothing OrElse bs.DataSource IsNot Nothing Then Return
+        Dim enlazar As EventHandler = Nothing
+        enlazar = Sub()
+                      RemoveHandler bs.DataSourceChanged, enlazar
+                      dgv.DataSource = Nothing
+                      dgv.DataSource = bs
+                  End Sub
+        AddHandler bs.DataSourceChanged, enlazar
     End Sub
 
     ''' <summary>Sets the control's property (by name, any case) to the named colour.</summary>
