@@ -41,13 +41,6 @@ Partial Public Class lista_precio
         Return Lista(Of lista_precio)(filtro & "ORDER BY t.nombre", conn)
     End Function
 
-    ''' <summary>The lists that depend (directly) on this one.</summary>
-    Public ReadOnly Property vListasDependientes As List(Of lista_precio)
-        Get
-            Return Lista(Of lista_precio)("WHERE t.lista_precio_depende_id = @p0 ORDER BY t.nombre", Conexion, id)
-        End Get
-    End Property
-
     ''' <summary>
     ''' The list whose prices this one takes: following lista_precio_depende_id up to a list that
     ''' depends on none (itself when it depends on none). listas: where to look (Nothing = the database).
