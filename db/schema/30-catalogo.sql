@@ -233,3 +233,5 @@ INSERT INTO lista_precio (id, nombre) VALUES (1, 'GENERAL');
 INSERT INTO caracteristica (descripcion, tipo, activa) VALUES ('REEMPLAZARSE', 'TRABAJO.MARCA', 1), ('PRECIO MODIFICABLE', 'TRABAJO.MARCA', 1);
 -- The accounts the workshop entries post to (ClsServicios.ContableOrdenTaller).
 INSERT INTO cuenta (id, codigo, descripcion) VALUES (21100001, '2.1.1.00001', 'PROVEEDORES'), (62100001, '6.2.1.00001', 'INSUMOS'), (62100002, '6.2.1.00002', 'GASTO TALLER');
+-- The default price list is the start list GENERAL: saving a new job variation needs its row there.
+INSERT INTO parametro (nombre, valor, descripcion, sucursal_id, acceso, grupo) VALUES ('LISTA PRECIO DEFECTO', '1', 'Identificador de la lista de precios que se propone por defecto.', 0, 0, 'VENTA');
