@@ -177,3 +177,10 @@ INSERT INTO caracteristica (descripcion, tipo, adicionales) VALUES ('SMS ENVIADO
   ('LLAMADA DE AVISO: PENDIENTE', 'SITUACION ORDEN', ''), ('Controlar orden EN LOGISTICA.', 'CONTROL DE CALIDAD ORDEN', ''),
   ('Controlar orden RECIBIDA.', 'CONTROL DE CALIDAD ORDEN', ''), ('Motivo de Suspensión', 'SUSPENSION ORDEN', ''),
   ('RETORNO', 'CARACTERISTICA ORDEN', 'identificador=retorno');
+-- The sucursales a usuario works in (a usuario with no rows works in every one).
+CREATE TABLE usuario_sucursal (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  usuario_id INT NOT NULL DEFAULT 0,
+  sucursal_id INT NOT NULL DEFAULT 0,
+  UNIQUE KEY (usuario_id, sucursal_id)
+);

@@ -279,4 +279,45 @@ Partial Public Class ClsEnumerados
 
 #End Region
 
+#Region "Depósitos y usuarios de la sucursal"
+
+    Private _lst_Deposito As List(Of deposito)
+    ''' <summary>The active depositos of every sucursal.</summary>
+    Public Property lst_Deposito As List(Of deposito)
+        Get
+            If _lst_Deposito Is Nothing Then _lst_Deposito = EntidadBase.Lista(Of deposito)("WHERE t.activo = 1 ORDER BY t.nro_deposito", Conn)
+            Return _lst_Deposito
+        End Get
+        Set(value As List(Of deposito))
+            _lst_Deposito = value
+        End Set
+    End Property
+
+    Private _lst_DepositoSucursal As List(Of deposito)
+    ''' <summary>The active depositos of the session's sucursal.</summary>
+    Public Property lst_DepositoSucursal As List(Of deposito)
+        Get
+            If _lst_DepositoSucursal Is Nothing Then _lst_DepositoSucursal = lst_Deposito.FindAll(Function(d) d.sucursal_id = Instancia.Sucursal.id)
+            Return _lst_DepositoSucursal
+        End Get
+        Set(value As List(Of deposito))
+            _lst_DepositoSucursal = value
+        End Set
+    End Property
+
+    Private _lst_UsuariosSucursal As List(Of usuario)
+    ''' <summary>The active usuarios of the session's sucursal (a usuario without usuario_sucursal rows works in every one).</summary>
+    Public Property lst_UsuariosSucursal As List(Of usuario)
+        Get
+            If _lst_UsuariosSucursal Is Nothing Then _lst_UsuariosSucursal = EntidadBase.Lista(Of usuario)("WHERE t.activo = 1 AND (NOT EXISTS (SELECT 1 FROM usuario_sucursal us WHERE us.usuario_id = t.id) " &
+                "OR EXISTS (SELECT 1 FROM usuario_sucursal us WHERE us.usuario_id = t.id AND us.sucursal_id = @p0)) ORDER BY tp.apellido, tp.nombre", Conn, Instancia.Sucursal.id)
+            Return _lst_UsuariosSucursal
+        End Get
+        Set(value As List(Of usuario))
+            _lst_UsuariosSucursal = value
+        End Set
+    End Property
+
+#End Region
+
 End Class
