@@ -115,3 +115,11 @@ CREATE TABLE orden_extraordinaria (
 INSERT INTO caracteristica (descripcion, tipo, color) VALUES ('VENCIDA CLIENTE', 'VENCIMIENTO ORDEN', 'Red'),
   ('VENCE CLIENTE', 'VENCIMIENTO ORDEN', 'Orange'), ('VENCIDA TALLER', 'VENCIMIENTO ORDEN', 'Red'),
   ('VENCE TALLER', 'VENCIMIENTO ORDEN', 'Orange');
+-- Recorded states of equipment (equipo_estado_operacion.equipo_estado_id).
+CREATE TABLE equipo_estado (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  equipo_id INT NOT NULL DEFAULT 0,
+  fechahora DATETIME NULL,
+  observaciones TEXT NOT NULL DEFAULT '',
+  KEY (equipo_id)
+);

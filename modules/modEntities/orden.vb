@@ -535,12 +535,10 @@ Partial Public Class orden
         Return If(l Is Nothing, v_Estado, l.estado)
     End Function
 
-    ''' <summary>The sucursal where the order is (of its last line), or the workshop it was sent to.</summary>
+    ''' <summary>"T" when the last line is with a workshop, else "S" (in a sucursal).</summary>
     Public ReadOnly Property v_SucursalTaller As String
         Get
-            Dim ul = vUltimaLinea
-            If ul.proveedor_id > 0 AndAlso ul.estado = "ENVIADA" Then Return ul.Proveedor.razon_social
-            Return If(ul.sucursal_id = 0, Sucursal.nombre, ul.Sucursal.nombre)
+            Return If(vUltimaLinea.proveedor_id > 0, "T", "S")
         End Get
     End Property
 
@@ -705,6 +703,82 @@ Partial Public Class orden
             Return _vVehiculoEstado
         End Get
     End Property
+
+    Private _vEquipoEstado As equipo_estado
+    ''' <summary>The equipment state recorded with the order, else the last one of the equipment up to the order's day (an empty one when none).</summary>
+    Public ReadOnly Property vEquipoEstado As equipo_estado
+        Get
+            If _vEquipoEstado Is Nothing Then
+                If EquipoEstadoOrden.equipo_estado_id > 0 Then
+                    _vEquipoEstado = Uno(Of equipo_estado)(EquipoEstadoOrden.equipo_estado_id)
+                ElseIf equipo_id > 0 Then
+                    _vEquipoEstado = Lista(Of equipo_estado)("WHERE t.equipo_id = @p0 AND t.fechahora < @p1 ORDER BY t.fechahora DESC, t.id DESC LIMIT 1",
+                                                             Conexion, equipo_id, If(fecha_hora = Date.MinValue, ClsMain.FechaHora, fecha_hora).Date.AddDays(1)).FirstOrDefault
+                End If
+                If _vEquipoEstado Is Nothing Then _vEquipoEstado = New equipo_estado
+            End If
+            Return _vEquipoEstado
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' One row per group of equal jobs or products (same item, price, discount, description and
+    ''' voiding) with its quantity, amounts and the lines it stands for; sinAgrupar gives a row
+    ''' per line, soloVigentes leaves the voided ones out.
+    ''' </summary>
+    Public Function getSourceLineasOrden(sinAgrupar As Boolean, soloVigentes As Boolean) As List(Of LineaFuente)
+        Dim filas As New List(Of LineaFuente)
+        For Each ot In lst_OrdenTrabajo.FindAll(Function(x) x.EstadoFila <> "D" AndAlso Not (soloVigentes AndAlso x.vAnulado))
+            Dim f = If(sinAgrupar, Nothing, filas.Find(Function(r) r.lstOT.Count > 0 AndAlso r.OrdenTrabajo.trabajo_precio_id = ot.trabajo_precio_id AndAlso
+                r.precio = ot.precio_pactado AndAlso r.OrdenTrabajo.bonificacion_cliente = ot.bonificacion_cliente AndAlso
+                r.OrdenTrabajo.promocion_linea_cliente_id = ot.promocion_linea_cliente_id AndAlso r.OrdenTrabajo.usuario_id = ot.usuario_id AndAlso
+                r.vDescripcionCompleta = ot.v_trabajoObservacion AndAlso r.anulado = ot.anulado))
+            If f Is Nothing Then
+                f = New LineaFuente With {.OrdenTrabajo = ot, .codigo = ot.vCodTrabajo, .vDescripcionCompleta = ot.v_trabajoObservacion,
+                                          .precio = ot.precio_pactado, .anulado = ot.anulado, .vMotivoAnulacion = CStr(If(ot.getAdicional("anulado_motivo"), ""))}
+                filas.Add(f)
+            End If
+            f.lstOT.Add(ot)
+            f.cantidad += 1
+            f.vDescuentoMostrar += ot.bonificacion_cliente
+        Next
+        For Each op In lst_OrdenProducto_stk.FindAll(Function(x) x.EstadoFila <> "D" AndAlso x.tipo <> "PRODUCTO_STK" AndAlso Not (soloVigentes AndAlso x.vAnulado))
+            Dim f = If(sinAgrupar, Nothing, filas.Find(Function(r) r.lstOP.Count > 0 AndAlso r.OrdenProducto.producto_id = op.producto_id AndAlso
+                (op.producto_stk_id = 0) = (r.OrdenProducto.producto_stk_id = 0) AndAlso r.precio = op.precio_pactado AndAlso
+                r.OrdenProducto.promocion_linea_id = op.promocion_linea_id AndAlso r.vDescripcionCompleta = op.v_ProdDescripcion AndAlso r.anulado = op.anulado))
+            If f Is Nothing Then
+                f = New LineaFuente With {.OrdenProducto = op, .codigo = op.v_ProdCodBar, .vDescripcionCompleta = op.v_ProdDescripcion,
+                                          .precio = op.precio_pactado, .anulado = op.anulado, .vMotivoAnulacion = CStr(If(op.getAdicional("anulado_motivo"), ""))}
+                filas.Add(f)
+            End If
+            f.lstOP.Add(op)
+            f.cantidad += op.cantidad
+            f.vDescuentoMostrar += op.bonificacion
+        Next
+        Return filas
+    End Function
+
+    ''' <summary>A row of getSourceLineasOrden.</summary>
+    Public Class LineaFuente
+        Public Property cantidad As Decimal
+        Public Property codigo As String = ""
+        Public Property vDescripcionCompleta As String = ""
+        Public Property precio As Decimal
+        ''' <summary>The discount of all the row's units.</summary>
+        Public Property vDescuentoMostrar As Decimal
+        Public Property anulado As Date = orden_trabajo.SinAnular
+        Public Property vMotivoAnulacion As String = ""
+        Public Property OrdenTrabajo As New orden_trabajo
+        Public Property OrdenProducto As New orden_producto_stk
+        Public Property lstOT As New List(Of orden_trabajo)
+        Public Property lstOP As New List(Of orden_producto_stk)
+
+        Public ReadOnly Property vTotalLinea As Decimal
+            Get
+                Return precio * cantidad - vDescuentoMostrar
+            End Get
+        End Property
+    End Class
 
     ''' <summary>The price list of the order: that its lines were priced with, else the client's.</summary>
     Public ReadOnly Property vListaPrecio As lista_precio

@@ -291,6 +291,20 @@ Partial Public Class orden_linea
         End Get
     End Property
 
+    ''' <summary>The workshop of the line as named in its file (name and business name).</summary>
+    Public ReadOnly Property v_proveedorLegajo As String
+        Get
+            If proveedor_id = 0 Then Return ""
+            Return String.Join(" - ", {Proveedor.fnombre, Proveedor.razon_social}.Where(Function(x) Not String.IsNullOrWhiteSpace(x)).Distinct)
+        End Get
+    End Property
+
+    Public ReadOnly Property vSucursalDestino As String
+        Get
+            Return Sucursal.nombre
+        End Get
+    End Property
+
     ''' <summary>Where the order left from: the sending sucursal.</summary>
     Public ReadOnly Property vOrigen As String
         Get

@@ -282,6 +282,35 @@ Partial Public Class orden_trabajo
         End Get
     End Property
 
+    ''' <summary>The state of the order's equipment recorded with the order.</summary>
+    Public ReadOnly Property vOrdenEstadoEquipo As String
+        Get
+            Dim ee = Orden.vEquipoEstado
+            Return If(ee.id = 0, "", (ee.fechahora.ToShortDateString & " " & ee.observaciones).Trim)
+        End Get
+    End Property
+
+    ''' <summary>Marks the job in the grouped views: its ant is the marker itself when the job is voided.</summary>
+    Public Class MarcaGrupal
+        Public Property ant As MarcaGrupal
+
+        Public Shared Operator =(a As MarcaGrupal, b As MarcaGrupal) As Boolean
+            Return a Is b
+        End Operator
+
+        Public Shared Operator <>(a As MarcaGrupal, b As MarcaGrupal) As Boolean
+            Return a IsNot b
+        End Operator
+    End Class
+
+    Public ReadOnly Property id_Fecha_Hora_Orden_Producto_Stk_Estado_Grupal As MarcaGrupal
+        Get
+            Dim m As New MarcaGrupal
+            If vAnulado Then m.ant = m
+            Return m
+        End Get
+    End Property
+
     Public ReadOnly Property vOrdenFechaHora As Date
         Get
             Return Orden.fecha_hora
