@@ -67,6 +67,13 @@ Public Class CatalogoTests
                                  Dim dep = base.getVariacionAsociada(dependiente.id)
                                  Assert.Equal(copia.id, dep.id)
                                  Assert.Equal(220D, dep.precio)
+                                 ' Its own row (as the new-variation fan-out leaves it, margin 0) is priced from the base list too.
+                                 Dim propia As trabajo_precio = copia.Clone
+                                 propia.lista_precio_id = dependiente.id
+                                 propia.precio_vta = 0
+                                 propia.Insert(Sesion.Conn, trn)
+                                 Assert.Equal(220D, propia.precio)
+                                 Assert.Equal(propia.id, base.getVariacionAsociada(dependiente.id).id)
                              End Sub)
     End Sub
 

@@ -113,14 +113,29 @@ Partial Public Class trabajo_precio
         End Get
     End Property
 
-    ''' <summary>The sale price in its list: a list that depends on another adds its percentage to the row's price.</summary>
+    ''' <summary>
+    ''' The sale price in its list. A list that depends on another has no prices of its own: it takes
+    ''' the price of this variation's copy in the base list (this row itself where it is that copy)
+    ''' plus the list's percentage.
+    ''' </summary>
     Public ReadOnly Property precio As Decimal
         Get
             Dim lp = ListaPrecio
-            If lp.lista_precio_depende_id <> 0 AndAlso lp.porcentaje <> 0 Then Return Math.Round(vPrecioPropio * (1 + lp.porcentaje / 100), 2)
-            Return vPrecioPropio
+            If lp.lista_precio_depende_id = 0 Then Return vPrecioPropio
+            Return Math.Round(vFuentePrecio(lp).vPrecioPropio * (1 + lp.porcentaje / 100), 2)
         End Get
     End Property
+
+    Private _fuentePrecio As trabajo_precio
+    Private Function vFuentePrecio(lp As lista_precio) As trabajo_precio
+        Dim baseId = lp.vListaPrecioDependeBase(Nothing, Nothing).id
+        If _fuentePrecio Is Nothing OrElse _fuentePrecio.lista_precio_id <> baseId Then
+            Dim copia = Lista(Of trabajo_precio)("WHERE (t.id = @p0 OR t.trabajo_precio_base_id = @p0) AND t.lista_precio_id = @p1 ORDER BY t.id LIMIT 1", Conexion, vIdGrupo, baseId).FirstOrDefault
+            If copia Is Nothing OrElse copia.id = id Then Return Me
+            _fuentePrecio = copia
+        End If
+        Return _fuentePrecio
+    End Function
 
     Public ReadOnly Property vBaja As Boolean
         Get
