@@ -30,7 +30,7 @@ Partial Public Class presupuesto_linea
         End Get
         Set(value As presupuesto)
             _Presupuesto = value
-            If value IsNot Nothing AndAlso value.id <> 0 Then presupuesto_id = value.id
+            If value IsNot Nothing Then presupuesto_id = value.id
         End Set
     End Property
 
