@@ -25,8 +25,8 @@ Partial Public Class salutacion
     ''' The active ORDEN DE TRABAJO template for the order's state (one made for that state before
     ''' one for any state); Nothing where there is none.
     ''' </summary>
-    Public Shared Function getPlantillaParaOrden(orden As Object) As salutacion
-        Dim estado As String = If(CStr(orden.v_Estado), "")
+    Public Shared Function getPlantillaParaOrden(orden As orden) As salutacion
+        Dim estado As String = If(orden.v_Estado, "")
         Return ClsEnumerados.Instancia.lstSalutacionPlantillaActiva.
             Where(Function(s) s.Salutacion_categoria.vTipoAdic = "ORDEN DE TRABAJO" AndAlso (s.estado_orden = "" OrElse s.estado_orden.Equals(estado, StringComparison.OrdinalIgnoreCase))).
             OrderBy(Function(s) If(s.estado_orden = "", 1, 0)).ThenBy(Function(s) s.id).FirstOrDefault
