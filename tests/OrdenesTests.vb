@@ -102,6 +102,10 @@ Public Class OrdenesTests
                                  Call New orden_linea With {.estado = "RECIBIDA", .sucursal_id = a.id, .nro_comprobante = 1, .fechahora = ClsMain.FechaHora}.Insert(Sesion.Conn, trn)
                                  Assert.Equal(2, orden_linea.nuevoNroRecepcion(a.id, Sesion.Conn))
                                  Assert.Equal(3, orden_linea.nuevoNroEnvio(a.id, Sesion.Conn))
+                                 ' Order numbers run per sucursal too, after its "SSSS-" prefix.
+                                 Call New orden With {.nro_orden = "0901-00000041", .sucursal_id = a.id}.Insert(Sesion.Conn, trn)
+                                 Assert.Equal(42, New orden With {.sucursal_id = a.id}.ReturnLastNro(0))
+                                 Assert.Equal(1, New orden With {.sucursal_id = b.id}.ReturnLastNro(0))
                              End Sub)
     End Sub
 

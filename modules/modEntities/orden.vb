@@ -64,10 +64,13 @@ Partial Public Class orden
         Cargar("WHERE t.nro_orden = @p0 ORDER BY t.id DESC LIMIT 1", conn, nro)
     End Sub
 
-    ''' <summary>The last number part (after the dash) used by the orders of this order's sucursal.</summary>
+    ''' <summary>
+    ''' The next number (the part after the dash of "SSSS-NNNNNNNN") of this order's sucursal (the
+    ''' session's while none), plus incremento.
+    ''' </summary>
     Public Function ReturnLastNro(incremento As Integer) As Integer
-        Dim suc = If(sucursal_id = 0, ClsVariablesSesion.Instancia.Sucursal.id, sucursal_id)
-        Dim v = Escalar("SELECT MAX(CAST(SUBSTRING_INDEX(nro_orden, '-', -1) AS UNSIGNED)) FROM orden WHERE sucursal_id = @p0", Conexion, suc)
+        Dim suc = If(sucursal_id = 0, ClsVariablesSesion.Instancia.Sucursal, Sucursal)
+        Dim v = Escalar("SELECT MAX(CAST(SUBSTRING_INDEX(nro_orden, '-', -1) AS UNSIGNED)) FROM orden WHERE nro_orden LIKE @p0", Conexion, suc.nro.ToString("0000") & "-%")
         Return If(v Is Nothing, 0, CInt(v)) + 1 + incremento
     End Function
 
@@ -380,7 +383,7 @@ Partial Public Class orden
     Public Property lst_OrdenLinea As List(Of orden_linea)
         Get
             If _lst_OrdenLinea Is Nothing Then
-                _lst_OrdenLinea = Lista(Of orden_linea)("WHERE t.orden_id = @p0 ORDER BY t.fechahora, t.id", Conexion, id)
+                _lst_OrdenLinea = If(id = 0, New List(Of orden_linea), Lista(Of orden_linea)("WHERE t.orden_id = @p0 ORDER BY t.fechahora, t.id", Conexion, id))
                 _lst_OrdenLinea.ForEach(Sub(x) x.Orden = Me)
             End If
             Return _lst_OrdenLinea
@@ -394,7 +397,7 @@ Partial Public Class orden
     Public Property lst_OrdenTrabajo As List(Of orden_trabajo)
         Get
             If _lst_OrdenTrabajo Is Nothing Then
-                _lst_OrdenTrabajo = Muchos(Of orden_trabajo)("orden_id", id)
+                _lst_OrdenTrabajo = If(id = 0, New List(Of orden_trabajo), Muchos(Of orden_trabajo)("orden_id", id))
                 _lst_OrdenTrabajo.ForEach(Sub(x) x.Orden = Me)
             End If
             Return _lst_OrdenTrabajo
@@ -407,7 +410,7 @@ Partial Public Class orden
     Private _lst_OrdenMaterial As List(Of orden_material)
     Public Property lst_OrdenMaterial As List(Of orden_material)
         Get
-            If _lst_OrdenMaterial Is Nothing Then _lst_OrdenMaterial = Muchos(Of orden_material)("orden_id", id)
+            If _lst_OrdenMaterial Is Nothing Then _lst_OrdenMaterial = If(id = 0, New List(Of orden_material), Muchos(Of orden_material)("orden_id", id))
             Return _lst_OrdenMaterial
         End Get
         Set(value As List(Of orden_material))
@@ -419,7 +422,7 @@ Partial Public Class orden
     Public Property lst_OrdenProducto_stk As List(Of orden_producto_stk)
         Get
             If _lst_OrdenProducto_stk Is Nothing Then
-                _lst_OrdenProducto_stk = Muchos(Of orden_producto_stk)("orden_id", id)
+                _lst_OrdenProducto_stk = If(id = 0, New List(Of orden_producto_stk), Muchos(Of orden_producto_stk)("orden_id", id))
                 _lst_OrdenProducto_stk.ForEach(Sub(x) x.Orden = Me)
             End If
             Return _lst_OrdenProducto_stk
@@ -432,7 +435,7 @@ Partial Public Class orden
     Private _lst_OrdenFornitura As List(Of orden_fornitura)
     Public Property lst_OrdenFornitura As List(Of orden_fornitura)
         Get
-            If _lst_OrdenFornitura Is Nothing Then _lst_OrdenFornitura = Muchos(Of orden_fornitura)("orden_id", id)
+            If _lst_OrdenFornitura Is Nothing Then _lst_OrdenFornitura = If(id = 0, New List(Of orden_fornitura), Muchos(Of orden_fornitura)("orden_id", id))
             Return _lst_OrdenFornitura
         End Get
         Set(value As List(Of orden_fornitura))
@@ -444,7 +447,7 @@ Partial Public Class orden
     Public Property lst_OrdenCaracteristica As List(Of orden_caracteristica)
         Get
             If _lst_OrdenCaracteristica Is Nothing Then
-                _lst_OrdenCaracteristica = Muchos(Of orden_caracteristica)("orden_id", id)
+                _lst_OrdenCaracteristica = If(id = 0, New List(Of orden_caracteristica), Muchos(Of orden_caracteristica)("orden_id", id))
                 _lst_OrdenCaracteristica.ForEach(Sub(x) x.Orden = Me)
             End If
             Return _lst_OrdenCaracteristica
@@ -651,6 +654,40 @@ Partial Public Class orden
         End Get
     End Property
 
+    Public ReadOnly Property vSucursal As String
+        Get
+            Return Sucursal.nombre
+        End Get
+    End Property
+
+    Public ReadOnly Property vClienteSucursal As String
+        Get
+            Return If(cliente_sucursal_id = 0, "", ClienteSucursal.nombre)
+        End Get
+    End Property
+
+    ''' <summary>What the order is about: the vehicle, else the equipment, else the client's product.</summary>
+    Public ReadOnly Property vProductoClienteFullStr As String
+        Get
+            If vehiculo_id > 0 Then Return vVehiculo
+            If equipo_id > 0 Then Return vEquipo
+            Return v_Productos
+        End Get
+    End Property
+
+    Public ReadOnly Property vListaPrecioNombre As String
+        Get
+            Return vListaPrecio.nombre
+        End Get
+    End Property
+
+    ''' <summary>Whether a sale invoice (not annulled) to the client bills the order.</summary>
+    Public ReadOnly Property v_Pagada As Boolean
+        Get
+            Return lst_FacturaLinea.Exists(Function(fl) fl.Factura.tipo_factura = "VENTA" AndAlso Not fl.Factura.anulado AndAlso fl.Factura.entidad_id = cliente_id)
+        End Get
+    End Property
+
     Public ReadOnly Property vVehiculo As String
         Get
             Return If(vehiculo_id = 0, "", Vehiculo.vChapaMarcaModelo)
@@ -772,6 +809,21 @@ Partial Public Class orden
         Public Property OrdenProducto As New orden_producto_stk
         Public Property lstOT As New List(Of orden_trabajo)
         Public Property lstOP As New List(Of orden_producto_stk)
+
+        ''' <summary>The quotes the row's lines came from.</summary>
+        Public ReadOnly Property vNroPresupuesto As String
+            Get
+                Dim lineas = lstOT.Where(Function(x) x.presupuesto_linea_id > 0).Select(Function(x) x.PresupuestoLinea).Concat(lstOP.Where(Function(x) x.presupuesto_linea_id > 0).Select(Function(x) x.PresupuestoLinea))
+                Return String.Join(", ", lineas.Select(Function(pl) pl.Presupuesto.nro_presupuesto).Distinct)
+            End Get
+        End Property
+
+        ''' <summary>The mechanics responsible for the row's jobs.</summary>
+        Public ReadOnly Property vUsuarios As String
+            Get
+                Return String.Join(", ", lstOT.Select(Function(x) x.vUsuario).Where(Function(u) u <> "").Distinct)
+            End Get
+        End Property
 
         Public ReadOnly Property vTotalLinea As Decimal
             Get

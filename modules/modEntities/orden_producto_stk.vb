@@ -219,6 +219,18 @@ Partial Public Class orden_producto_stk
         End Get
     End Property
 
+    Public ReadOnly Property v_OrdenNro As String
+        Get
+            Return Orden.nro_orden
+        End Get
+    End Property
+
+    Public ReadOnly Property v_OrdenFecha As Date
+        Get
+            Return Orden.fecha_hora
+        End Get
+    End Property
+
     Public ReadOnly Property vPromocionImp As Decimal
         Get
             Return bonificacion
