@@ -1,4 +1,4 @@
-''' <summary>The business classes (ClsServicios, ClsOrdenesTrabajo, ClsInventarioServicio) as the screens call them.</summary>
+''' <summary>The business classes (ClsServicios, ClsOrdenProducto, ClsInventarioServicio) as the screens call them.</summary>
 Public Class NegocioTests
 
     Private Shared Function Suc() As Integer
