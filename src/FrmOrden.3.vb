@@ -333,9 +333,8 @@ Partial Public Class FrmOrden
             If .OrdenMaterial.orden_id = 0 Then
                 .Orden.lst_OrdenMaterial.Remove(.OrdenMaterial)
             Else
-                ' The order-level list is checked by material_id, not the material's own
-                ' lstOrdenExtraordinaria.
-                If .Orden.v_lstOrdenExtraordinaria.Exists(Function(o) o.material_id = .OrdenMaterial.id) Then
+                ' The order-level list is checked, not the material's own lstOrdenExtraordinaria.
+                If .Orden.v_lstOrdenExtraordinaria.Exists(Function(o) o.orden_material_id = .OrdenMaterial.id) Then
                     If MessageBox.Show("El material fue enviado a un taller. ¿Desea quitarlo de todos modos?", "Atención",
                       MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = DialogResult.No Then
                         Exit Sub
