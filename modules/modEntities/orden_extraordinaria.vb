@@ -52,13 +52,6 @@ Partial Public Class orden_extraordinaria
         End Get
     End Property
 
-    ''' <summary>The material of the order material (0 for a job).</summary>
-    Public ReadOnly Property material_id As Integer
-        Get
-            Return If(orden_material_id = 0, 0, Orden_material.material_id)
-        End Get
-    End Property
-
     Public ReadOnly Property trabajo_modelo_id As Integer
         Get
             Return If(orden_trabajo_id = 0, 0, Orden_trabajo.trabajo_modelo_id)
