@@ -166,6 +166,7 @@ Public Class FrmTratarOrden
         If refrescar AndAlso (Not cbxSucursal.Visible Or (nuevoEst = "RECIBIDA" And cls.Sucursal.id > 0)) Then
             Dim lst_deposito As New List(Of deposito)
             lst_deposito = cls.DepositosSegunEstado(nuevoEst, cls.Entidad, 0)
+            depositos = lst_deposito
             If lst_deposito IsNot Nothing AndAlso lst_deposito.Count > 0 Then
                 For Each orden In cls.lst_Orden
                     ' cls.Orden is kept in step with the loop before DepositoPorDefecto is called.
@@ -258,6 +259,7 @@ Public Class FrmTratarOrden
                     End If
 
                 End If
+                If Not ElegirDeposito() Then Return
 
             End With
 

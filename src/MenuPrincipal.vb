@@ -31,6 +31,12 @@ Public Class MenuPrincipal
         Dim lst As New List(Of KeyValuePair(Of String, Func(Of Form)))
         Dim agregar = Sub(texto As String, crear As Func(Of Form)) lst.Add(New KeyValuePair(Of String, Func(Of Form))(texto, crear))
         ' Órdenes de trabajo
+        agregar("Órdenes de trabajo", Function() New FrmAdmOrdenesTrabajo())
+        agregar("Órdenes de trabajo de un taller", Function() FrmAdmOrdenesTrabajo.DeTaller())
+        agregar("Órdenes de trabajo de un cliente", Function() FrmAdmOrdenesTrabajo.DeCliente())
+        agregar("Buscar órdenes de trabajo", Function() New DlgOrdenes())
+        agregar("Envíos de órdenes de trabajo", Function() New FrmAdmEnviosOT())
+        agregar("Fornituras", Function() New DlgFornituras())
 
         ' Órdenes de producto
 
@@ -42,7 +48,7 @@ Public Class MenuPrincipal
     End Function
 
     Private Sub Abrir(f As Form)
-        f.Show()
+        If f IsNot Nothing Then f.Show()
     End Sub
 
 End Class
