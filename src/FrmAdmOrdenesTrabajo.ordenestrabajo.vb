@@ -1,7 +1,6 @@
 ''' <summary>
-''' The handlers of the controls whose enable logic the other files hold: a new order of the
-''' customer, its deposit and pre-invoice, the quick service; and the workshop view's works and
-''' materials to invoice.
+''' The views the menu opens after a pick, and the handlers of the controls whose enable logic
+''' the other files hold: the customer's deposit and pre-invoice, the quick service.
 ''' </summary>
 Partial Public Class FrmAdmOrdenesTrabajo
 
@@ -19,12 +18,6 @@ Partial Public Class FrmAdmOrdenesTrabajo
         If dlg.ShowDialog <> DialogResult.OK Then Return Nothing
         Return New FrmAdmOrdenesTrabajo(CType(dlg.Tag, cliente))
     End Function
-
-    Private Sub btnNuevaOrden_Click(sender As Object, e As EventArgs) Handles btnNuevaOrden.Click
-        Dim frm As Form = modPermisos.ClsPermisos.loadForm(New FrmOrden(Cls.Cliente), True)
-        frm.MdiParent = Nothing
-        If frm.ShowDialog = DialogResult.OK Then BuscarOrdenes(Nothing, Nothing)
-    End Sub
 
     ''' <summary>Señar: a deposit; Prefactura: a pre-invoice of the order, for its customer or another one picked.</summary>
     Private Sub btnPrefactura_Cli_Click(sender As Object, e As EventArgs) Handles btnSeniarOrden_Cli.Click, btnPrefactura_Cli.Click, btnPrefacturaOtraEnt_Cli.Click
@@ -53,16 +46,6 @@ Partial Public Class FrmAdmOrdenesTrabajo
             End Try
             BuscarOrdenes(Nothing, Nothing)
         End If
-    End Sub
-
-    Private Sub AgregarTrabajosAFacturar(sender As Object, e As EventArgs) Handles MyBase.Load
-        cmsOrdenes_Prov.Items.Add("Trabajos y Materiales a Facturar", Nothing, AddressOf VerTrabajosMateriales)
-    End Sub
-
-    ''' <summary>The works and materials of the order received from the workshop and not yet invoiced.</summary>
-    Private Sub VerTrabajosMateriales(sender As Object, e As EventArgs)
-        Dim frm As New DlgTrabajosMateriales(Cls.Orden, Cls.Proveedor)
-        frm.ShowDialog(Me)
     End Sub
 
 End Class
