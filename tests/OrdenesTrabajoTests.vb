@@ -1,0 +1,279 @@
+Imports System.Reflection
+
+''' <summary>The work-order screens (FrmAdmOrdenesTrabajo, FrmOrden, FrmTratarOrden and their dialogs) as the menu opens them.</summary>
+Public Class OrdenesTrabajoTests
+
+    Private Shared Function Suc() As Integer
+        Return Sesion.Abrir().Sucursal.id
+    End Function
+
+    Private Shared Function Invocar(obj As Object, metodo As String, ParamArray args() As Object) As Object
+        Return obj.GetType.GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(obj, args)
+    End Function
+
+    Private Shared Function Campo(obj As Object, nombre As String) As Object
+        Return obj.GetType.GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(obj)
+    End Function
+
+    Private Shared Function Hallar(Of T As Control)(frm As Form, nombre As String) As T
+        Return CType(frm.Controls.Find(nombre, True).Single, T)
+    End Function
+
+    ''' <summary>Sets a global parameter (sucursal 0), as an administrator does.</summary>
+    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction)
+        Using cmd As New MySqlCommand("DELETE FROM parametro WHERE nombre = @n AND sucursal_id = @s", Sesion.Conn, trn)
+            cmd.Parameters.AddWithValue("@n", nombre)
+            cmd.Parameters.AddWithValue("@s", 0)
+            cmd.ExecuteNonQuery()
+        End Using
+        Call New parametro With {.nombre = nombre, .valor = valor}.Insert(Sesion.Conn, trn)
+    End Sub
+
+    Private Shared Function Cargar(id As Integer) As orden
+        Dim o As New orden
+        o.FillByorden(id, Sesion.Conn)
+        Return o
+    End Function
+
+    ''' <summary>A new order of a new client for the client's own item (with one job where conTrabajo), saved as FrmOrden saves it.</summary>
+    Private Shared Function OrdenNueva(trn As MySqlTransaction, Optional conTrabajo As Boolean = True) As ClsServicios
+        Dim dep As New deposito With {.nombre = "OT " & Guid.NewGuid.ToString("N").Substring(0, 6), .sucursal_id = Suc()}
+        dep.Insert(Sesion.Conn, trn)
+        Dim cli As New cliente With {.nombre = "Eva", .apellido = "Taller"}
+        cli.Insert(Sesion.Conn, trn)
+        Dim cls As New ClsServicios
+        With cls.Orden
+            .EstadoFila = "N"
+            .Cliente = cli
+            .cliente_id = cli.id
+            .sucursal_id = Suc()
+            .nro_orden = "T-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+            .fecha_hora = ClsMain.FechaHora
+        End With
+        cls.Deposito = dep
+        With cls.Orden_producto_stk
+            .Producto_stk.Producto = New producto With {.descripcion = "Reloj del cliente", .externo = True}
+            .Producto_stk.DatosFromProducto()
+            .EstadoFila = "N"
+            .tipo = "PRODUCTO_STK"
+        End With
+        cls.Orden.lst_OrdenProducto_stk.Add(cls.Orden_producto_stk)
+        If conTrabajo Then
+            Dim t As New trabajo With {.trabajo = "Cambio de pila"}
+            t.Insert(Sesion.Conn, trn)
+            Dim tp As New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .costo = 100, .utilidad = 50}
+            tp.Insert(Sesion.Conn, trn)
+            cls.Orden.lst_OrdenTrabajo.Add(New orden_trabajo With {.Trabajo_precio = tp, .trabajo_precio_id = tp.id, .costo_pactado = tp.costo, .precio_pactado = tp.precio, .EstadoFila = "N"})
+        End If
+        Dim com As New modComunicacion.ClsComunicacion
+        With cls.OrdenLinea.Comunicacion_Linea
+            .observaciones = "Alta de la orden"
+            .Comunicacion.comunicacion_cat_id = com.getCategoriaId("ORDEN DE TRABAJO", "CLIENTE")
+            .motivo_id = com.getMotivoId("INGRESADA", "ORDEN DE TRABAJO")
+            .Comunicacion.EstadoFila = "N"
+            .Comunicacion.Entidad = cli.Entidad
+            .Comunicacion.entidad_id = cli.entidad_id
+        End With
+        com.Comunicacion_linea = cls.OrdenLinea.Comunicacion_Linea
+        com.PersistirComunicacion(0)
+        cls.OrdenLinea.comunicacion_linea_id = com.Comunicacion_linea.id
+        cls.PersistirOrden(False, cls.Orden.fecha_hora)
+        Return cls
+    End Function
+
+    ''' <summary>FrmTratarOrden as FrmAdmOrdenesTrabajo opens it, loaded (not shown): the orders it offers.</summary>
+    Private Shared Function Tratar(estado As String) As FrmTratarOrden
+        Dim frm As New FrmTratarOrden(estado, Nothing)
+        Invocar(frm, "FrmTratarOrden_Load", frm, EventArgs.Empty)
+        Return frm
+    End Function
+
+    Private Shared Function Ofrecidas(frm As FrmTratarOrden) As List(Of orden)
+        Return CType(Campo(frm, "bgsOrdenes"), BindingSource).List.Cast(Of orden).ToList
+    End Function
+
+    <Fact>
+    Public Sub ElMenuAbreLasPantallasDeOrdenesDeTrabajo()
+        Sesion.Abrir()
+        Dim taller As New proveedor With {.razon_social = "Taller Menu", .fnombre = "Taller Menu"}
+        Dim cli As New cliente With {.nombre = "Ana", .apellido = "Menu"}
+        Sesion.EnTransaccion(Sub(trn)
+                                 taller.Insert(Sesion.Conn, trn)
+                                 cli.Insert(Sesion.Conn, trn)
+                                 Dim entradas = MenuPrincipal.Entradas.Where(Function(x) {"Órdenes de trabajo", "Buscar órdenes de trabajo", "Envíos de órdenes de trabajo", "Fornituras"}.Contains(x.Key)).ToList
+                                 Assert.Equal(4, entradas.Count)
+                                 Dim forms = entradas.Select(Function(x) x.Value.Invoke).ToList
+                                 ' What DeTaller and DeCliente open once the user picks.
+                                 forms.Add(New FrmAdmOrdenesTrabajo(taller))
+                                 forms.Add(New FrmAdmOrdenesTrabajo(cli))
+                                 For Each f In forms
+                                     f.Show()
+                                     Application.DoEvents()
+                                     Assert.True(f.Visible)
+                                     f.Close()
+                                 Next
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaVistaGeneralListaLasOrdenesIngresadas()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim nro = OrdenNueva(trn).Orden.nro_orden
+                                 Dim f As New FrmAdmOrdenesTrabajo
+                                 f.Show()
+                                 Invocar(f, "lklEstadoOrden_LinkClicked", Hallar(Of LinkLabel)(f, "lklIngresada"), Nothing)
+                                 Dim grilla = Hallar(Of DataGridView)(f, "dgvOrdenes")
+                                 Assert.Contains(nro, grilla.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, orden).nro_orden))
+                                 f.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EnviarALogisticaTomaLasOrdenesDeFrmTratarOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim id = OrdenNueva(trn).Orden.id
+                                 Dim frm = Tratar("EN LOGISTICA")
+                                 Dim bgs = CType(Campo(frm, "bgsOrdenes"), BindingSource)
+                                 bgs.Position = Ofrecidas(frm).FindIndex(Function(o) o.id = id)
+                                 Invocar(frm, "AgregarOrden", Nothing, Nothing)
+                                 Invocar(frm, "BtnAceptarClick", Nothing, Nothing)
+                                 Dim lst = CType(frm.Tag, IList).Cast(Of orden).ToList
+                                 Assert.Equal(id, lst.Single.id)
+                                 ' What ClsOrdenesTrabajo.OrdenesALogistica does for each order, on this transaction.
+                                 Dim s As New ClsServicios With {.lst_Orden = lst}
+                                 For Each o In s.lst_Orden
+                                     s.Orden = o
+                                     s.PersistirOrden(False, Date.MinValue)
+                                     s.CambiarEstadoOrden("EN LOGISTICA", False, Nothing, Nothing)
+                                 Next
+                                 Assert.Equal("EN LOGISTICA", Cargar(id).v_Estado)
+                                 Assert.DoesNotContain(id, Ofrecidas(Tratar("EN LOGISTICA")).Select(Function(o) o.id))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FrmTratarOrdenNoOfreceLaOrdenDeOtraSucursal()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim otra As New sucursal With {.nombre = "Otra", .nro = 99}
+                                 otra.Insert(Sesion.Conn, trn)
+                                 Dim aqui = OrdenNueva(trn).Orden.id
+                                 Dim alla = Cargar(OrdenNueva(trn).Orden.id)
+                                 ' The order's last line is at the other sucursal (sent there).
+                                 Dim linea = alla.vUltimaLinea
+                                 linea.sucursal_id = otra.id
+                                 linea.Update(Sesion.Conn, trn)
+                                 Dim ids = Ofrecidas(Tratar("EN LOGISTICA")).Select(Function(o) o.id).ToList
+                                 Assert.Contains(aqui, ids)
+                                 Assert.DoesNotContain(alla.id, ids)
+                                 Assert.False(Cargar(alla.id).TransicionPermitida("EN LOGISTICA", 0, 0))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FrmTratarOrdenNoOfreceUnaOrdenQueNoEstaEnCondiciones()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim ingresada = OrdenNueva(trn).Orden.id
+                                 Dim suspendida = OrdenNueva(trn).Orden
+                                 suspendida.anulado = True
+                                 suspendida.Update(Sesion.Conn, trn)
+                                 ' An order just entered is not yet to be delivered, nor received from a workshop.
+                                 Assert.DoesNotContain(ingresada, Ofrecidas(Tratar("ENTREGADA")).Select(Function(o) o.id))
+                                 Assert.DoesNotContain(ingresada, Ofrecidas(Tratar("RECIBIDA")).Select(Function(o) o.id))
+                                 ' A suspended order is offered for nothing.
+                                 Assert.DoesNotContain(suspendida.id, Ofrecidas(Tratar("EN LOGISTICA")).Select(Function(o) o.id))
+                                 Assert.Contains(ingresada, Ofrecidas(Tratar("EN LOGISTICA")).Select(Function(o) o.id))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SinLaAutorizacionUnUsuarioNoEnviaOrdenesALogistica()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim usu As New usuario With {.login = "ot" & Guid.NewGuid.ToString("N").Substring(0, 8), .nombre = "Sin", .apellido = "Permiso"}
+                                 usu.Insert(Sesion.Conn, trn)
+                                 ' The lookup the state change asks first (it creates the authorisation where missing).
+                                 Assert.False(usuario_autorizado.TieneAutorizacion("ENVIAR ORDEN A LOGISTICA", "", usu.id))
+                                 Using cmd As New MySqlCommand("INSERT INTO usuario_permiso (usuario_id, permiso_id) SELECT @u, id FROM permiso WHERE nombre = @n", Sesion.Conn, trn)
+                                     cmd.Parameters.AddWithValue("@u", usu.id)
+                                     cmd.Parameters.AddWithValue("@n", "ENVIAR ORDEN A LOGISTICA")
+                                     cmd.ExecuteNonQuery()
+                                 End Using
+                                 Assert.True(usuario_autorizado.TieneAutorizacion("ENVIAR ORDEN A LOGISTICA", "", usu.id))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ParaAsignarTrabajosSeOfrecenLosMecanicos()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim rol As New rol With {.nombre = "MECANICO OT"}
+                                 rol.Insert(Sesion.Conn, trn)
+                                 Parametro("ROL MECANICO", CStr(rol.id), trn)
+                                 Dim mecanico As New usuario With {.login = "m" & Guid.NewGuid.ToString("N").Substring(0, 8), .nombre = "Mario", .apellido = "Mecanico"}
+                                 mecanico.Insert(Sesion.Conn, trn)
+                                 Call New usuario_rol With {.usuario_id = mecanico.id, .rol_id = rol.id}.Insert(Sesion.Conn, trn)
+                                 With ClsEnumerados.Instancia
+                                     .Roles = Nothing : .Usuario_Roles = Nothing : .lst_Usuario = Nothing
+                                 End With
+                                 Try
+                                     Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                     Dim frm As New FrmTrabajosUsuario(o)
+                                     frm.Show()
+                                     Dim cbx = Hallar(Of ComboBox)(frm, "cbxUsuario")
+                                     Assert.Equal({mecanico.id}, CType(cbx.DataSource, List(Of usuario)).Select(Function(u) u.id))
+                                     frm.Close()
+                                 Finally
+                                     With ClsEnumerados.Instancia
+                                         .Roles = Nothing : .Usuario_Roles = Nothing : .lst_Usuario = Nothing
+                                     End With
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RegistrarOperacionManualLaEscribeEnElLog()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = OrdenNueva(trn).Orden
+                                 Dim frm As New FrmLog(o)
+                                 frm.Registrar("Se cambió la malla")
+                                 Assert.Equal(DialogResult.OK, frm.DialogResult)
+                                 Dim leido = EntidadBase.Lista(Of log)("WHERE t.id = @p0", Sesion.Conn, CType(frm.Tag, log).id).Single
+                                 Assert.Equal("OPERACION MANUAL", leido.accion)
+                                 Assert.Equal(o.id, leido.registro_id)
+                                 Assert.Equal("Se cambió la malla", leido.log)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BuscarOrdenesLaHallaPorSuNumero()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = OrdenNueva(trn).Orden
+                                 ' What DlgOrdenes' Buscar asks, by number and date of entry.
+                                 Dim s As New ClsServicios
+                                 s.FindOrdenes(o.nro_orden, "", "O", ClsMain.FechaHoy, ClsMain.FechaHoy)
+                                 Assert.Equal(o.id, s.lst_Orden.Single.id)
+                                 Assert.Equal(1, s.lst_Orden.Single.lst_OrdenTrabajo.Count)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LosEnviosATallerSeListanConSuRecepcion()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim taller As New proveedor With {.razon_social = "Taller Envios", .fnombre = "Taller Envios"}
+                                 taller.Insert(Sesion.Conn, trn)
+                                 Dim id = OrdenNueva(trn).Orden.id
+                                 For Each estado In {"ENVIADA", "RECIBIDA"}
+                                     Dim s As New ClsServicios With {.Proveedor = taller, .Orden = Cargar(id)}
+                                     Assert.True(If(estado = "ENVIADA", s.AdecuarEnvio(), s.AdecuarRecepcion()))
+                                     s.Orden.v_Deposito = s.Orden.v_Deposito
+                                     s.PersistirOrden(False, Date.MinValue)
+                                     s.CambiarEstadoOrden(estado, False, taller, Nothing)
+                                 Next
+                                 ' What FrmAdmEnviosOT of the workshop searches and shows.
+                                 Dim cot As New ClsOrdenesTrabajo With {.Proveedor = taller}
+                                 cot.CargarEnvios(ClsMain.FechaHoy, ClsMain.FechaHoy, taller.id)
+                                 Dim envio = cot.lstOrdenLinea.Single(Function(l) l.estado = "ENVIADA")
+                                 Assert.Equal(id, envio.orden_id)
+                                 Assert.Equal("RECIBIDA", envio.vOrdenLineaRecepcion.estado)
+                             End Sub)
+    End Sub
+
+End Class
