@@ -53,6 +53,9 @@ Public Class RadItemDragDropManager
         Dim args As New DragCancelEventArgs(item, destino.SelectedItem)
         RaiseEvent DragEnding(Me, args)
         If args.Cancel Then Return False
+        ' The dropped item carries its row in Tag, as the lists' own items do; the source keeps no selection.
+        If item.Tag Is Nothing Then item.Tag = item.DataBoundItem
+        origen.SelectedIndex = -1
         origen.Items.Remove(item)
         destino.Items.Add(item)
         Return True

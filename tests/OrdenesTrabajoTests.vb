@@ -229,6 +229,28 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
+    Public Sub ElTrabajoArrastradoAlEnvioQuedaEnElEnvio()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim taller As New proveedor With {.razon_social = "Taller Arrastre", .fnombre = "Taller Arrastre"}
+                                 taller.Insert(Sesion.Conn, trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim frm As New FrmEnvioOrden(o, taller, "ENVIADA")
+                                 frm.Show()
+                                 Dim sinAsignar = Hallar(Of Telerik.WinControls.UI.RadListControl)(frm, "rlcTrabajos")
+                                 Dim envio = CType(frm.Controls.Find("pnlEnvios", True).Single.Controls.OfType(Of Panel).Single.Controls.OfType(Of Telerik.WinControls.UI.RadListControl).First, Telerik.WinControls.UI.RadListControl)
+                                 Dim dd = CType(Campo(frm, "ddTrabajos"), RadItemDragDropManager)
+                                 Assert.True(dd.Mover(sinAsignar.Items.Single, envio))
+                                 Assert.Equal(0, sinAsignar.Items.Count)
+                                 Invocar(frm, "btnAceptar_Click", Nothing, Nothing)
+                                 Assert.Equal(DialogResult.OK, frm.DialogResult)
+                                 Dim linea = CType(frm.Tag, orden).lst_OrdenLinea.Single(Function(l) l.id = 0)
+                                 Assert.Equal(taller.id, linea.proveedor_id)
+                                 Assert.Equal(o.lst_OrdenTrabajo.Single.id, linea.lst_orden_extraordinaria.Single(Function(x) x.EstadoFila = "N").orden_trabajo_id)
+                                 frm.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RegistrarOperacionManualLaEscribeEnElLog()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = OrdenNueva(trn).Orden
