@@ -211,7 +211,7 @@ Public Class OrdenesTrabajoTests
                                  mecanico.Insert(Sesion.Conn, trn)
                                  Call New usuario_rol With {.usuario_id = mecanico.id, .rol_id = rol.id}.Insert(Sesion.Conn, trn)
                                  With ClsEnumerados.Instancia
-                                     .Roles = Nothing : .Usuario_Roles = Nothing : .lst_Usuario = Nothing
+                                     .Roles = Nothing : .lst_UsuariosSucursal = Nothing
                                  End With
                                  Try
                                      Dim o = Cargar(OrdenNueva(trn).Orden.id)
@@ -222,7 +222,7 @@ Public Class OrdenesTrabajoTests
                                      frm.Close()
                                  Finally
                                      With ClsEnumerados.Instancia
-                                         .Roles = Nothing : .Usuario_Roles = Nothing : .lst_Usuario = Nothing
+                                         .Roles = Nothing : .lst_UsuariosSucursal = Nothing
                                      End With
                                  End Try
                              End Sub)

@@ -1,15 +1,9 @@
-''' <summary>What FrmTrabajosUsuario reads of a usuario: its name for the list and its roles.</summary>
+''' <summary>The name FrmTrabajosUsuario shows for a usuario in its list.</summary>
 Partial Public Class usuario
 
     Public ReadOnly Property ApeyNom As String
         Get
             Return (apellido.Trim & " " & nombre.Trim).Trim
-        End Get
-    End Property
-
-    Public ReadOnly Property lst_UsuarioRol As List(Of usuario_rol)
-        Get
-            Return ClsEnumerados.Instancia.Usuario_Roles.FindAll(Function(r) r.usuario_id = id)
         End Get
     End Property
 
