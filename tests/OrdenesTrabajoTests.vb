@@ -12,21 +12,23 @@ Public Class OrdenesTrabajoTests
     End Function
 
     Private Shared Function Campo(obj As Object, nombre As String) As Object
-        Return obj.GetType.GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(obj)
+        Dim f = obj.GetType.GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+        If f IsNot Nothing Then Return f.GetValue(obj)
+        Return obj.GetType.GetProperty(nombre, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(obj)
     End Function
 
     Private Shared Function Hallar(Of T As Control)(frm As Form, nombre As String) As T
         Return CType(frm.Controls.Find(nombre, True).Single, T)
     End Function
 
-    ''' <summary>Sets a global parameter (sucursal 0), as an administrator does.</summary>
-    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction)
+    ''' <summary>Sets a parameter (global: sucursal 0), as an administrator does.</summary>
+    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction, Optional sucursalId As Integer = 0)
         Using cmd As New MySqlCommand("DELETE FROM parametro WHERE nombre = @n AND sucursal_id = @s", Sesion.Conn, trn)
             cmd.Parameters.AddWithValue("@n", nombre)
-            cmd.Parameters.AddWithValue("@s", 0)
+            cmd.Parameters.AddWithValue("@s", sucursalId)
             cmd.ExecuteNonQuery()
         End Using
-        Call New parametro With {.nombre = nombre, .valor = valor}.Insert(Sesion.Conn, trn)
+        Call New parametro With {.nombre = nombre, .valor = valor, .sucursal_id = sucursalId}.Insert(Sesion.Conn, trn)
     End Sub
 
     Private Shared Function Cargar(id As Integer) As orden
@@ -49,6 +51,8 @@ Public Class OrdenesTrabajoTests
             .sucursal_id = Suc()
             .nro_orden = "T-" & Guid.NewGuid.ToString("N").Substring(0, 8)
             .fecha_hora = ClsMain.FechaHora
+            .fecha_compromiso = ClsMain.FechaHoy.AddDays(7)
+            .fecha_trabajo = ClsMain.FechaHoy.AddDays(4)
         End With
         cls.Deposito = dep
         With cls.Orden_producto_stk
