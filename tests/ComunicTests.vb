@@ -72,4 +72,22 @@ Public Class ComunicTests
                              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub LosUsuariosDeLaSucursalSonLosSinSucursalesOLosDeEsta()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim libre As New usuario With {.login = "libre" & Guid.NewGuid.ToString("N").Substring(0, 8), .apellido = "Libre"}
+                                 libre.Insert(Sesion.Conn, trn)
+                                 Dim otro As New usuario With {.login = "otro" & Guid.NewGuid.ToString("N").Substring(0, 8), .apellido = "Otro"}
+                                 otro.Insert(Sesion.Conn, trn)
+                                 Dim cmd As New MySqlCommand("INSERT INTO usuario_sucursal (usuario_id, sucursal_id) VALUES (@u, 999)", Sesion.Conn, trn)
+                                 cmd.Parameters.AddWithValue("@u", otro.id)
+                                 cmd.ExecuteNonQuery()
+                                 ClsEnumerados.Instancia.lst_UsuariosSucursal = Nothing
+                                 Dim lst = ClsEnumerados.Instancia.lst_UsuariosSucursal
+                                 ClsEnumerados.Instancia.lst_UsuariosSucursal = Nothing
+                                 Assert.True(lst.Exists(Function(u) u.id = libre.id))
+                                 Assert.False(lst.Exists(Function(u) u.id = otro.id))
+                             End Sub)
+    End Sub
+
 End Class

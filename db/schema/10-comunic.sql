@@ -184,3 +184,6 @@ CREATE TABLE usuario_sucursal (
   sucursal_id INT NOT NULL DEFAULT 0,
   UNIQUE KEY (usuario_id, sucursal_id)
 );
+-- The roles the screens look for: sellers (Usuarios_Vendedor) and mechanics (parameter ROL MECANICO).
+INSERT INTO rol (id, nombre) VALUES (1, 'VENDEDOR'), (2, 'MECANICO');
+INSERT INTO parametro (nombre, valor, descripcion) VALUES ('ROL MECANICO', '2', 'Identificador del rol de Mecánico y Técnico.');
