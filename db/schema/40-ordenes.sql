@@ -100,7 +100,7 @@ CREATE TABLE orden_caracteristica (
   inicio DATETIME NULL,
   observacion_inicio TEXT NOT NULL DEFAULT '',
   usuario_fin_id INT NOT NULL DEFAULT 0,
-  fin DATETIME NULL,
+  fin DATETIME NOT NULL DEFAULT '1900-01-01 00:00:00',
   observacion_fin TEXT NOT NULL DEFAULT '',
   KEY (orden_id)
 );

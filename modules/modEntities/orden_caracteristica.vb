@@ -1,4 +1,4 @@
-''' <summary>A characteristic (a pending state, a suggestion, a situation ...) opened on an order and, when done, closed.</summary>
+''' <summary>A characteristic (a pending state, a suggestion, a situation ...) opened on an order and, when done, closed; fin 1900-01-01 = still open.</summary>
 Partial Public Class orden_caracteristica
     Inherits EntidadBase
 
@@ -8,7 +8,7 @@ Partial Public Class orden_caracteristica
     Public Property inicio As Date
     Public Property observacion_inicio As String = ""
     Public Property usuario_fin_id As Integer
-    Public Property fin As Date
+    Public Property fin As Date = #1/1/1900#
     Public Property observacion_fin As String = ""
 
     Public Sub FillByorden_caracteristica(idBuscado As Integer, conn As MySqlConnection)
