@@ -22,6 +22,23 @@ Public MustInherit Class EntidadBase
         Return valor
     End Function
 
+    ''' <summary>
+    ''' The extra values as a row keeps them, where its table has the text column "adicionales":
+    ''' "clave=valor" pairs separated by ";" (values that are entities or lists stay in memory only).
+    ''' </summary>
+    Public Property adicionales As String
+        Get
+            Return String.Join(";", _adicional.Where(Function(kv) TypeOf kv.Value Is IConvertible).
+                Select(Function(kv) kv.Key & "=" & Convert.ToString(kv.Value, Globalization.CultureInfo.InvariantCulture).Replace(";", ",")))
+        End Get
+        Set(value As String)
+            For Each par In If(value, "").Split(";"c)
+                Dim i = par.IndexOf("="c)
+                If i > 0 Then _adicional(par.Substring(0, i).Trim) = par.Substring(i + 1).Trim
+            Next
+        End Set
+    End Property
+
     Public Overridable ReadOnly Property Tabla As String
         Get
             Return Me.GetType.Name

@@ -18,17 +18,6 @@ Partial Public Class caracteristica
     Public Property caracteristica_relacionada_id As Integer
     Public Property activa As Boolean = True
 
-    Private _adicionales As String = ""
-    Public Property adicionales As String
-        Get
-            Return _adicionales
-        End Get
-        Set(value As String)
-            _adicionales = If(value, "")
-            CargarAdicionales(Me, _adicionales)
-        End Set
-    End Property
-
     ''' <summary>The key of the extra value that identifies a characteristic in code (e.g. "retorno").</summary>
     Public Shared ReadOnly Property vIdentificadorAdic As String
         Get

@@ -4,15 +4,4 @@ Partial Public Class formulario_configuracion
 
     Public Property nombre_form As String = ""
 
-    Private _adicionales As String = ""
-    Public Property adicionales As String
-        Get
-            Return _adicionales
-        End Get
-        Set(value As String)
-            _adicionales = If(value, "")
-            CargarAdicionales(Me, _adicionales)
-        End Set
-    End Property
-
 End Class

@@ -13,17 +13,6 @@ Partial Public Class log
     Public Property sucursal_id As Integer
     Public Property fecha_hora As Date
 
-    Private _adicionales As String = ""
-    Public Property adicionales As String
-        Get
-            Return _adicionales
-        End Get
-        Set(value As String)
-            _adicionales = If(value, "")
-            CargarAdicionales(Me, _adicionales)
-        End Set
-    End Property
-
     Public Sub New()
     End Sub
 
@@ -40,7 +29,6 @@ Partial Public Class log
 
     Public Shadows Sub setAdicional(clave As String, valor As Object)
         MyBase.setAdicional(clave, valor)
-        _adicionales = ConAdicional(_adicionales, clave, valor)
         If clave.Equals("id", StringComparison.OrdinalIgnoreCase) AndAlso IsNumeric(valor) Then registro_id = CInt(valor)
     End Sub
 

@@ -25,23 +25,6 @@ Partial Public Class orden
     Public Property anulado As Boolean
     Public Property presupuesto As Boolean
 
-    Private _adicionales As String = ""
-    ''' <summary>The extra values (setAdicional) as stored in the row: "clave=valor" pairs separated by ";".</summary>
-    Public Property adicionales As String
-        Get
-            Return _adicionales
-        End Get
-        Set(value As String)
-            _adicionales = If(value, "")
-            CargarAdicionales(Me, _adicionales)
-        End Set
-    End Property
-
-    Public Shadows Sub setAdicional(clave As String, valor As Object)
-        MyBase.setAdicional(clave, valor)
-        _adicionales = ConAdicional(_adicionales, clave, valor)
-    End Sub
-
     ''' <summary>The states an order may come from to reach each state.</summary>
     Public Shared ReadOnly EstadosPrevios As New Dictionary(Of String, String()) From {
         {"EN LOGISTICA", {"INGRESADA", "REINGRESADA"}},

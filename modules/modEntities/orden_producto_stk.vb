@@ -19,23 +19,6 @@ Partial Public Class orden_producto_stk
     Public Property bonificacion As Decimal
     Public Property anulado As Date = orden_trabajo.SinAnular
 
-    Private _adicionales As String = ""
-    ''' <summary>The extra values (setAdicional) as stored in the row: "clave=valor" pairs separated by ";".</summary>
-    Public Property adicionales As String
-        Get
-            Return _adicionales
-        End Get
-        Set(value As String)
-            _adicionales = If(value, "")
-            CargarAdicionales(Me, _adicionales)
-        End Set
-    End Property
-
-    Public Shadows Sub setAdicional(clave As String, valor As Object)
-        MyBase.setAdicional(clave, valor)
-        _adicionales = ConAdicional(_adicionales, clave, valor)
-    End Sub
-
     ''' <summary>The extra value naming the order (its number) this product relates to.</summary>
     Public Shared ReadOnly Property vNombreAdicOrdenRelacionada As String
         Get

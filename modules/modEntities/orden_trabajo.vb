@@ -21,23 +21,6 @@ Partial Public Class orden_trabajo
     Public Property observacion As String = ""
     Public Property anulado As Date = SinAnular
 
-    Private _adicionales As String = ""
-    ''' <summary>The extra values (setAdicional) as stored in the row: "clave=valor" pairs separated by ";".</summary>
-    Public Property adicionales As String
-        Get
-            Return _adicionales
-        End Get
-        Set(value As String)
-            _adicionales = If(value, "")
-            CargarAdicionales(Me, _adicionales)
-        End Set
-    End Property
-
-    Public Shadows Sub setAdicional(clave As String, valor As Object)
-        MyBase.setAdicional(clave, valor)
-        _adicionales = ConAdicional(_adicionales, clave, valor)
-    End Sub
-
     Public Sub FillByOrden_trabajo(idBuscado As Integer, conn As MySqlConnection)
         CargarPorId(idBuscado, conn)
     End Sub

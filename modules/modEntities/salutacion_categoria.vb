@@ -4,17 +4,6 @@ Partial Public Class salutacion_categoria
 
     Public Property descripcion As String = ""
 
-    Private _adicionales As String = ""
-    Public Property adicionales As String
-        Get
-            Return _adicionales
-        End Get
-        Set(value As String)
-            _adicionales = If(value, "")
-            CargarAdicionales(Me, _adicionales)
-        End Set
-    End Property
-
     ''' <summary>The document the templates of this category are for: ORDEN DE TRABAJO, ORDEN DE TRABAJO SUPERVISADA, PRESUPUESTO ...</summary>
     Public ReadOnly Property vTipoAdic As String
         Get
