@@ -43,6 +43,8 @@ Public Class MenuPrincipal
         ' Presupuestos, trabajos y precios
 
         ' Rubros e inventarios de servicio
+        agregar("Inventarios de servicio", Function() New FrmDiferenciasInventariosServ(False))
+        agregar("Mis inventarios de servicio", Function() New FrmDiferenciasInventariosServ(True))
 
         Return lst
     End Function

@@ -1,0 +1,198 @@
+''' <summary>Rubros and service inventories: FrmProductoRubro, FrmDiferenciasInventariosServ, FrmInventarioDepositoServ.</summary>
+Public Class InventariosTests
+
+    ''' <summary>The inventories screen with the parts its handlers use within reach.</summary>
+    Private Class Diferencias
+        Inherits FrmDiferenciasInventariosServ
+        Public Sub New()
+            MyBase.New(False)
+        End Sub
+        Public ReadOnly Property ClsInv As modStock.ClsInventario
+            Get
+                Return Cls
+            End Get
+        End Property
+        Public Function Listados() As List(Of inventario_deposito)
+            Return CType(dgvInventarios.DataSource, List(Of FilaInventario)).Select(Function(f) f.Inventario).ToList
+        End Function
+        Public Sub Elegir(invDep As inventario_deposito)
+            dgvInventarios.CurrentCell = dgvInventarios.Rows(Listados.FindIndex(Function(x) x.id = invDep.id)).Cells(0)
+        End Sub
+        Public Function DiferenciasDeposito() As List(Of inventario_diferencia)
+            Return CType(dgvDifDep.DataSource, List(Of inventario_diferencia))
+        End Function
+        Public Function FormInventario() As Form
+            Return InstanciarFormInventario()
+        End Function
+    End Class
+
+    ''' <summary>The count screen: a number typed or scanned in txtCodBar and Enter run btnAgregarLinea_Click, as txtCodBar's KeyDown does.</summary>
+    Private Class Conteo
+        Inherits FrmInventarioDepositoServ
+        Public Sub New(invDep As inventario_deposito)
+            MyBase.New(invDep)
+        End Sub
+        Public Function Teclear(nro As String) As String
+            txtCodBar.Text = nro
+            btnAgregarLinea_Click(txtCodBar, EventArgs.Empty)
+            Return txtCodBar.Text
+        End Function
+        Public ReadOnly Property InvDep As inventario_deposito
+            Get
+                Return Cls.InventarioDeposito
+            End Get
+        End Property
+        Public Function Boton(nombre As String, p As inventario_deposito_producto) As Button
+            Return pnlProductos.Controls.OfType(Of Button).First(Function(b) b.Name.StartsWith(nombre) AndAlso b.Tag Is p)
+        End Function
+        Public ReadOnly Property Totales As String
+            Get
+                Return lblCantDistintos.Text
+            End Get
+        End Property
+        Public ReadOnly Property NoEncontrado As Boolean
+            Get
+                Return lblProdNoEncontrado.Visible
+            End Get
+        End Property
+        Public Sub Guardar()
+            Cls.PersistirInventarioDeposito(strDiferenciaEstado, strDiferenciaDeposito, strDiferenciaEstado.Replace("ESTADO", "CANTIDAD"))
+        End Sub
+    End Class
+
+    Private Shared Function NuevoDeposito(trn As MySqlTransaction, nombre As String) As deposito
+        Dim d As New deposito With {.nombre = nombre, .sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id}
+        d.Insert(Sesion.Conn, trn)
+        Return d
+    End Function
+
+    ''' <summary>An order numbered as the sucursal numbers them; returns the short number a user types.</summary>
+    Private Shared Function NuevaOrden(trn As MySqlTransaction, ByRef o As orden) As String
+        Dim corto = New Random().Next(1000000, 9999999).ToString
+        o = New orden With {.nro_orden = ClsVariablesSesion.Instancia.Sucursal.nro.ToString.PadLeft(4, "0"c) & "-" & corto.PadLeft(8, "0"c),
+                            .sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id, .fecha_hora = Now}
+        o.Insert(Sesion.Conn, trn)
+        Return corto
+    End Function
+
+    Private Shared Function Contar(sql As String, id As Integer) As Integer
+        Using cmd As New MySqlCommand(sql, Sesion.Conn, ClsVariablesSesion.Instancia.getTrn)
+            cmd.Parameters.AddWithValue("@id", id)
+            Return CInt(cmd.ExecuteScalar())
+        End Using
+    End Function
+
+    ''' <summary>Raises a button's Click as the user's click does.</summary>
+    Private Shared Sub Pulsar(b As Button)
+        GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(b, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A deposit count of the service area, started as FrmInventarioServ starts it, opened from the inventories screen.</summary>
+    Private Shared Function AbrirConteo(trn As MySqlTransaction, dep As deposito) As Conteo
+        Dim inv = New modStock.ClsInventario With {.tipoGrupos = "SERVICIO"}.GenerarInventarioDeGrupo(dep, True, "", "SERVICIO")
+        Dim c As New Conteo(inv.lst_InventarioDeposito(0))
+        c.Show()
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub ElInventarioDeUnDepositoApareceEnLaListaDeInventariosDeServicio()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim dep = NuevoDeposito(trn, "Taller")
+                                 Using c = AbrirConteo(trn, dep), f As New Diferencias
+                                     f.Show()
+                                     Assert.Contains(f.Listados, Function(x) x.id = c.InvDep.id AndAlso x.estado = "ABIERTO")
+                                     Assert.IsType(Of FrmInventarioDepositoServ)(f.FormInventario)
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnInventarioDeGrupoAbreUnConteoPorDeposito()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim deps = {NuevoDeposito(trn, "Taller"), NuevoDeposito(trn, "Mostrador")}.ToList
+                                 Using f As New Diferencias
+                                     f.Show()
+                                     f.ClsInv.Inventario = f.ClsInv.GenerarInventarioDeGrupo(deps, True, Nothing, "SERVICIO")
+                                     Assert.Equal("SERVICIO", f.ClsInv.Inventario.grupo)
+                                     Assert.Equal(2, Contar("SELECT COUNT(*) FROM inventario_deposito WHERE inventario_id = @id AND pertenece = 'SERVICIO'", f.ClsInv.Inventario.id))
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnaOrdenTecleadaSeCuentaYSeGuardaConSuDiferenciaDeDeposito()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim dep = NuevoDeposito(trn, "Taller")
+                                 Dim o As orden = Nothing
+                                 Dim corto = NuevaOrden(trn, o)
+                                 Using c = AbrirConteo(trn, dep)
+                                     Assert.Equal(o.nro_orden, c.Teclear(corto))
+                                     Dim l = c.InvDep.lst_InventarioDepositoProducto.Single
+                                     Assert.Equal(o.id, l.orden_id)
+                                     Assert.Equal("# OT: 1", c.Totales)
+                                     c.Guardar()
+                                     Assert.Equal(1, Contar("SELECT COUNT(*) FROM inventario_deposito_producto WHERE inventario_deposito_id = @id AND orden_id > 0 AND fisico = 1", c.InvDep.id))
+                                     ' The order is in no deposit in the system: a deposit difference to record a situation and a solution on.
+                                     Using f As New Diferencias
+                                         f.Show()
+                                         f.Elegir(c.InvDep)
+                                         Dim d = f.DiferenciasDeposito.Single
+                                         Assert.Equal(o.id, d.orden_id)
+                                         f.ClsInv.RegistrarSituacion(d, "No está en el taller", False)
+                                         f.ClsInv.RegistrarSituacion(d, "Se pasó al taller", True)
+                                     End Using
+                                     c.Guardar()
+                                     Assert.Equal(1, Contar("SELECT COUNT(*) FROM inventario_diferencia WHERE inventario_deposito_id = @id AND situacion <> '' AND solucion <> ''", c.InvDep.id))
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LosBotonesDeUnaOrdenContadaMuestranLaOrdenYSusDialogos()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o As orden = Nothing
+                                 Dim corto = NuevaOrden(trn, o)
+                                 Using c = AbrirConteo(trn, NuevoDeposito(trn, "Taller"))
+                                     c.Teclear(corto)
+                                     Dim l = c.InvDep.lst_InventarioDepositoProducto.Single
+                                     Assert.Same(l, c.Boton("btnVerOT", l).Tag)
+                                     Using fo As New FrmOrden(l.Orden, True)
+                                         fo.Show()
+                                     End Using
+                                     Pulsar(c.Boton("btnDialogos", l))
+                                     Dim dlg = Application.OpenForms.OfType(Of modComunicacion.FrmDialogos).Single
+                                     dlg.Close()
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnNumeroCortoSeCompletaConLaSucursalYUnoConGuionConSusCeros()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o As orden = Nothing
+                                 Dim corto = NuevaOrden(trn, o)
+                                 Dim invDep As New inventario_deposito
+                                 Dim nro = corto
+                                 Assert.Single(ClsInventarioServicio.AgregarOrdenes(nro, invDep, False))
+                                 Assert.Equal(o.nro_orden, nro)
+                                 nro = ClsVariablesSesion.Instancia.Sucursal.nro & "-" & corto
+                                 ' The same order again adds nothing.
+                                 Assert.Empty(ClsInventarioServicio.AgregarOrdenes(nro, invDep, False))
+                                 Assert.Equal(o.nro_orden, nro)
+                                 Assert.Single(invDep.lst_InventarioDepositoProducto)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnNumeroDesconocidoNoAgregaNada()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Using c = AbrirConteo(trn, NuevoDeposito(trn, "Taller"))
+                                     c.Teclear("9999-99999999")
+                                     Assert.Empty(c.InvDep.lst_InventarioDepositoProducto)
+                                     Assert.True(c.NoEncontrado)
+                                 End Using
+                             End Sub)
+    End Sub
+
+End Class
