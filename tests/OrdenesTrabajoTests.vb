@@ -127,7 +127,11 @@ Public Class OrdenesTrabajoTests
                                  f.Show()
                                  Invocar(f, "lklEstadoOrden_LinkClicked", Hallar(Of LinkLabel)(f, "lklIngresada"), Nothing)
                                  Dim grilla = Hallar(Of DataGridView)(f, "dgvOrdenes")
-                                 Assert.Contains(nro, grilla.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, orden).nro_orden))
+                                 Dim fila = grilla.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, orden).nro_orden = nro)
+                                 ' Selecting it shows its detail.
+                                 grilla.CurrentCell = fila.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                 Assert.StartsWith("Orden ingresada", Hallar(Of Label)(f, "lblTitOrden").Text)
+                                 Assert.Equal("Reloj del cliente", CType(Hallar(Of DataGridView)(f, "dgvProdOrden").Rows(0).DataBoundItem, orden_producto_stk).Producto_stk.Producto.descripcion)
                                  f.Close()
                              End Sub)
     End Sub
