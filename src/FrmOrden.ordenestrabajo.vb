@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The members FrmOrden's other files call and the handlers of its controls that no file declared:
-''' photos, properties of a product, the time spent on a new order, prices and costs, checks of
-''' the header and the Delete key on the grids.
+''' photos, properties of a product, the time spent on a new order, prices and costs (menus and
+''' keys), checks of the header.
 ''' </summary>
 Partial Public Class FrmOrden
 
@@ -82,21 +82,21 @@ Partial Public Class FrmOrden
         bgsFornituras.ResetBindings(False)
     End Sub
 
-    ''' <summary>Delete on a grid does what the grid menu's remove item does, where that menu offers it.</summary>
+    ''' <summary>F2 assigns the cost and F4 the price of the grid's line (as lblReferencia says), where the grid's menu allows it.</summary>
     Private Sub dgv_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvTrabajosOrden.KeyDown, dgvMateriales.KeyDown, dgvFornituras.KeyDown
-        If e.KeyCode <> Keys.Delete OrElse soloLectura Then Exit Sub
+        If (e.KeyCode <> Keys.F2 AndAlso e.KeyCode <> Keys.F4) OrElse soloLectura Then Exit Sub
         Dim args As New ComponentModel.CancelEventArgs
         If sender Is dgvTrabajosOrden Then
             cmsTrabajos_Opening(sender, args)
-            If Not args.Cancel AndAlso btnEliminarTrabajo.Available Then tsbEliminarTrabajo_Click(sender, e)
-        ElseIf sender Is dgvMateriales Then
+            Dim item = If(e.KeyCode = Keys.F2, btnTrabModifCosto, btnTrabModifPrecio)
+            If Not args.Cancel AndAlso item.Enabled Then btnTrabModifPrecio_Click(item, e)
+        ElseIf e.KeyCode = Keys.F4 AndAlso sender Is dgvMateriales Then
             cmsMaterial_Opening(sender, args)
-            If Not args.Cancel AndAlso btnEliminarMaterial.Available Then btnEliminarMaterial_Click(sender, e)
-        Else
+            If Not args.Cancel Then btnMatModifPrecio_Click(sender, e)
+        ElseIf e.KeyCode = Keys.F4 Then
             cmsFornituras_Opening(sender, args)
-            If Not args.Cancel Then btnQuitarFornitura_Click(sender, e)
+            If Not args.Cancel Then btnForModifPrecio_Click(sender, e)
         End If
-        e.Handled = True
     End Sub
 
     ''' <summary>The order needs at least one work (checked on saving and after a work is added).</summary>
