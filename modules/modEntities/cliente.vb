@@ -1,36 +1,9 @@
 ''' <summary>A client: an entidad (same id) with its price list, branches, vehicles and equipment.</summary>
 Partial Public Class cliente
-    Inherits entidad
+    Inherits EntidadExtendida
 
     Public Property lista_precio_id As Integer
     Public Property alta As Date
-
-    Public Overrides ReadOnly Property Tabla As String
-        Get
-            Return "cliente"
-        End Get
-    End Property
-
-    Public Overrides ReadOnly Property TablaPadre As String
-        Get
-            Return "entidad"
-        End Get
-    End Property
-
-    Public ReadOnly Property entidad_id As Integer
-        Get
-            Return id
-        End Get
-    End Property
-
-    Public Property Entidad As entidad
-        Get
-            Return Me
-        End Get
-        Set(value As entidad)
-            If value IsNot Nothing Then id = value.id
-        End Set
-    End Property
 
     ''' <summary>Surname and name (or the company name where there is no person's name).</summary>
     Public ReadOnly Property ApeyNom As String

@@ -1,33 +1,12 @@
 ''' <summary>A user of the program: an entidad (same id) with a password and permissions.</summary>
 Partial Public Class usuario
-    Inherits entidad
+    Inherits EntidadExtendida
 
     Public Property login As String = ""
     ''' <summary>SHA-256 of the password, in hexadecimal.</summary>
     Public Property clave As String = ""
     Public Property superusuario As Boolean
     Public Property activo As Boolean = True
-
-    Public Overrides ReadOnly Property Tabla As String
-        Get
-            Return "usuario"
-        End Get
-    End Property
-
-    Public Overrides ReadOnly Property TablaPadre As String
-        Get
-            Return "entidad"
-        End Get
-    End Property
-
-    Public Property Entidad As entidad
-        Get
-            Return Me
-        End Get
-        Set(value As entidad)
-            If value IsNot Nothing Then id = value.id
-        End Set
-    End Property
 
     ''' <summary>The name the screens show for the usuario: his login.</summary>
     Public ReadOnly Property usuario As String
