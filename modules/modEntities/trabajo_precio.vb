@@ -363,10 +363,6 @@ Partial Public Class trabajo_precio
         End Get
     End Property
 
-    Private Shared Function CodigoJC(importe As Decimal) As String
-        Return String.Concat(importe.ToString("0.00").Select(Function(c) If(Char.IsDigit(c), ChrW(AscW("D"c) + AscW(c) - AscW("0"c)), c)))
-    End Function
-
 #End Region
 
 End Class
