@@ -21,6 +21,11 @@ Public Class MenuPrincipal
 
     ''' <summary>Builds the session from My.Settings (another database where one is named).</summary>
     Public Shared Function IniciarSesion(Optional db As String = Nothing) As ClsVariablesSesion
+        ' Mono leaves user-scoped settings empty instead of reading the program's .config: read its section.
+        Dim seccion = TryCast(Configuration.ConfigurationManager.GetSection("userSettings/modServicios.My.MySettings"), Configuration.ClientSettingsSection)
+        For Each s As Configuration.SettingElement In If(seccion?.Settings, New Configuration.SettingElementCollection)
+            If String.IsNullOrEmpty(CStr(My.Settings(s.Name))) Then My.Settings(s.Name) = s.Value.ValueXml.InnerText
+        Next
         With My.Settings
             Return ClsVariablesSesion.Iniciar(.host, If(db, .db), .user, .pass, CInt(.sucId), CInt(.usuId))
         End With

@@ -7,14 +7,7 @@
 Public Module Sesion
 
     Public Function Abrir() As ClsVariablesSesion
-        If ClsVariablesSesion.Instancia Is Nothing Then
-            ' The test host is not the program, so its settings are read here from the program's app.config.
-            Dim seccion = CType(Configuration.ConfigurationManager.GetSection("userSettings/modServicios.My.MySettings"), Configuration.ClientSettingsSection)
-            For Each s As Configuration.SettingElement In seccion.Settings
-                Global.modServicios.My.MySettings.Default.Item(s.Name) = s.Value.ValueXml.InnerText
-            Next
-            MenuPrincipal.IniciarSesion(Environment.GetEnvironmentVariable("MODSERVICIOS_DB"))
-        End If
+        If ClsVariablesSesion.Instancia Is Nothing Then MenuPrincipal.IniciarSesion(Environment.GetEnvironmentVariable("MODSERVICIOS_DB"))
         Return ClsVariablesSesion.Instancia
     End Function
 
