@@ -44,7 +44,7 @@ Public Class FrmDiferenciasInventarios
         Controls.AddRange({New Label With {.Text = "Desde", .Left = 12, .Top = 13, .Width = 45}, dtpDesde, New Label With {.Text = "Hasta", .Left = 190, .Top = 13, .Width = 45}, dtpHasta,
                            btnBuscar, btnNuevoInvDepositos, btnNuevoInvGrupo, dgvInventarios, btnAbrir, btnSituacion, btnSolucion, dgvDifProd, dgvDifDep})
         Col(dgvInventarios, "vDeposito", "Depósito") : Col(dgvInventarios, "fechahora", "Fecha") : Col(dgvInventarios, "estado", "Estado")
-        Col(dgvInventarios, "vCantidad", "Contados")
+        Col(dgvInventarios, "vCantidad", "Contados").DefaultCellStyle.Format = "0.##"
         For Each g In {dgvDifProd, dgvDifDep}
             Dim c = Col(g, "vProducto", "Producto")
             If g Is dgvDifProd Then colProdProducto = c
