@@ -21,6 +21,11 @@ Public Class MenuPrincipal
 
     ''' <summary>Builds the session from My.Settings (another database where one is named).</summary>
     Public Shared Function IniciarSesion(Optional db As String = Nothing) As ClsVariablesSesion
+        ' Mono leaves user-scoped settings empty instead of reading the program's .config: read its section.
+        Dim seccion = TryCast(Configuration.ConfigurationManager.GetSection("userSettings/modServicios.My.MySettings"), Configuration.ClientSettingsSection)
+        For Each s As Configuration.SettingElement In If(seccion?.Settings, New Configuration.SettingElementCollection)
+            If String.IsNullOrEmpty(CStr(My.Settings(s.Name))) Then My.Settings(s.Name) = s.Value.ValueXml.InnerText
+        Next
         With My.Settings
             Return ClsVariablesSesion.Iniciar(.host, If(db, .db), .user, .pass, CInt(.sucId), CInt(.usuId))
         End With
@@ -31,6 +36,12 @@ Public Class MenuPrincipal
         Dim lst As New List(Of KeyValuePair(Of String, Func(Of Form)))
         Dim agregar = Sub(texto As String, crear As Func(Of Form)) lst.Add(New KeyValuePair(Of String, Func(Of Form))(texto, crear))
         ' Órdenes de trabajo
+        agregar("Órdenes de trabajo", Function() New FrmAdmOrdenesTrabajo())
+        agregar("Órdenes de trabajo de un taller", Function() FrmAdmOrdenesTrabajo.DeTaller())
+        agregar("Órdenes de trabajo de un cliente", Function() FrmAdmOrdenesTrabajo.DeCliente())
+        agregar("Buscar órdenes de trabajo", Function() New DlgOrdenes())
+        agregar("Envíos de órdenes de trabajo", Function() New FrmAdmEnviosOT())
+        agregar("Fornituras", Function() New DlgFornituras())
 
         ' Órdenes de producto
 
@@ -43,6 +54,8 @@ Public Class MenuPrincipal
         agregar("Actualización de precios de trabajos por lista", Function() New FrmActualizacionTrabajosListaPrecios())
 
         ' Rubros e inventarios de servicio
+        agregar("Inventarios de servicio", Function() New FrmDiferenciasInventariosServ(False))
+        agregar("Mis inventarios de servicio", Function() New FrmDiferenciasInventariosServ(True))
 
         Return lst
     End Function

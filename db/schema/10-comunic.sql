@@ -177,3 +177,13 @@ INSERT INTO caracteristica (descripcion, tipo, adicionales) VALUES ('SMS ENVIADO
   ('LLAMADA DE AVISO: PENDIENTE', 'SITUACION ORDEN', ''), ('Controlar orden EN LOGISTICA.', 'CONTROL DE CALIDAD ORDEN', ''),
   ('Controlar orden RECIBIDA.', 'CONTROL DE CALIDAD ORDEN', ''), ('Motivo de Suspensión', 'SUSPENSION ORDEN', ''),
   ('RETORNO', 'CARACTERISTICA ORDEN', 'identificador=retorno');
+-- The sucursales a usuario works in (a usuario with no rows works in every one).
+CREATE TABLE usuario_sucursal (
+  id INT AUTO_INCREMENT PRIMARY KEY,
+  usuario_id INT NOT NULL DEFAULT 0,
+  sucursal_id INT NOT NULL DEFAULT 0,
+  UNIQUE KEY (usuario_id, sucursal_id)
+);
+-- The roles the screens look for: sellers (Usuarios_Vendedor) and mechanics (parameter ROL MECANICO).
+INSERT INTO rol (id, nombre) VALUES (1, 'VENDEDOR'), (2, 'MECANICO');
+INSERT INTO parametro (nombre, valor, descripcion) VALUES ('ROL MECANICO', '2', 'Identificador del rol de Mecánico y Técnico.');
