@@ -46,7 +46,6 @@ Public Class MenuPrincipal
         ' Órdenes de producto
 
         ' Presupuestos, trabajos y precios
-        agregar("Presupuestos", Function() New FrmAdmPresupuestosProductos())
         agregar("Trabajos, costos y precios", Function() New FrmTrabajo(ClsVariablesSesion.Instancia))
         agregar("Buscar trabajos", Function() New DlgTrabajos())
         agregar("Tipos de trabajos", Function() New FrmTrabajoCategoria())
