@@ -53,7 +53,8 @@ Public Class ClsEstilo
 
     ''' <summary>
     ''' Mono reads a grid's columns from its source once, when it is bound: a grid bound to a
-    ''' BindingSource that gets its list only later is bound again then, or its cells stay empty.
+    ''' BindingSource that gets its list only later is bound again then, or its cells stay empty
+    ''' (keeping to its own columns where it has them, as when it was bound).
     ''' </summary>
     Private Shared Sub EnlazarCuandoTengaLista(sender As Object, e As EventArgs)
         Dim dgv = CType(sender, DataGridView)
@@ -62,6 +63,7 @@ Public Class ClsEstilo
         Dim enlazar As EventHandler = Nothing
         enlazar = Sub()
                       RemoveHandler bs.DataSourceChanged, enlazar
+                      If dgv.Columns.Count > 0 Then dgv.AutoGenerateColumns = False
                       dgv.DataSource = Nothing
                       dgv.DataSource = bs
                   End Sub
