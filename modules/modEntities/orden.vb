@@ -25,23 +25,6 @@ Partial Public Class orden
     Public Property anulado As Boolean
     Public Property presupuesto As Boolean
 
-    Private _adicionales As String = ""
-    ''' <summary>The extra values (setAdicional) as stored in the row: "clave=valor" pairs separated by ";".</summary>
-    Public Property adicionales As String
-        Get
-            Return _adicionales
-        End Get
-        Set(value As String)
-            _adicionales = If(value, "")
-            CargarAdicionales(Me, _adicionales)
-        End Set
-    End Property
-
-    Public Shadows Sub setAdicional(clave As String, valor As Object)
-        MyBase.setAdicional(clave, valor)
-        _adicionales = ConAdicional(_adicionales, clave, valor)
-    End Sub
-
     ''' <summary>The states an order may come from to reach each state.</summary>
     Public Shared ReadOnly EstadosPrevios As New Dictionary(Of String, String()) From {
         {"EN LOGISTICA", {"INGRESADA", "REINGRESADA"}},
@@ -64,10 +47,13 @@ Partial Public Class orden
         Cargar("WHERE t.nro_orden = @p0 ORDER BY t.id DESC LIMIT 1", conn, nro)
     End Sub
 
-    ''' <summary>The last number part (after the dash) used by the orders of this order's sucursal.</summary>
+    ''' <summary>
+    ''' The next number (the part after the dash of "SSSS-NNNNNNNN") of this order's sucursal (the
+    ''' session's while none), plus incremento.
+    ''' </summary>
     Public Function ReturnLastNro(incremento As Integer) As Integer
-        Dim suc = If(sucursal_id = 0, ClsVariablesSesion.Instancia.Sucursal.id, sucursal_id)
-        Dim v = Escalar("SELECT MAX(CAST(SUBSTRING_INDEX(nro_orden, '-', -1) AS UNSIGNED)) FROM orden WHERE sucursal_id = @p0", Conexion, suc)
+        Dim suc = If(sucursal_id = 0, ClsVariablesSesion.Instancia.Sucursal, Sucursal)
+        Dim v = Escalar("SELECT MAX(CAST(SUBSTRING_INDEX(nro_orden, '-', -1) AS UNSIGNED)) FROM orden WHERE nro_orden LIKE @p0", Conexion, suc.nro.ToString("0000") & "-%")
         Return If(v Is Nothing, 0, CInt(v)) + 1 + incremento
     End Function
 
@@ -380,7 +366,7 @@ Partial Public Class orden
     Public Property lst_OrdenLinea As List(Of orden_linea)
         Get
             If _lst_OrdenLinea Is Nothing Then
-                _lst_OrdenLinea = Lista(Of orden_linea)("WHERE t.orden_id = @p0 ORDER BY t.fechahora, t.id", Conexion, id)
+                _lst_OrdenLinea = If(id = 0, New List(Of orden_linea), Lista(Of orden_linea)("WHERE t.orden_id = @p0 ORDER BY t.fechahora, t.id", Conexion, id))
                 _lst_OrdenLinea.ForEach(Sub(x) x.Orden = Me)
             End If
             Return _lst_OrdenLinea
@@ -394,7 +380,7 @@ Partial Public Class orden
     Public Property lst_OrdenTrabajo As List(Of orden_trabajo)
         Get
             If _lst_OrdenTrabajo Is Nothing Then
-                _lst_OrdenTrabajo = Muchos(Of orden_trabajo)("orden_id", id)
+                _lst_OrdenTrabajo = If(id = 0, New List(Of orden_trabajo), Muchos(Of orden_trabajo)("orden_id", id))
                 _lst_OrdenTrabajo.ForEach(Sub(x) x.Orden = Me)
             End If
             Return _lst_OrdenTrabajo
@@ -407,7 +393,7 @@ Partial Public Class orden
     Private _lst_OrdenMaterial As List(Of orden_material)
     Public Property lst_OrdenMaterial As List(Of orden_material)
         Get
-            If _lst_OrdenMaterial Is Nothing Then _lst_OrdenMaterial = Muchos(Of orden_material)("orden_id", id)
+            If _lst_OrdenMaterial Is Nothing Then _lst_OrdenMaterial = If(id = 0, New List(Of orden_material), Muchos(Of orden_material)("orden_id", id))
             Return _lst_OrdenMaterial
         End Get
         Set(value As List(Of orden_material))
@@ -419,7 +405,7 @@ Partial Public Class orden
     Public Property lst_OrdenProducto_stk As List(Of orden_producto_stk)
         Get
             If _lst_OrdenProducto_stk Is Nothing Then
-                _lst_OrdenProducto_stk = Muchos(Of orden_producto_stk)("orden_id", id)
+                _lst_OrdenProducto_stk = If(id = 0, New List(Of orden_producto_stk), Muchos(Of orden_producto_stk)("orden_id", id))
                 _lst_OrdenProducto_stk.ForEach(Sub(x) x.Orden = Me)
             End If
             Return _lst_OrdenProducto_stk
@@ -432,7 +418,7 @@ Partial Public Class orden
     Private _lst_OrdenFornitura As List(Of orden_fornitura)
     Public Property lst_OrdenFornitura As List(Of orden_fornitura)
         Get
-            If _lst_OrdenFornitura Is Nothing Then _lst_OrdenFornitura = Muchos(Of orden_fornitura)("orden_id", id)
+            If _lst_OrdenFornitura Is Nothing Then _lst_OrdenFornitura = If(id = 0, New List(Of orden_fornitura), Muchos(Of orden_fornitura)("orden_id", id))
             Return _lst_OrdenFornitura
         End Get
         Set(value As List(Of orden_fornitura))
@@ -444,7 +430,7 @@ Partial Public Class orden
     Public Property lst_OrdenCaracteristica As List(Of orden_caracteristica)
         Get
             If _lst_OrdenCaracteristica Is Nothing Then
-                _lst_OrdenCaracteristica = Muchos(Of orden_caracteristica)("orden_id", id)
+                _lst_OrdenCaracteristica = If(id = 0, New List(Of orden_caracteristica), Muchos(Of orden_caracteristica)("orden_id", id))
                 _lst_OrdenCaracteristica.ForEach(Sub(x) x.Orden = Me)
             End If
             Return _lst_OrdenCaracteristica
@@ -535,12 +521,10 @@ Partial Public Class orden
         Return If(l Is Nothing, v_Estado, l.estado)
     End Function
 
-    ''' <summary>The sucursal where the order is (of its last line), or the workshop it was sent to.</summary>
+    ''' <summary>"T" when the last line is with a workshop, else "S" (in a sucursal).</summary>
     Public ReadOnly Property v_SucursalTaller As String
         Get
-            Dim ul = vUltimaLinea
-            If ul.proveedor_id > 0 AndAlso ul.estado = "ENVIADA" Then Return ul.Proveedor.razon_social
-            Return If(ul.sucursal_id = 0, Sucursal.nombre, ul.Sucursal.nombre)
+            Return If(vUltimaLinea.proveedor_id > 0, "T", "S")
         End Get
     End Property
 
@@ -653,6 +637,40 @@ Partial Public Class orden
         End Get
     End Property
 
+    Public ReadOnly Property vSucursal As String
+        Get
+            Return Sucursal.nombre
+        End Get
+    End Property
+
+    Public ReadOnly Property vClienteSucursal As String
+        Get
+            Return If(cliente_sucursal_id = 0, "", ClienteSucursal.nombre)
+        End Get
+    End Property
+
+    ''' <summary>What the order is about: the vehicle, else the equipment, else the client's product.</summary>
+    Public ReadOnly Property vProductoClienteFullStr As String
+        Get
+            If vehiculo_id > 0 Then Return vVehiculo
+            If equipo_id > 0 Then Return vEquipo
+            Return v_Productos
+        End Get
+    End Property
+
+    Public ReadOnly Property vListaPrecioNombre As String
+        Get
+            Return vListaPrecio.nombre
+        End Get
+    End Property
+
+    ''' <summary>Whether a sale invoice (not annulled) to the client bills the order.</summary>
+    Public ReadOnly Property v_Pagada As Boolean
+        Get
+            Return lst_FacturaLinea.Exists(Function(fl) fl.Factura.tipo_factura = "VENTA" AndAlso Not fl.Factura.anulado AndAlso fl.Factura.entidad_id = cliente_id)
+        End Get
+    End Property
+
     Public ReadOnly Property vVehiculo As String
         Get
             Return If(vehiculo_id = 0, "", Vehiculo.vChapaMarcaModelo)
@@ -705,6 +723,97 @@ Partial Public Class orden
             Return _vVehiculoEstado
         End Get
     End Property
+
+    Private _vEquipoEstado As equipo_estado
+    ''' <summary>The equipment state recorded with the order, else the last one of the equipment up to the order's day (an empty one when none).</summary>
+    Public ReadOnly Property vEquipoEstado As equipo_estado
+        Get
+            If _vEquipoEstado Is Nothing Then
+                If EquipoEstadoOrden.equipo_estado_id > 0 Then
+                    _vEquipoEstado = Uno(Of equipo_estado)(EquipoEstadoOrden.equipo_estado_id)
+                ElseIf equipo_id > 0 Then
+                    _vEquipoEstado = Lista(Of equipo_estado)("WHERE t.equipo_id = @p0 AND t.fechahora < @p1 ORDER BY t.fechahora DESC, t.id DESC LIMIT 1",
+                                                             Conexion, equipo_id, If(fecha_hora = Date.MinValue, ClsMain.FechaHora, fecha_hora).Date.AddDays(1)).FirstOrDefault
+                End If
+                If _vEquipoEstado Is Nothing Then _vEquipoEstado = New equipo_estado
+            End If
+            Return _vEquipoEstado
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' One row per group of equal jobs or products (same item, price, discount, description and
+    ''' voiding) with its quantity, amounts and the lines it stands for; sinAgrupar gives a row
+    ''' per line, soloVigentes leaves the voided ones out.
+    ''' </summary>
+    Public Function getSourceLineasOrden(sinAgrupar As Boolean, soloVigentes As Boolean) As List(Of LineaFuente)
+        Dim filas As New List(Of LineaFuente)
+        For Each ot In lst_OrdenTrabajo.FindAll(Function(x) x.EstadoFila <> "D" AndAlso Not (soloVigentes AndAlso x.vAnulado))
+            Dim f = If(sinAgrupar, Nothing, filas.Find(Function(r) r.lstOT.Count > 0 AndAlso r.OrdenTrabajo.trabajo_precio_id = ot.trabajo_precio_id AndAlso
+                r.precio = ot.precio_pactado AndAlso r.OrdenTrabajo.bonificacion_cliente = ot.bonificacion_cliente AndAlso
+                r.OrdenTrabajo.promocion_linea_cliente_id = ot.promocion_linea_cliente_id AndAlso r.OrdenTrabajo.usuario_id = ot.usuario_id AndAlso
+                r.vDescripcionCompleta = ot.v_trabajoObservacion AndAlso r.anulado = ot.anulado))
+            If f Is Nothing Then
+                f = New LineaFuente With {.OrdenTrabajo = ot, .codigo = ot.vCodTrabajo, .vDescripcionCompleta = ot.v_trabajoObservacion,
+                                          .precio = ot.precio_pactado, .anulado = ot.anulado, .vMotivoAnulacion = CStr(If(ot.getAdicional("anulado_motivo"), ""))}
+                filas.Add(f)
+            End If
+            f.lstOT.Add(ot)
+            f.cantidad += 1
+            f.vDescuentoMostrar += ot.bonificacion_cliente
+        Next
+        For Each op In lst_OrdenProducto_stk.FindAll(Function(x) x.EstadoFila <> "D" AndAlso x.tipo <> "PRODUCTO_STK" AndAlso Not (soloVigentes AndAlso x.vAnulado))
+            Dim f = If(sinAgrupar, Nothing, filas.Find(Function(r) r.lstOP.Count > 0 AndAlso r.OrdenProducto.producto_id = op.producto_id AndAlso
+                (op.producto_stk_id = 0) = (r.OrdenProducto.producto_stk_id = 0) AndAlso r.precio = op.precio_pactado AndAlso
+                r.OrdenProducto.promocion_linea_id = op.promocion_linea_id AndAlso r.vDescripcionCompleta = op.v_ProdDescripcion AndAlso r.anulado = op.anulado))
+            If f Is Nothing Then
+                f = New LineaFuente With {.OrdenProducto = op, .codigo = op.v_ProdCodBar, .vDescripcionCompleta = op.v_ProdDescripcion,
+                                          .precio = op.precio_pactado, .anulado = op.anulado, .vMotivoAnulacion = CStr(If(op.getAdicional("anulado_motivo"), ""))}
+                filas.Add(f)
+            End If
+            f.lstOP.Add(op)
+            f.cantidad += op.cantidad
+            f.vDescuentoMostrar += op.bonificacion
+        Next
+        Return filas
+    End Function
+
+    ''' <summary>A row of getSourceLineasOrden.</summary>
+    Public Class LineaFuente
+        Public Property cantidad As Decimal
+        Public Property codigo As String = ""
+        Public Property vDescripcionCompleta As String = ""
+        Public Property precio As Decimal
+        ''' <summary>The discount of all the row's units.</summary>
+        Public Property vDescuentoMostrar As Decimal
+        Public Property anulado As Date = orden_trabajo.SinAnular
+        Public Property vMotivoAnulacion As String = ""
+        Public Property OrdenTrabajo As New orden_trabajo
+        Public Property OrdenProducto As New orden_producto_stk
+        Public Property lstOT As New List(Of orden_trabajo)
+        Public Property lstOP As New List(Of orden_producto_stk)
+
+        ''' <summary>The quotes the row's lines came from.</summary>
+        Public ReadOnly Property vNroPresupuesto As String
+            Get
+                Dim lineas = lstOT.Where(Function(x) x.presupuesto_linea_id > 0).Select(Function(x) x.PresupuestoLinea).Concat(lstOP.Where(Function(x) x.presupuesto_linea_id > 0).Select(Function(x) x.PresupuestoLinea))
+                Return String.Join(", ", lineas.Select(Function(pl) pl.Presupuesto.nro_presupuesto).Distinct)
+            End Get
+        End Property
+
+        ''' <summary>The mechanics responsible for the row's jobs.</summary>
+        Public ReadOnly Property vUsuarios As String
+            Get
+                Return String.Join(", ", lstOT.Select(Function(x) x.vUsuario).Where(Function(u) u <> "").Distinct)
+            End Get
+        End Property
+
+        Public ReadOnly Property vTotalLinea As Decimal
+            Get
+                Return precio * cantidad - vDescuentoMostrar
+            End Get
+        End Property
+    End Class
 
     ''' <summary>The price list of the order: that its lines were priced with, else the client's.</summary>
     Public ReadOnly Property vListaPrecio As lista_precio

@@ -21,23 +21,6 @@ Partial Public Class orden_trabajo
     Public Property observacion As String = ""
     Public Property anulado As Date = SinAnular
 
-    Private _adicionales As String = ""
-    ''' <summary>The extra values (setAdicional) as stored in the row: "clave=valor" pairs separated by ";".</summary>
-    Public Property adicionales As String
-        Get
-            Return _adicionales
-        End Get
-        Set(value As String)
-            _adicionales = If(value, "")
-            CargarAdicionales(Me, _adicionales)
-        End Set
-    End Property
-
-    Public Shadows Sub setAdicional(clave As String, valor As Object)
-        MyBase.setAdicional(clave, valor)
-        _adicionales = ConAdicional(_adicionales, clave, valor)
-    End Sub
-
     Public Sub FillByOrden_trabajo(idBuscado As Integer, conn As MySqlConnection)
         CargarPorId(idBuscado, conn)
     End Sub
@@ -279,6 +262,35 @@ Partial Public Class orden_trabajo
     Public ReadOnly Property vSubTotalCostoJC As String
         Get
             Return ValoresOrden.CodigoJC(vSubTotalCosto)
+        End Get
+    End Property
+
+    ''' <summary>The state of the order's equipment recorded with the order.</summary>
+    Public ReadOnly Property vOrdenEstadoEquipo As String
+        Get
+            Dim ee = Orden.vEquipoEstado
+            Return If(ee.id = 0, "", (ee.fechahora.ToShortDateString & " " & ee.observaciones).Trim)
+        End Get
+    End Property
+
+    ''' <summary>Marks the job in the grouped views: its ant is the marker itself when the job is voided.</summary>
+    Public Class MarcaGrupal
+        Public Property ant As MarcaGrupal
+
+        Public Shared Operator =(a As MarcaGrupal, b As MarcaGrupal) As Boolean
+            Return a Is b
+        End Operator
+
+        Public Shared Operator <>(a As MarcaGrupal, b As MarcaGrupal) As Boolean
+            Return a IsNot b
+        End Operator
+    End Class
+
+    Public ReadOnly Property id_Fecha_Hora_Orden_Producto_Stk_Estado_Grupal As MarcaGrupal
+        Get
+            Dim m As New MarcaGrupal
+            If vAnulado Then m.ant = m
+            Return m
         End Get
     End Property
 
