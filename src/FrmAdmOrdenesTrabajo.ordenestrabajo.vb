@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The views the menu opens after a pick, and the handlers of the controls whose enable logic
-''' the other files hold: the customer's deposit and pre-invoice, the quick service.
+''' the other files hold: the customer's new order, deposit and pre-invoice, the quick service;
+''' the workshop view's works and materials to invoice.
 ''' </summary>
 Partial Public Class FrmAdmOrdenesTrabajo
 
@@ -18,6 +19,22 @@ Partial Public Class FrmAdmOrdenesTrabajo
         If dlg.ShowDialog <> DialogResult.OK Then Return Nothing
         Return New FrmAdmOrdenesTrabajo(CType(dlg.Tag, cliente))
     End Function
+
+    Private Sub btnNuevaOrden_Click(sender As Object, e As EventArgs) Handles btnNuevaOrden.Click
+        Dim frm As Form = modPermisos.ClsPermisos.loadForm(New FrmOrden(Cls.Cliente), True)
+        frm.MdiParent = Nothing
+        If frm.ShowDialog = DialogResult.OK Then BuscarOrdenes(Nothing, Nothing)
+    End Sub
+
+    Private Sub AgregarTrabajosAFacturar(sender As Object, e As EventArgs) Handles MyBase.Load
+        cmsOrdenes_Prov.Items.Add("Trabajos y Materiales a Facturar", Nothing, AddressOf VerTrabajosMateriales)
+    End Sub
+
+    ''' <summary>The works and materials of the order received from the workshop and not yet invoiced.</summary>
+    Private Sub VerTrabajosMateriales(sender As Object, e As EventArgs)
+        Dim frm As New DlgTrabajosMateriales(Cls.Orden, Cls.Proveedor)
+        frm.ShowDialog(Me)
+    End Sub
 
     ''' <summary>Señar: a deposit; Prefactura: a pre-invoice of the order, for its customer or another one picked.</summary>
     Private Sub btnPrefactura_Cli_Click(sender As Object, e As EventArgs) Handles btnSeniarOrden_Cli.Click, btnPrefactura_Cli.Click, btnPrefacturaOtraEnt_Cli.Click

@@ -70,8 +70,10 @@ Public Class InventariosTests
     Private Shared Function NuevaOrden(trn As MySqlTransaction, ByRef o As orden) As String
         Dim corto = New Random().Next(1000000, 9999999).ToString
         o = New orden With {.nro_orden = ClsVariablesSesion.Instancia.Sucursal.nro.ToString.PadLeft(4, "0"c) & "-" & corto.PadLeft(8, "0"c),
-                            .sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id, .fecha_hora = Now}
+                            .sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id, .fecha_hora = Now, .fecha_compromiso = Now, .fecha_trabajo = Now}
         o.Insert(Sesion.Conn, trn)
+        ' Entered, as FrmOrden leaves a new order (FrmOrden shows it).
+        Call New orden_linea With {.orden_id = o.id, .estado = "INGRESADA", .sucursal_id = o.sucursal_id, .fechahora = Now}.Insert(Sesion.Conn, trn)
         Return corto
     End Function
 

@@ -259,6 +259,55 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
+    Public Sub LaNuevaOrdenDelClientePideUnTrabajoYFechasEnOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli As New cliente With {.nombre = "Ines", .apellido = "Nueva"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 ' As the customer view's Nueva Orden opens it.
+                                 Dim frm As New FrmOrden(cli)
+                                 frm.Show()
+                                 Assert.StartsWith("Nueva Orden de Trabajo del cliente", frm.Text)
+                                 Dim args As New ComponentModel.CancelEventArgs
+                                 Invocar(frm, "dgvTrabajosOrden_Validating", Nothing, args)
+                                 Assert.True(args.Cancel)
+                                 Dim cls = CType(Campo(frm, "Cls"), ClsServicios)
+                                 cls.Orden.lst_OrdenTrabajo.Add(New orden_trabajo With {.EstadoFila = "N"})
+                                 args = New ComponentModel.CancelEventArgs
+                                 Invocar(frm, "dgvTrabajosOrden_Validating", Nothing, args)
+                                 Assert.False(args.Cancel)
+                                 ' The workshop's date may not come after the customer's.
+                                 Hallar(Of DateTimePicker)(frm, "dtpTrabajo").Value = Hallar(Of DateTimePicker)(frm, "dtpCliente").Value.AddDays(2)
+                                 args = New ComponentModel.CancelEventArgs
+                                 Invocar(frm, "dtpFechas_Validating", Nothing, args)
+                                 Assert.True(args.Cancel)
+                                 ' The time spent on the order, logged when it is saved.
+                                 frm.GetType.GetField("SegundosTimer", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, 3725)
+                                 Assert.Equal("01:02:05", Invocar(frm, "ConvertirSegundosACadena"))
+                                 frm.Close()
+                                 Assert.False(CType(Campo(frm, "tmrUsoOrden"), Timer).Enabled)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ModificarLaOrdenNoCambiaElCostoQueLaListaNoDejaCambiar()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 ' As Modificar opens it.
+                                 Dim frm As New FrmOrden(o, False)
+                                 frm.Show()
+                                 Assert.Equal(o.nro_orden.Substring(o.nro_orden.LastIndexOf("-") + 1), Hallar(Of TextBox)(frm, "txtNroOrden").Text)
+                                 Dim grilla = Hallar(Of DataGridView)(frm, "dgvTrabajosOrden")
+                                 Assert.Equal(1, grilla.Rows.Count)
+                                 grilla.CurrentCell = grilla.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                 ' F2 assigns the cost only of a job whose price is marked COSTO MODIFICABLE: this one is not, so nothing is asked.
+                                 Invocar(frm, "dgv_KeyDown", grilla, New KeyEventArgs(Keys.F2))
+                                 Assert.Equal(100D, o.lst_OrdenTrabajo.Single.costo_pactado)
+                                 Assert.False(CType(Campo(frm, "btnTrabModifCosto"), ToolStripMenuItem).Enabled)
+                                 frm.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RegistrarOperacionManualLaEscribeEnElLog()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = OrdenNueva(trn).Orden
