@@ -57,6 +57,7 @@ Public Class DlgLista
     Protected Function Columna(propiedad As String, titulo As String, Optional formato As String = "") As DataGridViewTextBoxColumn
         Dim c As New DataGridViewTextBoxColumn With {.DataPropertyName = propiedad, .HeaderText = titulo, .Name = "col" & propiedad}
         c.DefaultCellStyle.Format = formato
+        dgv.AutoGenerateColumns = False
         dgv.Columns.Add(c)
         Return c
     End Function
