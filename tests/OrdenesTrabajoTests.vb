@@ -333,25 +333,47 @@ Public Class OrdenesTrabajoTests
                              End Sub)
     End Sub
 
+    ''' <summary>A new order sent to the workshop and received from it (the body of FrmTratarOrden's batch, on this transaction).</summary>
+    Private Shared Function OrdenRecibidaDelTaller(trn As MySqlTransaction, taller As proveedor) As Integer
+        Dim id = OrdenNueva(trn).Orden.id
+        For Each estado In {"ENVIADA", "RECIBIDA"}
+            Dim s As New ClsServicios With {.Proveedor = taller, .Orden = Cargar(id)}
+            Assert.True(If(estado = "ENVIADA", s.AdecuarEnvio(), s.AdecuarRecepcion()))
+            s.PersistirOrden(False, Date.MinValue)
+            s.CambiarEstadoOrden(estado, False, taller, Nothing)
+        Next
+        Return id
+    End Function
+
     <Fact>
     Public Sub LosEnviosATallerSeListanConSuRecepcion()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim taller As New proveedor With {.razon_social = "Taller Envios", .fnombre = "Taller Envios"}
                                  taller.Insert(Sesion.Conn, trn)
-                                 Dim id = OrdenNueva(trn).Orden.id
-                                 For Each estado In {"ENVIADA", "RECIBIDA"}
-                                     Dim s As New ClsServicios With {.Proveedor = taller, .Orden = Cargar(id)}
-                                     Assert.True(If(estado = "ENVIADA", s.AdecuarEnvio(), s.AdecuarRecepcion()))
-                                     s.Orden.v_Deposito = s.Orden.v_Deposito
-                                     s.PersistirOrden(False, Date.MinValue)
-                                     s.CambiarEstadoOrden(estado, False, taller, Nothing)
-                                 Next
+                                 Dim id = OrdenRecibidaDelTaller(trn, taller)
                                  ' What FrmAdmEnviosOT of the workshop searches and shows.
                                  Dim cot As New ClsOrdenesTrabajo With {.Proveedor = taller}
                                  cot.CargarEnvios(ClsMain.FechaHoy, ClsMain.FechaHoy, taller.id)
                                  Dim envio = cot.lstOrdenLinea.Single(Function(l) l.estado = "ENVIADA")
                                  Assert.Equal(id, envio.orden_id)
                                  Assert.Equal("RECIBIDA", envio.vOrdenLineaRecepcion.estado)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaVistaDelTallerMuestraLoRecibidoAFacturar()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim taller As New proveedor With {.razon_social = "Taller Factura", .fnombre = "Taller Factura"}
+                                 taller.Insert(Sesion.Conn, trn)
+                                 Dim o = Cargar(OrdenRecibidaDelTaller(trn, taller))
+                                 ' As the workshop view's Trabajos y Materiales a Facturar opens it.
+                                 Dim dlg As New DlgTrabajosMateriales(o, taller)
+                                 dlg.Show()
+                                 Dim clb = Hallar(Of CheckedListBox)(dlg, "clbTrabajos")
+                                 Assert.Equal(o.lst_OrdenTrabajo.Single.id, CType(clb.CheckedItems.Cast(Of Object).Single, orden_trabajo).id)
+                                 Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(DialogResult.OK, dlg.DialogResult)
+                                 Assert.Single(dlg.lst_OrdenTrabajo)
                              End Sub)
     End Sub
 
