@@ -45,6 +45,26 @@ Partial Public Class PresupuestosTests
                              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TraerPresupuestoDevuelveLasLineasPendientesMarcadas()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli = NuevoCliente(trn)
+                                 Dim tomado = NuevoPresupuesto(cli)
+                                 Dim pres = NuevoPresupuesto(cli)
+                                 ' As the product order opens it, leaving out the lines it already took.
+                                 Dim dlg As New DlgPresupuestosLineas(New vehiculo, cli, tomado.lstPresupuestoLinea, True)
+                                 dlg.Show()
+                                 Try
+                                     Assert.Equal({pres.id}, dlg.dgvPresupuestos.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, presupuesto).id))
+                                     Llamar(dlg, GetType(DlgPresupuestosLineas), "btnAceptar_Click", Nothing, Nothing)
+                                     Assert.Equal(DialogResult.OK, dlg.DialogResult)
+                                     Assert.Equal(pres.lstPresupuestoLinea.Single.id, CType(dlg.Tag, List(Of presupuesto_linea)).Single.id)
+                                 Finally
+                                     dlg.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
     ''' <summary>A job with its price saved, as FrmTrabajo saves it after "Agregar Trabajo" and FrmTrabajoPrecio.</summary>
     Private Shared Function NuevoTrabajo(frm As FrmTrabajo, rub As rubro, nombre As String) As ClsServicios
         Llamar(frm, GetType(FrmTrabajo), "btnAgregarTrabajo_Click", Nothing, Nothing)
