@@ -20,6 +20,14 @@ Partial Public Class FrmAdmOrdenesTrabajo
         Return New FrmAdmOrdenesTrabajo(CType(dlg.Tag, cliente))
     End Function
 
+    ''' <summary>
+    ''' Opening the screen selects its orders tab, as the ERP's menu did: the orders of the first
+    ''' state are loaded (or, when the screen was opened on an order, that order is found).
+    ''' </summary>
+    Private Sub FrmAdmOrdenesTrabajo_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+        If Cls.Orden IsNot Nothing AndAlso Cls.Orden.id > 0 Then UbicarOrden() Else tbcOrdenes_SelectedIndexChanged(Nothing, Nothing)
+    End Sub
+
     Private Sub btnNuevaOrden_Click(sender As Object, e As EventArgs) Handles btnNuevaOrden.Click
         Dim frm As Form = modPermisos.ClsPermisos.loadForm(New FrmOrden(Cls.Cliente), True)
         frm.MdiParent = Nothing
