@@ -53,6 +53,7 @@ Public Class MenuPrincipal
         agregar("Actualización de precios de trabajos por lista", Function() New FrmActualizacionTrabajosListaPrecios())
 
         ' Rubros e inventarios de servicio
+        agregar("Rubros", Function() New FrmProductoRubro(ClsVariablesSesion.Instancia))
         agregar("Inventarios de servicio", Function() New FrmDiferenciasInventariosServ(False))
         agregar("Mis inventarios de servicio", Function() New FrmDiferenciasInventariosServ(True))
 

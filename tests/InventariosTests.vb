@@ -1,6 +1,22 @@
 ''' <summary>Rubros and service inventories: FrmProductoRubro, FrmDiferenciasInventariosServ, FrmInventarioDepositoServ.</summary>
 Public Class InventariosTests
 
+    ''' <summary>The rubro screen with the parts its handlers use within reach.</summary>
+    Private Class Rubros
+        Inherits FrmProductoRubro
+        Public Sub New()
+            MyBase.New(Sesion.Abrir())
+        End Sub
+        Public ReadOnly Property ClsRubro As modStock.ClsProductoRubro
+            Get
+                Return Cls
+            End Get
+        End Property
+        Public Function Arbol() As List(Of rubro)
+            Return tvRubros.Nodes.Cast(Of TreeNode).Select(Function(n) CType(n.Tag, rubro)).ToList
+        End Function
+    End Class
+
     ''' <summary>The inventories screen with the parts its handlers use within reach.</summary>
     Private Class Diferencias
         Inherits FrmDiferenciasInventariosServ
@@ -94,6 +110,49 @@ Public Class InventariosTests
         c.Show()
         Return c
     End Function
+
+    <Fact>
+    Public Sub UnRubroNuevoSeGuardaYApareceEnElArbol()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Using f As New Rubros
+                                     f.Show()
+                                     f.ClsRubro.Rubro.descripcion = "RUBRO INV " & Now.Ticks
+                                     f.ClsRubro.Rubro.lst_Propiedad.Add(New propiedad With {.nombre = "Color", .EstadoFila = "N"})
+                                     f.ClsRubro.PersistirRubro()
+                                     Dim id = f.ClsRubro.Rubro.id
+                                     Using otra As New Rubros
+                                         otra.Show()
+                                         Dim r = otra.Arbol.Find(Function(x) x.id = id)
+                                         Assert.NotNull(r)
+                                         Assert.Equal("Color", r.lst_Propiedad.Single.nombre)
+                                     End Using
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnRubroConTrabajosSeBorraRecienCuandoSusTrabajosPasanAOtro()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim viejo As New rubro With {.descripcion = "VIEJO"}, nuevo As New rubro With {.descripcion = "NUEVO"}
+                                 viejo.Insert(Sesion.Conn, trn) : nuevo.Insert(Sesion.Conn, trn)
+                                 Dim t As New trabajo With {.trabajo = "Cambio de pantalla", .rubro_id = viejo.id}
+                                 t.Insert(Sesion.Conn, trn)
+                                 Using f As New Rubros
+                                     f.ClsRubro.Rubro = viejo
+                                     Assert.True(f.ClsRubro.Rubro.ExistenTrabajos)
+                                     ' What FrmTrabajo(rubro)'s "Cambiar rubro" saves for the jobs chosen.
+                                     Dim cls As New ClsServicios
+                                     t.rubro_id = nuevo.id : t.EstadoFila = "U"
+                                     cls.lstTrabajo = New List(Of trabajo) From {t}
+                                     cls.UpdateTrabajos()
+                                     Assert.False(f.ClsRubro.Rubro.ExistenTrabajos)
+                                     f.ClsRubro.Rubro.EstadoFila = "D"
+                                     f.ClsRubro.PersistirRubro()
+                                 End Using
+                                 Assert.Equal(0, Contar("SELECT COUNT(*) FROM rubro WHERE id = @id", viejo.id))
+                                 Assert.Equal(nuevo.id, Contar("SELECT rubro_id FROM trabajo WHERE id = @id", t.id))
+                             End Sub)
+    End Sub
 
     <Fact>
     Public Sub ElInventarioDeUnDepositoApareceEnLaListaDeInventariosDeServicio()
