@@ -198,14 +198,14 @@ Public Class OrdenesTrabajoTests
         Sesion.EnTransaccion(Sub(trn)
                                  Dim usu As New usuario With {.login = "ot" & Guid.NewGuid.ToString("N").Substring(0, 8), .nombre = "Sin", .apellido = "Permiso"}
                                  usu.Insert(Sesion.Conn, trn)
-                                 ' The lookup the state change asks first (it creates the authorisation where missing).
-                                 Assert.False(usuario_autorizado.TieneAutorizacion("ENVIAR ORDEN A LOGISTICA", "", usu.id))
+                                 ' The lookup the state change asks first (it creates the authorisation where missing); without it, FrmAutorizar is asked.
+                                 Assert.False(usuario_autorizado.EstaAutorizado("ENVIAR ORDEN A LOGISTICA", "", usu.id))
                                  Using cmd As New MySqlCommand("INSERT INTO usuario_permiso (usuario_id, permiso_id) SELECT @u, id FROM permiso WHERE nombre = @n", Sesion.Conn, trn)
                                      cmd.Parameters.AddWithValue("@u", usu.id)
                                      cmd.Parameters.AddWithValue("@n", "ENVIAR ORDEN A LOGISTICA")
                                      cmd.ExecuteNonQuery()
                                  End Using
-                                 Assert.True(usuario_autorizado.TieneAutorizacion("ENVIAR ORDEN A LOGISTICA", "", usu.id))
+                                 Assert.True(usuario_autorizado.EstaAutorizado("ENVIAR ORDEN A LOGISTICA", "", usu.id))
                              End Sub)
     End Sub
 
