@@ -137,6 +137,21 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
+    Public Sub ElNumeroTecleadoUbicaLaOrdenEnLaGrilla()
+        Sesion.EnTransaccion(Sub(trn)
+                                 OrdenNueva(trn)
+                                 Dim nro = OrdenNueva(trn).Orden.nro_orden
+                                 Dim f As New FrmAdmOrdenesTrabajo
+                                 f.Show()
+                                 Invocar(f, "lklEstadoOrden_LinkClicked", Hallar(Of LinkLabel)(f, "lklIngresada"), Nothing)
+                                 Hallar(Of TextBox)(f, "txtNroOrden").Text = nro.Substring(nro.Length - 6)
+                                 f.txtNroOrden_KeyPress(Nothing, New KeyPressEventArgs(ChrW(Keys.Enter)))
+                                 Assert.Equal(nro, CType(Hallar(Of DataGridView)(f, "dgvOrdenes").CurrentRow.DataBoundItem, orden).nro_orden)
+                                 f.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EnviarALogisticaTomaLasOrdenesDeFrmTratarOrden()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim id = OrdenNueva(trn).Orden.id
