@@ -323,6 +323,31 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
+    Public Sub ElMaterialSeAgregaConSuImporte()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim mat As New material With {.material = "Oro 18k OT", .tipo = "METAL", .aplica_a = "ORDEN TRABAJO", .precio = 100}
+                                 mat.Insert(Sesion.Conn, trn)
+                                 Call New material_utilidad With {.material_id = mat.id, .cantidad_desde = 0, .utilidad = 2}.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstMaterial = Nothing
+                                 Try
+                                     ' As FrmOrden's add-material button opens it.
+                                     Dim dlg As New DlgOrdenMaterial(Nothing)
+                                     dlg.Show()
+                                     Hallar(Of ComboBox)(dlg, "cbxMateriales").SelectedValue = mat.id
+                                     Hallar(Of ComboBox)(dlg, "cbxPertenece").Text = "TALLER"
+                                     Hallar(Of TextBox)(dlg, "txtCantidad").Text = "3"
+                                     Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                     Dim om = CType(dlg.Tag, orden_material)
+                                     Assert.Equal(mat.id, om.material_id)
+                                     Assert.Equal(3D, om.cantidad)
+                                     Assert.Equal(orden_material.CalcularPrecio(mat.v_Precio, 3, 2), om.importe)
+                                 Finally
+                                     ClsEnumerados.Instancia.lstMaterial = Nothing
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RegistrarOperacionManualLaEscribeEnElLog()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = OrdenNueva(trn).Orden
