@@ -117,6 +117,7 @@ Public Class DlgFornituras
                 End With
 
             Catch ex As Exception
+                cls.gettrn.Rollback()
                 MessageBox.Show(ex.Message)
             End Try
             If isok Then

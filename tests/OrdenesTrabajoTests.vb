@@ -348,6 +348,49 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
+    Public Sub LaFornituraGuardadaSeEligeEnElDialogo()
+        Sesion.EnTransaccion(Sub(trn)
+                                 ' What DlgFornituras' Guardar saves, on this transaction.
+                                 Dim s As New ClsServicios
+                                 s.Fornitura = New fornitura With {.descripcion = "Corona OT", .costo = 5, .precio = 12, .EstadoFila = "N"}
+                                 s.PersistirFornitura()
+                                 ClsEnumerados.Instancia.lstFornituras = Nothing
+                                 Try
+                                     Dim dlg As New DlgFornituras
+                                     dlg.Show()
+                                     Dim grilla = Hallar(Of DataGridView)(dlg, "dgvFornituras")
+                                     Dim fila = grilla.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, fornitura).id = s.Fornitura.id)
+                                     grilla.CurrentCell = fila.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                     Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                     Assert.Equal("Corona OT", CType(dlg.Tag, fornitura).descripcion)
+                                     Assert.Equal(DialogResult.OK, dlg.DialogResult)
+                                 Finally
+                                     ClsEnumerados.Instancia.lstFornituras = Nothing
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElDepositoDeLaOrdenSeEligeOQuedaElDeSiempre()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = OrdenNueva(trn).Orden
+                                 Dim deps = {"A", "B"}.Select(Function(n)
+                                                                  Dim d As New deposito With {.nombre = "Dep " & n, .nro_deposito = 7, .sucursal_id = Suc()}
+                                                                  d.Insert(Sesion.Conn, trn)
+                                                                  Return d
+                                                              End Function).ToList
+                                 ' As FrmTratarOrden opens it for an order it takes, with the order's default deposit.
+                                 Dim frm As New FrmDepositoOrden(o, deps, deps(1))
+                                 frm.Show()
+                                 Assert.Same(deps(1), Hallar(Of ComboBox)(frm, "cbxDeposito").SelectedItem)
+                                 Hallar(Of CheckBox)(frm, "chkUsarPorDefecto").Checked = True
+                                 Invocar(frm, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Same(deps(1), frm.Tag)
+                                 Assert.True(frm.UsarPorDefecto)
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RegistrarOperacionManualLaEscribeEnElLog()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = OrdenNueva(trn).Orden
