@@ -299,8 +299,8 @@ Public Class FrmActualizacionTrabajos
             pnlListasPrecios.Visible = True
         End If
 
-        ' FIJAR and CALCULAR need no amount, so update is enabled at once. The other types disable
-        ' update and enable preview.
+        ' FIJAR and CALCULAR need no amount, so update is enabled at once. The other types also
+        ' enable preview.
         If cbxTipo.Text.ToUpper = "FIJAR PRECIO VTA" Or cbxTipo.Text.ToUpper = "CALCULAR PRECIO VTA" Then
             pnlRedondeo.Visible = False
             Label3.Visible = False
@@ -312,7 +312,6 @@ Public Class FrmActualizacionTrabajos
             pnlRedondeo.Visible = True
             Label3.Visible = True
             btnVistaPrevia.Enabled = True
-            btnActualizar.Enabled = False
             txtPorcentaje.Visible = True
             lblTipo.Visible = True
         End If

@@ -270,6 +270,7 @@ Partial Public Class PresupuestosTests
                                      CType(GetType(FrmActualizacionTrabajos).GetProperty(redondeo, Flags).GetValue(frm), RadioButton).Checked = True
                                      frm.cbxTipo.Text = tipo
                                      frm.txtPorcentaje.Text = valor.ToString
+                                     Assert.True(frm.btnActualizar.Enabled)
                                      frm.Recalcular()
                                      ' As "Actualizar" saves the recalculated values (the form's own list, 0).
                                      frm.cls.PersistirPreciosActualizados(frm.cbxTipo.Text, frm.listaPrecioId)
