@@ -137,6 +137,21 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
+    Public Sub ElNumeroTecleadoUbicaLaOrdenEnLaGrilla()
+        Sesion.EnTransaccion(Sub(trn)
+                                 OrdenNueva(trn)
+                                 Dim nro = OrdenNueva(trn).Orden.nro_orden
+                                 Dim f As New FrmAdmOrdenesTrabajo
+                                 f.Show()
+                                 Invocar(f, "lklEstadoOrden_LinkClicked", Hallar(Of LinkLabel)(f, "lklIngresada"), Nothing)
+                                 Hallar(Of TextBox)(f, "txtNroOrden").Text = nro.Substring(nro.Length - 6)
+                                 f.txtNroOrden_KeyPress(Nothing, New KeyPressEventArgs(ChrW(Keys.Enter)))
+                                 Assert.Equal(nro, CType(Hallar(Of DataGridView)(f, "dgvOrdenes").CurrentRow.DataBoundItem, orden).nro_orden)
+                                 f.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EnviarALogisticaTomaLasOrdenesDeFrmTratarOrden()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim id = OrdenNueva(trn).Orden.id
@@ -198,14 +213,14 @@ Public Class OrdenesTrabajoTests
         Sesion.EnTransaccion(Sub(trn)
                                  Dim usu As New usuario With {.login = "ot" & Guid.NewGuid.ToString("N").Substring(0, 8), .nombre = "Sin", .apellido = "Permiso"}
                                  usu.Insert(Sesion.Conn, trn)
-                                 ' The lookup the state change asks first (it creates the authorisation where missing).
-                                 Assert.False(usuario_autorizado.TieneAutorizacion("ENVIAR ORDEN A LOGISTICA", "", usu.id))
+                                 ' The lookup the state change asks first (it creates the authorisation where missing); without it, FrmAutorizar is asked.
+                                 Assert.False(usuario_autorizado.EstaAutorizado("ENVIAR ORDEN A LOGISTICA", "", usu.id))
                                  Using cmd As New MySqlCommand("INSERT INTO usuario_permiso (usuario_id, permiso_id) SELECT @u, id FROM permiso WHERE nombre = @n", Sesion.Conn, trn)
                                      cmd.Parameters.AddWithValue("@u", usu.id)
                                      cmd.Parameters.AddWithValue("@n", "ENVIAR ORDEN A LOGISTICA")
                                      cmd.ExecuteNonQuery()
                                  End Using
-                                 Assert.True(usuario_autorizado.TieneAutorizacion("ENVIAR ORDEN A LOGISTICA", "", usu.id))
+                                 Assert.True(usuario_autorizado.EstaAutorizado("ENVIAR ORDEN A LOGISTICA", "", usu.id))
                              End Sub)
     End Sub
 
@@ -308,6 +323,31 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
+    Public Sub ElMaterialSeAgregaConSuImporte()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim mat As New material With {.material = "Oro 18k OT", .tipo = "METAL", .aplica_a = "ORDEN TRABAJO", .precio = 100}
+                                 mat.Insert(Sesion.Conn, trn)
+                                 Call New material_utilidad With {.material_id = mat.id, .cantidad_desde = 0, .utilidad = 2}.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstMaterial = Nothing
+                                 Try
+                                     ' As FrmOrden's add-material button opens it.
+                                     Dim dlg As New DlgOrdenMaterial(Nothing)
+                                     dlg.Show()
+                                     Hallar(Of ComboBox)(dlg, "cbxMateriales").SelectedValue = mat.id
+                                     Hallar(Of ComboBox)(dlg, "cbxPertenece").Text = "TALLER"
+                                     Hallar(Of TextBox)(dlg, "txtCantidad").Text = "3"
+                                     Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                     Dim om = CType(dlg.Tag, orden_material)
+                                     Assert.Equal(mat.id, om.material_id)
+                                     Assert.Equal(3D, om.cantidad)
+                                     Assert.Equal(orden_material.CalcularPrecio(mat.v_Precio, 3, 2), om.importe)
+                                 Finally
+                                     ClsEnumerados.Instancia.lstMaterial = Nothing
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RegistrarOperacionManualLaEscribeEnElLog()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = OrdenNueva(trn).Orden
@@ -333,25 +373,47 @@ Public Class OrdenesTrabajoTests
                              End Sub)
     End Sub
 
+    ''' <summary>A new order sent to the workshop and received from it (the body of FrmTratarOrden's batch, on this transaction).</summary>
+    Private Shared Function OrdenRecibidaDelTaller(trn As MySqlTransaction, taller As proveedor) As Integer
+        Dim id = OrdenNueva(trn).Orden.id
+        For Each estado In {"ENVIADA", "RECIBIDA"}
+            Dim s As New ClsServicios With {.Proveedor = taller, .Orden = Cargar(id)}
+            Assert.True(If(estado = "ENVIADA", s.AdecuarEnvio(), s.AdecuarRecepcion()))
+            s.PersistirOrden(False, Date.MinValue)
+            s.CambiarEstadoOrden(estado, False, taller, Nothing)
+        Next
+        Return id
+    End Function
+
     <Fact>
     Public Sub LosEnviosATallerSeListanConSuRecepcion()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim taller As New proveedor With {.razon_social = "Taller Envios", .fnombre = "Taller Envios"}
                                  taller.Insert(Sesion.Conn, trn)
-                                 Dim id = OrdenNueva(trn).Orden.id
-                                 For Each estado In {"ENVIADA", "RECIBIDA"}
-                                     Dim s As New ClsServicios With {.Proveedor = taller, .Orden = Cargar(id)}
-                                     Assert.True(If(estado = "ENVIADA", s.AdecuarEnvio(), s.AdecuarRecepcion()))
-                                     s.Orden.v_Deposito = s.Orden.v_Deposito
-                                     s.PersistirOrden(False, Date.MinValue)
-                                     s.CambiarEstadoOrden(estado, False, taller, Nothing)
-                                 Next
+                                 Dim id = OrdenRecibidaDelTaller(trn, taller)
                                  ' What FrmAdmEnviosOT of the workshop searches and shows.
                                  Dim cot As New ClsOrdenesTrabajo With {.Proveedor = taller}
                                  cot.CargarEnvios(ClsMain.FechaHoy, ClsMain.FechaHoy, taller.id)
                                  Dim envio = cot.lstOrdenLinea.Single(Function(l) l.estado = "ENVIADA")
                                  Assert.Equal(id, envio.orden_id)
                                  Assert.Equal("RECIBIDA", envio.vOrdenLineaRecepcion.estado)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaVistaDelTallerMuestraLoRecibidoAFacturar()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim taller As New proveedor With {.razon_social = "Taller Factura", .fnombre = "Taller Factura"}
+                                 taller.Insert(Sesion.Conn, trn)
+                                 Dim o = Cargar(OrdenRecibidaDelTaller(trn, taller))
+                                 ' As the workshop view's Trabajos y Materiales a Facturar opens it.
+                                 Dim dlg As New DlgTrabajosMateriales(o, taller)
+                                 dlg.Show()
+                                 Dim clb = Hallar(Of CheckedListBox)(dlg, "clbTrabajos")
+                                 Assert.Equal(o.lst_OrdenTrabajo.Single.id, CType(clb.CheckedItems.Cast(Of Object).Single, orden_trabajo).id)
+                                 Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(DialogResult.OK, dlg.DialogResult)
+                                 Assert.Single(dlg.lst_OrdenTrabajo)
                              End Sub)
     End Sub
 
