@@ -44,15 +44,15 @@ Partial Public Class FrmAdmOrdenesTrabajo
         frm.ShowDialog(Me)
     End Sub
 
-    ''' <summary>Señar: a deposit; Prefactura: a pre-invoice of the order, for its customer or another one picked.</summary>
-    Private Sub btnPrefactura_Cli_Click(sender As Object, e As EventArgs) Handles btnSeniarOrden_Cli.Click, btnPrefactura_Cli.Click, btnPrefacturaOtraEnt_Cli.Click
+    ''' <summary>Señar (and its trial item): a deposit; Prefactura: a pre-invoice of the order, for its customer or another one picked.</summary>
+    Private Sub btnPrefactura_Cli_Click(sender As Object, e As EventArgs) Handles btnSeniarOrden_Cli.Click, btnSeniarOrden_Cli_PruebaV.Click, btnPrefactura_Cli.Click, btnPrefacturaOtraEnt_Cli.Click
         Dim cli As entidad = Nothing
         If sender Is btnPrefacturaOtraEnt_Cli Then
             Dim dlg As New modEntidad.DlgCliente
             If dlg.ShowDialog <> DialogResult.OK Then Exit Sub
             cli = dlg.Tag
         End If
-        Dim frm As Form = modPermisos.ClsPermisos.loadForm(New modVentas.FrmFacturaExistencia(New List(Of orden) From {Cls.Orden}, "PREFACTURA", True, True, cli, sender Is btnSeniarOrden_Cli), True)
+        Dim frm As Form = modPermisos.ClsPermisos.loadForm(New modVentas.FrmFacturaExistencia(New List(Of orden) From {Cls.Orden}, "PREFACTURA", True, True, cli, sender IsNot btnPrefactura_Cli AndAlso sender IsNot btnPrefacturaOtraEnt_Cli), True)
         frm.MdiParent = Nothing
         If frm.ShowDialog = DialogResult.OK Then BuscarOrdenes(Nothing, Nothing)
     End Sub
