@@ -373,7 +373,7 @@ Public Class FrmTrabajo
         ' must be selected.
         If Me.dgvTrabajos.Visible = False Then
             Return Me.PrecioSeleccionado.Trabajo
-        ElseIf bgsTrabajos.Position <> -1 Then
+        ElseIf bgsTrabajos.Position <> -1 AndAlso bgsTrabajos.Position < bgsTrabajos.Count Then
             Return CType(Me.bgsTrabajos(bgsTrabajos.Position), trabajo)
         Else
             Return Nothing
@@ -381,7 +381,7 @@ Public Class FrmTrabajo
     End Function
 
     Protected Function PrecioSeleccionado() As trabajo_precio
-        If bgsPrecios.Position <> -1 Then
+        If bgsPrecios.Position <> -1 AndAlso bgsPrecios.Position < bgsPrecios.Count Then
             Return CType(Me.bgsPrecios(Me.bgsPrecios.Position), trabajo_precio)
         Else
             Return Nothing
