@@ -225,7 +225,7 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
-    Public Sub ParaAsignarTrabajosSeOfrecenLosMecanicos()
+    Public Sub ParaAsignarTrabajosSeOfrecenLosMecanicosYLosTrabajos()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim rol As New rol With {.nombre = "MECANICO OT"}
                                  rol.Insert(Sesion.Conn, trn)
@@ -242,6 +242,10 @@ Public Class OrdenesTrabajoTests
                                      frm.Show()
                                      Dim cbx = Hallar(Of ComboBox)(frm, "cbxUsuario")
                                      Assert.Equal({mecanico.id}, CType(cbx.DataSource, List(Of usuario)).Select(Function(u) u.id))
+                                     ' The order's work, not voided, is offered and ticked as unassigned.
+                                     Dim clb = Hallar(Of CheckedListBox)(frm, "clbTrabajos")
+                                     Assert.Equal(1, clb.Items.Count)
+                                     Assert.Equal(1, clb.CheckedItems.Count)
                                      frm.Close()
                                  Finally
                                      With ClsEnumerados.Instancia

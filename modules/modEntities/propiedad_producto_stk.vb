@@ -7,7 +7,7 @@ Partial Public Class propiedad_producto_stk
     Public Property propiedad_valor_id As Integer
     Public Property valor As String = ""
     Public Property observaciones As String = ""
-    Public Property fecha_hora As Date
+    Public Property fecha_hora As Date = #1/1/1900#
 
     Private _Propiedad As propiedad
     Public Property Propiedad As propiedad
