@@ -220,6 +220,7 @@ Public Class InventariosTests
                                      Assert.Same(l, c.Boton("btnVerOT", l).Tag)
                                      Using fo As New FrmOrden(l.Orden, True)
                                          fo.Show()
+                                         Assert.Equal(o.nro_orden.Substring(5), fo.txtNroOrden.Text)
                                      End Using
                                      Pulsar(c.Boton("btnDialogos", l))
                                      Dim dlg = Application.OpenForms.OfType(Of modComunicacion.FrmDialogos).Single
