@@ -80,6 +80,11 @@ Public Class FrmTrabajo
 
     End Sub
 
+    Private Sub FrmTrabajo_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' AutoValidate is EnableAllowFocusChange: a field left invalid does not keep the screen open (Mono cancels the close).
+        If e.CloseReason = CloseReason.UserClosing Then e.Cancel = False
+    End Sub
+
     Private Sub FrmTrabajo_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         ClsEstilo.AplicarEstilo(Me, ClsVariablesSesion.Instancia)
 
