@@ -23,6 +23,11 @@ Public Class FrmTrabajoPrecio
         Cls.Trabajo_Precio = Nothing
         Cls.Trabajo_Precio.EstadoFila = "N"
     End Sub
+    Private Sub FrmTrabajoPrecio_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' AutoValidate is EnableAllowFocusChange: a field left invalid does not keep Cancelar from closing (Mono cancels the close).
+        If e.CloseReason = CloseReason.UserClosing Then e.Cancel = False
+    End Sub
+
     Private Sub FrmTrabajoPrecio_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'Aplica el estilo visual de la aplicación
         ClsEstilo.AplicarEstilo(Me, ClsVariablesSesion.Instancia)

@@ -150,6 +150,17 @@ Partial Public Class PresupuestosTests
     End Sub
 
     <Fact>
+    Public Sub CancelarUnaVariacionSinDatosCierraSinDevolverla()
+        Sesion.Abrir()
+        Dim frmTP As New FrmTrabajoPrecio
+        frmTP.Show()
+        frmTP.txtNombre.Focus()
+        Llamar(frmTP, GetType(FrmTrabajoPrecio), "btnCancelar_Click", Nothing, Nothing)
+        Assert.False(frmTP.Visible)
+        Assert.Null(frmTP.Tag)
+    End Sub
+
+    <Fact>
     Public Sub AlEliminarUnTrabajoSuPrecioEnUsoSoloSeDaDeBaja()
         Sesion.EnTransaccion(Sub(trn)
                                  Parametro("USA CUENTA EN TRABAJOS", "0", trn)
