@@ -44,6 +44,12 @@ Public Class MenuPrincipal
         agregar("Fornituras", Function() New DlgFornituras())
 
         ' Órdenes de producto
+        agregar("Órdenes de producto", Function() New FrmAdmOrdenesProducto(True))
+        agregar("Órdenes de producto de un cliente", Function()
+                                                         Dim dlg As New modEntidad.DlgCliente
+                                                         Return If(dlg.ShowDialog = DialogResult.OK, New FrmAdmOrdenesProducto(CType(dlg.Tag, cliente)), Nothing)
+                                                     End Function)
+        agregar("Gestión de equipos de clientes", Function() New FrmGestionEquipoCliente())
 
         ' Presupuestos, trabajos y precios
         agregar("Trabajos, costos y precios", Function() New FrmTrabajo(ClsVariablesSesion.Instancia))

@@ -1,0 +1,349 @@
+Imports System.IO
+Imports System.Reflection
+
+''' <summary>
+''' The product-order screens (FrmAdmOrdenesProducto, FrmOrdenProducto, FrmProductoCliente,
+''' DlgHistorialProdCliente, FrmGestionEquipoCliente, FrmOrdenDetalle) as the menu opens them: their
+''' handlers where no dialog is shown on the way, else the Cls call the handler makes.
+''' </summary>
+Public Class OrdenesProductoTests
+
+    Private Shared Function Suc() As Integer
+        Return Sesion.Abrir().Sucursal.id
+    End Function
+
+    Private Shared Function Privado(Of T)(obj As Object, nombre As String) As T
+        Return CType(obj.GetType.GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj), T)
+    End Function
+
+    Private Shared Sub Llamar(obj As Object, nombre As String, ParamArray args() As Object)
+        obj.GetType.GetMethod(nombre, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(obj, args)
+    End Sub
+
+    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction, Optional sucursalId As Integer = 0)
+        Using cmd As New MySqlCommand("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES (@n, @v, @s) ON DUPLICATE KEY UPDATE valor = @v", Sesion.Conn, trn)
+            cmd.Parameters.AddWithValue("@n", nombre)
+            cmd.Parameters.AddWithValue("@v", valor)
+            cmd.Parameters.AddWithValue("@s", sucursalId)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Cargar(id As Integer) As orden
+        Dim o As New orden
+        o.FillByorden(id, Sesion.Conn)
+        Return o
+    End Function
+
+    ''' <summary>A sales deposit and the order deposit of the sucursal (parameter DEPOSITO ORDEN TRABAJO).</summary>
+    Private Shared Function Depositos(trn As MySqlTransaction) As deposito()
+        Dim sector As New sector With {.descripcion = "Ventas", .sucursal_id = Suc(), .tipo = "VENTA"}
+        sector.Insert(Sesion.Conn, trn)
+        Dim venta As New deposito With {.nombre = "Salon", .sucursal_id = Suc(), .sector_id = sector.id, .activo = True}
+        venta.Insert(Sesion.Conn, trn)
+        Dim taller As New deposito With {.nombre = "Taller OT", .sucursal_id = Suc(), .activo = True}
+        taller.Insert(Sesion.Conn, trn)
+        Parametro("DEPOSITO ORDEN TRABAJO", CStr(taller.id), trn, Suc())
+        ClsEnumerados.Instancia.lst_Deposito = Nothing
+        Return {venta, taller}
+    End Function
+
+    ''' <summary>A unit of a serialised product, entered into the deposit.</summary>
+    Private Shared Function UnidadEnStock(trn As MySqlTransaction, dep As deposito) As producto_stk
+        Dim prod As New producto With {.descripcion = "Bateria", .cod_bar = "B" & Guid.NewGuid.ToString("N").Substring(0, 8), .es_producto_stk = True}
+        prod.Insert(Sesion.Conn, trn)
+        Dim ps As New producto_stk With {.producto_id = prod.id, .cod_bar = prod.cod_bar & "-1"}
+        ps.Insert(Sesion.Conn, trn)
+        Call New movimiento With {.producto_stk_id = ps.id, .deposito_id = dep.id, .fechahora = ClsMain.FechaHora.AddMinutes(-5),
+                                   .movimiento_estado_id = movimiento_estado.getIdEstado("INGRESO", "INGRESO")}.Insert(Sesion.Conn, trn)
+        ps.FillByproducto_stk(ps.id, Sesion.Conn)
+        Return ps
+    End Function
+
+    ''' <summary>
+    ''' A new order as FrmOrdenProducto builds it for a client: the client's own product (as
+    ''' FrmProductoCliente's Nuevo returns it), a job line and, where given, a stock unit added as
+    ''' the product search adds it; then saved as its Aceptar saves it.
+    ''' </summary>
+    Private Shared Function NuevaOrden(trn As MySqlTransaction, Optional unidad As producto_stk = Nothing, Optional cli As cliente = Nothing) As ClsOrdenProducto
+        ' Every saved order takes the client's product into the order deposit.
+        If modEntities.parametro.GetValor("DEPOSITO ORDEN TRABAJO", "0", "", Suc()) = "0" Then Depositos(trn)
+        If cli Is Nothing Then
+            cli = New cliente With {.nombre = "Eva", .apellido = "Producto"}
+            cli.Insert(Sesion.Conn, trn)
+        End If
+        Using frm As New FrmOrdenProducto(cli)
+            Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
+            Dim propio As New producto_stk With {.Producto = New producto With {.descripcion = "Heladera del cliente", .externo = True}, .EstadoFila = "N"}
+            propio.DatosFromProducto()
+            cls.Orden.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto_stk = propio, .descripcion = "Heladera del cliente", .tipo = "CLIENTE", .EstadoFila = "N"})
+            Dim t As New trabajo With {.trabajo = "Carga de gas"}
+            t.Insert(Sesion.Conn, trn)
+            Dim tp As New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .costo = 100, .utilidad = 50}
+            tp.Insert(Sesion.Conn, trn)
+            cls.Orden.lst_OrdenTrabajo.Add(New orden_trabajo With {.trabajo_precio_id = tp.id, .Trabajo_precio = tp, .costo_pactado = tp.costo, .precio_pactado = tp.precio, .EstadoFila = "N"})
+            If unidad IsNot Nothing Then cls.AgregarLinea(Nothing, unidad.Producto, unidad, 1)
+            With cls.Orden
+                .sucursal_id = Suc()
+                .nro_orden = "OP-" & Guid.NewGuid.ToString("N").Substring(0, 8)
+                .fecha_compromiso = ClsMain.FechaHora.AddHours(1)
+                .cliente_id = .Cliente.id
+            End With
+            cls.PersistirOrdenProductoBasica()
+            Return cls
+        End Using
+    End Function
+
+    ''' <summary>The order list for the client, shown (not modally) and positioned on the order; closed as the user closes it.</summary>
+    Private Shared Function Lista(o As orden) As FrmAdmOrdenesProducto
+        Dim frm As New FrmAdmOrdenesProducto(o.Cliente)
+        frm.Show()
+        frm.UbicarOrden(o)
+        Return frm
+    End Function
+
+
+    ''' <summary>The order's menu as the user opens it (its items follow the selected order).</summary>
+    Private Shared Function Menu(frm As FrmAdmOrdenesProducto) As FrmAdmOrdenesProducto
+        Llamar(frm, "cmsOTrabajo_Opening", frm.cmsOTrabajo, New ComponentModel.CancelEventArgs)
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub UnaOrdenDesdeUnPresupuestoTraeSusLineasPendientes()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli As New cliente With {.nombre = "Ana", .apellido = "Presupuesto"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 Dim t As New trabajo With {.trabajo = "Limpieza"}
+                                 t.Insert(Sesion.Conn, trn)
+                                 Dim tp As New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .costo = 40, .utilidad = 25}
+                                 tp.Insert(Sesion.Conn, trn)
+                                 Dim p As New presupuesto With {.entidad_id = cli.id, .nro_presupuesto = 7, .fechahora = ClsMain.FechaHora}
+                                 p.Insert(Sesion.Conn, trn)
+                                 Call New presupuesto_linea With {.presupuesto_id = p.id, .trabajo_precio_id = tp.id, .descripcion = "Limpieza", .cantidad = 2, .precio = 50}.Insert(Sesion.Conn, trn)
+                                 Using frm As New FrmOrdenProducto(p.Clone(), True)
+                                     Dim o = Privado(Of ClsOrdenProducto)(frm, "Cls").Orden
+                                     Assert.Equal(cli.id, o.cliente_id)
+                                     Assert.Equal(2, o.lst_OrdenTrabajo.Count)
+                                     Assert.True(o.lst_OrdenTrabajo.All(Function(x) x.trabajo_precio_id = tp.id AndAlso x.presupuesto_linea_id > 0))
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub IniciarAsignarMecanicoFinalizarYSupervisarComoLosHaceLaLista()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Dim frm = Lista(o)
+                                 Try
+                                     Dim cls = Privado(Of ClsServicios)(frm, "Cls")
+                                     Assert.True(Menu(frm).btnIniciarServicio.Enabled)
+                                     Assert.False(Menu(frm).btnFinalizarServicio.Enabled)
+                                     cls.IniciarOrden()
+                                     frm.UbicarOrden(o)
+                                     ' The mechanic, as FrmTrabajosUsuario returns the lines.
+                                     Dim orden = CType(cls.Orden.Clone(), orden)
+                                     orden.lst_OrdenTrabajo.ForEach(Sub(x) x.usuario_id = Sesion.Abrir().Usuario.id)
+                                     cls.PersistirTrabajosOrden(orden.lst_OrdenTrabajo)
+                                     frm.UbicarOrden(o)
+                                     Assert.Equal("EN CURSO", cls.Orden.v_Estado)
+                                     Assert.True(Menu(frm).btnFinalizarServicio.Enabled)
+                                     cls.FinalizarOrden(New List(Of orden) From {cls.Orden})
+                                     frm.UbicarOrden(o)
+                                     Assert.True(Menu(frm).btnSupervisarServicio.Enabled)
+                                     cls.SupervisarOrden(New List(Of orden) From {cls.Orden}, Sesion.Abrir().Usuario, False)
+                                     Dim leida = Cargar(o.id)
+                                     Assert.Equal("SUPERVISADA", leida.v_Estado)
+                                     Assert.Equal(Sesion.Abrir().Usuario.id, leida.lst_OrdenTrabajo.Single.usuario_id)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DeshacerElEstadoVuelveAIngresada()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cls = NuevaOrden(trn)
+                                 cls.IniciarOrden()
+                                 Dim frm = Lista(Cargar(cls.Orden.id))
+                                 Try
+                                     Assert.True(Menu(frm).btnDeshacerEstado.Enabled)
+                                     Dim lcls = Privado(Of ClsServicios)(frm, "Cls")
+                                     lcls.VolverEstadoAnterior("")
+                                     Assert.Equal("INGRESADA", Cargar(cls.Orden.id).v_Estado)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnaAdvertenciaAbiertaNoDejaFinalizar()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cls = NuevaOrden(trn)
+                                 cls.IniciarOrden()
+                                 cls.Orden.lst_OrdenTrabajo.ForEach(Sub(x)
+                                                                        x.usuario_id = Sesion.Abrir().Usuario.id
+                                                                        x.Update(Sesion.Conn, trn)
+                                                                    End Sub)
+                                 Dim car As New caracteristica With {.descripcion = "Falta repuesto", .tipo = "ADVERTENCIA ORDEN"}
+                                 car.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstCaracteristica = Nothing
+                                 Dim frm = Lista(Cargar(cls.Orden.id))
+                                 Try
+                                     Assert.True(Menu(frm).btnFinalizarServicio.Enabled)
+                                     ' As SetearCaracteristicaOrden leaves it once the reason is given.
+                                     Dim oc As New orden_caracteristica With {.orden_id = cls.Orden.id, .caracteristica_id = car.id, .inicio = ClsMain.FechaHora,
+                                                                             .usuario_inicio_id = Sesion.Abrir().Usuario.id, .observacion_inicio = "Sin stock"}
+                                     oc.Insert(Sesion.Conn, trn)
+                                     frm.UbicarOrden(Cargar(cls.Orden.id))
+                                     Assert.False(Menu(frm).btnFinalizarServicio.Enabled)
+                                     Llamar(frm, "btnOrdAdvertencia_DropDownOpening", Nothing, EventArgs.Empty)
+                                     Assert.Contains(frm.btnOrdAdvertencia.DropDownItems.Cast(Of ToolStripItem), Function(i) i.Text = "Finalizar: Falta repuesto")
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaUnidadAsignadaSeDevuelveASuDeposito()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim deps = Depositos(trn)
+                                 Dim unidad = UnidadEnStock(trn, deps(0))
+                                 Dim cls = NuevaOrden(trn, unidad)
+                                 Dim frm = Lista(Cargar(cls.Orden.id))
+                                 Try
+                                     Dim lcls = Privado(Of ClsServicios)(frm, "Cls")
+                                     Dim op = lcls.Orden.lst_OrdenProducto_stk.Single(Function(x) x.producto_stk_id = unidad.id)
+                                     Assert.True(lcls.DesasignarProductosStk(New List(Of orden_producto_stk) From {op}, True, True, trn, "", ""))
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                                 unidad.lst_Movimiento = Nothing
+                                 Assert.Equal(deps(0).id, unidad.vUltimoMovimiento.deposito_id)
+                                 Assert.Equal(0, Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = unidad.producto_id).producto_stk_id)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaGarantiaOfreceLasPromocionesDeGarantia()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim promo As New promocion With {.descripcion = "Garantías", .tipo = "GARANTIA", .aplica_a = "ORDEN CLIENTE"}
+                                 promo.Insert(Sesion.Conn, trn)
+                                 Call New promocion_linea With {.promocion_id = promo.id, .descripcion = "Garantia taller", .tipo = "PORCENTAJE", .descuento = 100}.Insert(Sesion.Conn, trn)
+                                 Dim frm = Lista(Cargar(NuevaOrden(trn).Orden.id))
+                                 Try
+                                     Llamar(frm, "btnGarantias_DropDownOpening", Nothing, EventArgs.Empty)
+                                     Assert.Contains(frm.btnGarantias.DropDownItems.Cast(Of ToolStripItem), Function(i) i.Text = "Garantia taller 100%")
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ProductosEHistorialDelCliente()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cls = NuevaOrden(trn)
+                                 Dim cli = cls.Orden.Cliente
+                                 Using frm As New FrmProductoCliente(cli)
+                                     frm.Show()
+                                     Dim prods = CType(frm.dgvProductos.DataSource, IEnumerable).Cast(Of producto_stk).ToList
+                                     Assert.Equal({"Heladera del cliente"}, prods.Select(Function(x) x.Producto.descripcion).ToArray)
+                                 End Using
+                                 Using dlg As New DlgHistorialProdCliente(cli, New List(Of producto_stk), False)
+                                     dlg.Show()
+                                     Dim lineas = CType(dlg.dgvProdOrdenes.DataSource, BindingSource).Cast(Of orden_producto_stk).ToList
+                                     Assert.Contains(lineas, Function(x) x.orden_id = cls.Orden.id)
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaGestionDeEquiposEncuentraLosTrabajosDelPeriodo()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cls = NuevaOrden(trn)
+                                 Using frm As New FrmGestionEquipoCliente()
+                                     frm.Show()
+                                     frm.dtpDesde.Value = ClsMain.FechaHoy.AddDays(-1)
+                                     frm.dtpHasta.Value = ClsMain.FechaHoy.AddDays(1)
+                                     Llamar(frm, "btnBuscar_Click", Nothing, EventArgs.Empty)
+                                     Dim filas = CType(frm.dgvOTrabajo.DataSource, IEnumerable).Cast(Of ClsServicios.trabajo_equipo).ToList
+                                     Assert.Contains(filas, Function(x) x.vNro_Orden = cls.Orden.nro_orden AndAlso x.vEstadoOT = "INGRESADA")
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnaOrdenQueNoEstaEnCursoNoSeFinaliza()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cls = NuevaOrden(trn)
+                                 Dim frm = Lista(Cargar(cls.Orden.id))
+                                 Try
+                                     Assert.False(Menu(frm).btnFinalizarServicio.Enabled)
+                                     Dim lcls = Privado(Of ClsServicios)(frm, "Cls")
+                                     Dim ex = Assert.ThrowsAny(Of Exception)(Sub() lcls.FinalizarOrden(New List(Of orden) From {lcls.Orden}))
+                                     Assert.Contains("INGRESADA", ex.Message)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                                 Assert.Equal("INGRESADA", Cargar(cls.Orden.id).v_Estado)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SinLaAutorizacionNoSeSupervisa()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim u As New usuario With {.nombre = "Operario", .login = "operario" & Guid.NewGuid.ToString("N").Substring(0, 6), .clave = usuario.HashClave("op"), .activo = True}
+                                 u.Insert(Sesion.Conn, trn)
+                                 Assert.False(usuario_autorizado.EstaAutorizado("SUPERVISAR ORDEN", u.id))
+                                 ' FrmAutorizar accepts only a usuario that holds it.
+                                 Assert.Null(modPermisos.FrmAutorizar.Autorizar(u.login, "op", "SUPERVISAR ORDEN"))
+                                 Assert.True(usuario_autorizado.EstaAutorizado("SUPERVISAR ORDEN", Sesion.Abrir().Usuario.id))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnaUnidadQueYaEstaEnOtraOrdenNoSeOfreceYSeDesvincula()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim deps = Depositos(trn)
+                                 Dim unidad = UnidadEnStock(trn, deps(0))
+                                 Dim prods = New List(Of producto) From {unidad.Producto}
+                                 Assert.Single(modStock.ClsProductoExistencia.Existencias(prods, New List(Of Integer) From {deps(0).id}, Nothing))
+                                 NuevaOrden(trn, unidad)
+                                 Assert.Empty(modStock.ClsProductoExistencia.Existencias(prods, New List(Of Integer) From {deps(0).id}, Nothing))
+                                 ' Linked all the same to a second order, the unit is unlinked by Corregir Stock Asignado.
+                                 Dim otra = NuevaOrden(trn, unidad)
+                                 Dim cor = otra.DiagnosticarStockAsignado().Single(Function(x) x.ProductoStk.id = unidad.id)
+                                 Assert.Contains("la ingresó otra orden", cor.Situacion)
+                                 Assert.Equal(ClsServicios.CorreccionStockOT.TipoAccion.Desvincular, cor.Accion)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CorregirStockAsignadoEstaEnElMenuDeLaOrdenYDesvinculaLaUnidadRepetida()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim deps = Depositos(trn)
+                                 Dim unidad = UnidadEnStock(trn, deps(0))
+                                 Dim cls = NuevaOrden(trn, unidad)
+                                 ' A second line of the same order linked to the same unit.
+                                 Dim op = Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_stk_id = unidad.id)
+                                 Dim repetida = CType(op.Clone(), orden_producto_stk)
+                                 repetida.id = 0
+                                 repetida.Insert(Sesion.Conn, trn)
+                                 Dim frm = Lista(Cargar(cls.Orden.id))
+                                 Try
+                                     Assert.Contains(frm.cmsOTrabajo.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Corregir Stock Asignado")
+                                     Dim lcls = Privado(Of ClsServicios)(frm, "Cls")
+                                     Dim lst = lcls.DiagnosticarStockAsignado()
+                                     Assert.Equal(repetida.id, lst.Single.OrdenProducto.id)
+                                     Assert.Equal(ClsServicios.CorreccionStockOT.TipoAccion.Desvincular, lst.Single.Accion)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+End Class
