@@ -1,4 +1,4 @@
-''' <summary>The quotes screen, FrmAdmPresupuestosProductos, as the menu opens it (waits for FrmOrdenProducto, issue 12, to join the build).</summary>
+''' <summary>The quotes screen, FrmAdmPresupuestosProductos, as the menu opens it.</summary>
 Partial Public Class PresupuestosTests
 
     ''' <summary>The quotes screen as the menu opens it, searching today's quotes.</summary>
