@@ -52,6 +52,7 @@ Public Class MenuPrincipal
         agregar("Gestión de equipos de clientes", Function() New FrmGestionEquipoCliente())
 
         ' Presupuestos, trabajos y precios
+        agregar("Presupuestos", Function() New FrmAdmPresupuestosProductos())
         agregar("Trabajos, costos y precios", Function() New FrmTrabajo(ClsVariablesSesion.Instancia))
         agregar("Buscar trabajos", Function() New DlgTrabajos())
         agregar("Tipos de trabajos", Function() New FrmTrabajoCategoria())
