@@ -1,6 +1,7 @@
 ''' <summary>
 ''' The views the menu opens after a pick, and the handlers of the controls whose enable logic
-''' the other files hold: the customer's deposit and pre-invoice, the quick service.
+''' the other files hold: the customer's new order, deposit and pre-invoice, the quick service;
+''' the workshop view's works and materials to invoice.
 ''' </summary>
 Partial Public Class FrmAdmOrdenesTrabajo
 
@@ -19,15 +20,39 @@ Partial Public Class FrmAdmOrdenesTrabajo
         Return New FrmAdmOrdenesTrabajo(CType(dlg.Tag, cliente))
     End Function
 
-    ''' <summary>Señar: a deposit; Prefactura: a pre-invoice of the order, for its customer or another one picked.</summary>
-    Private Sub btnPrefactura_Cli_Click(sender As Object, e As EventArgs) Handles btnSeniarOrden_Cli.Click, btnPrefactura_Cli.Click, btnPrefacturaOtraEnt_Cli.Click
+    ''' <summary>
+    ''' Opening the screen selects its orders tab, as the ERP's menu did: the orders of the first
+    ''' state are loaded (or, when the screen was opened on an order, that order is found).
+    ''' </summary>
+    Private Sub FrmAdmOrdenesTrabajo_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+        If Cls.Orden IsNot Nothing AndAlso Cls.Orden.id > 0 Then UbicarOrden() Else tbcOrdenes_SelectedIndexChanged(Nothing, Nothing)
+    End Sub
+
+    Private Sub btnNuevaOrden_Click(sender As Object, e As EventArgs) Handles btnNuevaOrden.Click
+        Dim frm As Form = modPermisos.ClsPermisos.loadForm(New FrmOrden(Cls.Cliente), True)
+        frm.MdiParent = Nothing
+        If frm.ShowDialog = DialogResult.OK Then BuscarOrdenes(Nothing, Nothing)
+    End Sub
+
+    Private Sub AgregarTrabajosAFacturar(sender As Object, e As EventArgs) Handles MyBase.Load
+        cmsOrdenes_Prov.Items.Add("Trabajos y Materiales a Facturar", Nothing, AddressOf VerTrabajosMateriales)
+    End Sub
+
+    ''' <summary>The works and materials of the order received from the workshop and not yet invoiced.</summary>
+    Private Sub VerTrabajosMateriales(sender As Object, e As EventArgs)
+        Dim frm As New DlgTrabajosMateriales(Cls.Orden, Cls.Proveedor)
+        frm.ShowDialog(Me)
+    End Sub
+
+    ''' <summary>Señar (and its trial item): a deposit; Prefactura: a pre-invoice of the order, for its customer or another one picked.</summary>
+    Private Sub btnPrefactura_Cli_Click(sender As Object, e As EventArgs) Handles btnSeniarOrden_Cli.Click, btnSeniarOrden_Cli_PruebaV.Click, btnPrefactura_Cli.Click, btnPrefacturaOtraEnt_Cli.Click
         Dim cli As entidad = Nothing
         If sender Is btnPrefacturaOtraEnt_Cli Then
             Dim dlg As New modEntidad.DlgCliente
             If dlg.ShowDialog <> DialogResult.OK Then Exit Sub
             cli = dlg.Tag
         End If
-        Dim frm As Form = modPermisos.ClsPermisos.loadForm(New modVentas.FrmFacturaExistencia(New List(Of orden) From {Cls.Orden}, "PREFACTURA", True, True, cli, sender Is btnSeniarOrden_Cli), True)
+        Dim frm As Form = modPermisos.ClsPermisos.loadForm(New modVentas.FrmFacturaExistencia(New List(Of orden) From {Cls.Orden}, "PREFACTURA", True, True, cli, sender IsNot btnPrefactura_Cli AndAlso sender IsNot btnPrefacturaOtraEnt_Cli), True)
         frm.MdiParent = Nothing
         If frm.ShowDialog = DialogResult.OK Then BuscarOrdenes(Nothing, Nothing)
     End Sub

@@ -80,6 +80,11 @@ Public Class FrmTrabajo
 
     End Sub
 
+    Private Sub FrmTrabajo_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' AutoValidate is EnableAllowFocusChange: a field left invalid does not keep the screen open (Mono cancels the close).
+        If e.CloseReason = CloseReason.UserClosing Then e.Cancel = False
+    End Sub
+
     Private Sub FrmTrabajo_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         ClsEstilo.AplicarEstilo(Me, ClsVariablesSesion.Instancia)
 
@@ -373,7 +378,7 @@ Public Class FrmTrabajo
         ' must be selected.
         If Me.dgvTrabajos.Visible = False Then
             Return Me.PrecioSeleccionado.Trabajo
-        ElseIf bgsTrabajos.Position <> -1 Then
+        ElseIf bgsTrabajos.Position <> -1 AndAlso bgsTrabajos.Position < bgsTrabajos.Count Then
             Return CType(Me.bgsTrabajos(bgsTrabajos.Position), trabajo)
         Else
             Return Nothing
@@ -381,7 +386,7 @@ Public Class FrmTrabajo
     End Function
 
     Protected Function PrecioSeleccionado() As trabajo_precio
-        If bgsPrecios.Position <> -1 Then
+        If bgsPrecios.Position <> -1 AndAlso bgsPrecios.Position < bgsPrecios.Count Then
             Return CType(Me.bgsPrecios(Me.bgsPrecios.Position), trabajo_precio)
         Else
             Return Nothing

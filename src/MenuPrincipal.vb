@@ -52,6 +52,7 @@ Public Class MenuPrincipal
         agregar("Gestión de equipos de clientes", Function() New FrmGestionEquipoCliente())
 
         ' Presupuestos, trabajos y precios
+        agregar("Presupuestos", Function() New FrmAdmPresupuestosProductos())
         agregar("Trabajos, costos y precios", Function() New FrmTrabajo(ClsVariablesSesion.Instancia))
         agregar("Buscar trabajos", Function() New DlgTrabajos())
         agregar("Tipos de trabajos", Function() New FrmTrabajoCategoria())
@@ -59,6 +60,7 @@ Public Class MenuPrincipal
         agregar("Actualización de precios de trabajos por lista", Function() New FrmActualizacionTrabajosListaPrecios())
 
         ' Rubros e inventarios de servicio
+        agregar("Rubros", Function() New FrmProductoRubro(ClsVariablesSesion.Instancia))
         agregar("Inventarios de servicio", Function() New FrmDiferenciasInventariosServ(False))
         agregar("Mis inventarios de servicio", Function() New FrmDiferenciasInventariosServ(True))
 

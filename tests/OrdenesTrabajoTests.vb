@@ -137,6 +137,21 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
+    Public Sub ElNumeroTecleadoUbicaLaOrdenEnLaGrilla()
+        Sesion.EnTransaccion(Sub(trn)
+                                 OrdenNueva(trn)
+                                 Dim nro = OrdenNueva(trn).Orden.nro_orden
+                                 Dim f As New FrmAdmOrdenesTrabajo
+                                 f.Show()
+                                 Invocar(f, "lklEstadoOrden_LinkClicked", Hallar(Of LinkLabel)(f, "lklIngresada"), Nothing)
+                                 Hallar(Of TextBox)(f, "txtNroOrden").Text = nro.Substring(nro.Length - 6)
+                                 f.txtNroOrden_KeyPress(Nothing, New KeyPressEventArgs(ChrW(Keys.Enter)))
+                                 Assert.Equal(nro, CType(Hallar(Of DataGridView)(f, "dgvOrdenes").CurrentRow.DataBoundItem, orden).nro_orden)
+                                 f.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EnviarALogisticaTomaLasOrdenesDeFrmTratarOrden()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim id = OrdenNueva(trn).Orden.id
@@ -198,19 +213,19 @@ Public Class OrdenesTrabajoTests
         Sesion.EnTransaccion(Sub(trn)
                                  Dim usu As New usuario With {.login = "ot" & Guid.NewGuid.ToString("N").Substring(0, 8), .nombre = "Sin", .apellido = "Permiso"}
                                  usu.Insert(Sesion.Conn, trn)
-                                 ' The lookup the state change asks first (it creates the authorisation where missing).
-                                 Assert.False(usuario_autorizado.TieneAutorizacion("ENVIAR ORDEN A LOGISTICA", "", usu.id))
+                                 ' The lookup the state change asks first (it creates the authorisation where missing); without it, FrmAutorizar is asked.
+                                 Assert.False(usuario_autorizado.EstaAutorizado("ENVIAR ORDEN A LOGISTICA", "", usu.id))
                                  Using cmd As New MySqlCommand("INSERT INTO usuario_permiso (usuario_id, permiso_id) SELECT @u, id FROM permiso WHERE nombre = @n", Sesion.Conn, trn)
                                      cmd.Parameters.AddWithValue("@u", usu.id)
                                      cmd.Parameters.AddWithValue("@n", "ENVIAR ORDEN A LOGISTICA")
                                      cmd.ExecuteNonQuery()
                                  End Using
-                                 Assert.True(usuario_autorizado.TieneAutorizacion("ENVIAR ORDEN A LOGISTICA", "", usu.id))
+                                 Assert.True(usuario_autorizado.EstaAutorizado("ENVIAR ORDEN A LOGISTICA", "", usu.id))
                              End Sub)
     End Sub
 
     <Fact>
-    Public Sub ParaAsignarTrabajosSeOfrecenLosMecanicos()
+    Public Sub ParaAsignarTrabajosSeOfrecenLosMecanicosYLosTrabajos()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim rol As New rol With {.nombre = "MECANICO OT"}
                                  rol.Insert(Sesion.Conn, trn)
@@ -227,6 +242,10 @@ Public Class OrdenesTrabajoTests
                                      frm.Show()
                                      Dim cbx = Hallar(Of ComboBox)(frm, "cbxUsuario")
                                      Assert.Equal({mecanico.id}, CType(cbx.DataSource, List(Of usuario)).Select(Function(u) u.id))
+                                     ' The order's work, not voided, is offered and ticked as unassigned.
+                                     Dim clb = Hallar(Of CheckedListBox)(frm, "clbTrabajos")
+                                     Assert.Equal(1, clb.Items.Count)
+                                     Assert.Equal(1, clb.CheckedItems.Count)
                                      frm.Close()
                                  Finally
                                      With ClsEnumerados.Instancia
@@ -259,6 +278,123 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
+    Public Sub LaNuevaOrdenDelClientePideUnTrabajoYFechasEnOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli As New cliente With {.nombre = "Ines", .apellido = "Nueva"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 ' As the customer view's Nueva Orden opens it.
+                                 Dim frm As New FrmOrden(cli)
+                                 frm.Show()
+                                 Assert.StartsWith("Nueva Orden de Trabajo del cliente", frm.Text)
+                                 Dim args As New ComponentModel.CancelEventArgs
+                                 Invocar(frm, "dgvTrabajosOrden_Validating", Nothing, args)
+                                 Assert.True(args.Cancel)
+                                 Dim cls = CType(Campo(frm, "Cls"), ClsServicios)
+                                 cls.Orden.lst_OrdenTrabajo.Add(New orden_trabajo With {.EstadoFila = "N"})
+                                 args = New ComponentModel.CancelEventArgs
+                                 Invocar(frm, "dgvTrabajosOrden_Validating", Nothing, args)
+                                 Assert.False(args.Cancel)
+                                 ' The workshop's date may not come after the customer's.
+                                 Hallar(Of DateTimePicker)(frm, "dtpTrabajo").Value = Hallar(Of DateTimePicker)(frm, "dtpCliente").Value.AddDays(2)
+                                 args = New ComponentModel.CancelEventArgs
+                                 Invocar(frm, "dtpFechas_Validating", Nothing, args)
+                                 Assert.True(args.Cancel)
+                                 ' The time spent on the order, logged when it is saved.
+                                 frm.GetType.GetField("SegundosTimer", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, 3725)
+                                 Assert.Equal("01:02:05", Invocar(frm, "ConvertirSegundosACadena"))
+                                 frm.Close()
+                                 Assert.False(CType(Campo(frm, "tmrUsoOrden"), Timer).Enabled)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ModificarLaOrdenNoCambiaElCostoQueLaListaNoDejaCambiar()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 ' As Modificar opens it.
+                                 Dim frm As New FrmOrden(o, False)
+                                 frm.Show()
+                                 Assert.Equal(o.nro_orden.Substring(o.nro_orden.LastIndexOf("-") + 1), Hallar(Of TextBox)(frm, "txtNroOrden").Text)
+                                 Dim grilla = Hallar(Of DataGridView)(frm, "dgvTrabajosOrden")
+                                 Assert.Equal(1, grilla.Rows.Count)
+                                 grilla.CurrentCell = grilla.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                 ' F2 assigns the cost only of a job whose price is marked COSTO MODIFICABLE: this one is not, so nothing is asked.
+                                 Invocar(frm, "dgv_KeyDown", grilla, New KeyEventArgs(Keys.F2))
+                                 Assert.Equal(100D, o.lst_OrdenTrabajo.Single.costo_pactado)
+                                 Assert.False(CType(Campo(frm, "btnTrabModifCosto"), ToolStripMenuItem).Enabled)
+                                 frm.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElMaterialSeAgregaConSuImporte()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim mat As New material With {.material = "Oro 18k OT", .tipo = "METAL", .aplica_a = "ORDEN TRABAJO", .precio = 100}
+                                 mat.Insert(Sesion.Conn, trn)
+                                 Call New material_utilidad With {.material_id = mat.id, .cantidad_desde = 0, .utilidad = 2}.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstMaterial = Nothing
+                                 Try
+                                     ' As FrmOrden's add-material button opens it.
+                                     Dim dlg As New DlgOrdenMaterial(Nothing)
+                                     dlg.Show()
+                                     Hallar(Of ComboBox)(dlg, "cbxMateriales").SelectedValue = mat.id
+                                     Hallar(Of ComboBox)(dlg, "cbxPertenece").Text = "TALLER"
+                                     Hallar(Of TextBox)(dlg, "txtCantidad").Text = "3"
+                                     Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                     Dim om = CType(dlg.Tag, orden_material)
+                                     Assert.Equal(mat.id, om.material_id)
+                                     Assert.Equal(3D, om.cantidad)
+                                     Assert.Equal(orden_material.CalcularPrecio(mat.v_Precio, 3, 2), om.importe)
+                                 Finally
+                                     ClsEnumerados.Instancia.lstMaterial = Nothing
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaFornituraGuardadaSeEligeEnElDialogo()
+        Sesion.EnTransaccion(Sub(trn)
+                                 ' What DlgFornituras' Guardar saves, on this transaction.
+                                 Dim s As New ClsServicios
+                                 s.Fornitura = New fornitura With {.descripcion = "Corona OT", .costo = 5, .precio = 12, .EstadoFila = "N"}
+                                 s.PersistirFornitura()
+                                 ClsEnumerados.Instancia.lstFornituras = Nothing
+                                 Try
+                                     Dim dlg As New DlgFornituras
+                                     dlg.Show()
+                                     Dim grilla = Hallar(Of DataGridView)(dlg, "dgvFornituras")
+                                     Dim fila = grilla.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, fornitura).id = s.Fornitura.id)
+                                     grilla.CurrentCell = fila.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                     Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                     Assert.Equal("Corona OT", CType(dlg.Tag, fornitura).descripcion)
+                                     Assert.Equal(DialogResult.OK, dlg.DialogResult)
+                                 Finally
+                                     ClsEnumerados.Instancia.lstFornituras = Nothing
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElDepositoDeLaOrdenSeEligeOQuedaElDeSiempre()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = OrdenNueva(trn).Orden
+                                 Dim deps = {"A", "B"}.Select(Function(n)
+                                                                  Dim d As New deposito With {.nombre = "Dep " & n, .nro_deposito = 7, .sucursal_id = Suc()}
+                                                                  d.Insert(Sesion.Conn, trn)
+                                                                  Return d
+                                                              End Function).ToList
+                                 ' As FrmTratarOrden opens it for an order it takes, with the order's default deposit.
+                                 Dim frm As New FrmDepositoOrden(o, deps, deps(1))
+                                 frm.Show()
+                                 Assert.Same(deps(1), Hallar(Of ComboBox)(frm, "cbxDeposito").SelectedItem)
+                                 Hallar(Of CheckBox)(frm, "chkUsarPorDefecto").Checked = True
+                                 Invocar(frm, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Same(deps(1), frm.Tag)
+                                 Assert.True(frm.UsarPorDefecto)
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RegistrarOperacionManualLaEscribeEnElLog()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = OrdenNueva(trn).Orden
@@ -284,25 +420,47 @@ Public Class OrdenesTrabajoTests
                              End Sub)
     End Sub
 
+    ''' <summary>A new order sent to the workshop and received from it (the body of FrmTratarOrden's batch, on this transaction).</summary>
+    Private Shared Function OrdenRecibidaDelTaller(trn As MySqlTransaction, taller As proveedor) As Integer
+        Dim id = OrdenNueva(trn).Orden.id
+        For Each estado In {"ENVIADA", "RECIBIDA"}
+            Dim s As New ClsServicios With {.Proveedor = taller, .Orden = Cargar(id)}
+            Assert.True(If(estado = "ENVIADA", s.AdecuarEnvio(), s.AdecuarRecepcion()))
+            s.PersistirOrden(False, Date.MinValue)
+            s.CambiarEstadoOrden(estado, False, taller, Nothing)
+        Next
+        Return id
+    End Function
+
     <Fact>
     Public Sub LosEnviosATallerSeListanConSuRecepcion()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim taller As New proveedor With {.razon_social = "Taller Envios", .fnombre = "Taller Envios"}
                                  taller.Insert(Sesion.Conn, trn)
-                                 Dim id = OrdenNueva(trn).Orden.id
-                                 For Each estado In {"ENVIADA", "RECIBIDA"}
-                                     Dim s As New ClsServicios With {.Proveedor = taller, .Orden = Cargar(id)}
-                                     Assert.True(If(estado = "ENVIADA", s.AdecuarEnvio(), s.AdecuarRecepcion()))
-                                     s.Orden.v_Deposito = s.Orden.v_Deposito
-                                     s.PersistirOrden(False, Date.MinValue)
-                                     s.CambiarEstadoOrden(estado, False, taller, Nothing)
-                                 Next
+                                 Dim id = OrdenRecibidaDelTaller(trn, taller)
                                  ' What FrmAdmEnviosOT of the workshop searches and shows.
                                  Dim cot As New ClsOrdenesTrabajo With {.Proveedor = taller}
                                  cot.CargarEnvios(ClsMain.FechaHoy, ClsMain.FechaHoy, taller.id)
                                  Dim envio = cot.lstOrdenLinea.Single(Function(l) l.estado = "ENVIADA")
                                  Assert.Equal(id, envio.orden_id)
                                  Assert.Equal("RECIBIDA", envio.vOrdenLineaRecepcion.estado)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaVistaDelTallerMuestraLoRecibidoAFacturar()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim taller As New proveedor With {.razon_social = "Taller Factura", .fnombre = "Taller Factura"}
+                                 taller.Insert(Sesion.Conn, trn)
+                                 Dim o = Cargar(OrdenRecibidaDelTaller(trn, taller))
+                                 ' As the workshop view's Trabajos y Materiales a Facturar opens it.
+                                 Dim dlg As New DlgTrabajosMateriales(o, taller)
+                                 dlg.Show()
+                                 Dim clb = Hallar(Of CheckedListBox)(dlg, "clbTrabajos")
+                                 Assert.Equal(o.lst_OrdenTrabajo.Single.id, CType(clb.CheckedItems.Cast(Of Object).Single, orden_trabajo).id)
+                                 Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(DialogResult.OK, dlg.DialogResult)
+                                 Assert.Single(dlg.lst_OrdenTrabajo)
                              End Sub)
     End Sub
 

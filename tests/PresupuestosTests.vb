@@ -45,6 +45,26 @@ Partial Public Class PresupuestosTests
                              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TraerPresupuestoDevuelveLasLineasPendientesMarcadas()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli = NuevoCliente(trn)
+                                 Dim tomado = NuevoPresupuesto(cli)
+                                 Dim pres = NuevoPresupuesto(cli)
+                                 ' As the product order opens it, leaving out the lines it already took.
+                                 Dim dlg As New DlgPresupuestosLineas(New vehiculo, cli, tomado.lstPresupuestoLinea, True)
+                                 dlg.Show()
+                                 Try
+                                     Assert.Equal({pres.id}, dlg.dgvPresupuestos.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, presupuesto).id))
+                                     Llamar(dlg, GetType(DlgPresupuestosLineas), "btnAceptar_Click", Nothing, Nothing)
+                                     Assert.Equal(DialogResult.OK, dlg.DialogResult)
+                                     Assert.Equal(pres.lstPresupuestoLinea.Single.id, CType(dlg.Tag, List(Of presupuesto_linea)).Single.id)
+                                 Finally
+                                     dlg.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
     ''' <summary>A job with its price saved, as FrmTrabajo saves it after "Agregar Trabajo" and FrmTrabajoPrecio.</summary>
     Private Shared Function NuevoTrabajo(frm As FrmTrabajo, rub As rubro, nombre As String) As ClsServicios
         Llamar(frm, GetType(FrmTrabajo), "btnAgregarTrabajo_Click", Nothing, Nothing)
@@ -127,6 +147,17 @@ Partial Public Class PresupuestosTests
                                      dlg.Close()
                                  End Try
                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CancelarUnaVariacionSinDatosCierraSinDevolverla()
+        Sesion.Abrir()
+        Dim frmTP As New FrmTrabajoPrecio
+        frmTP.Show()
+        frmTP.txtNombre.Focus()
+        Llamar(frmTP, GetType(FrmTrabajoPrecio), "btnCancelar_Click", Nothing, Nothing)
+        Assert.False(frmTP.Visible)
+        Assert.Null(frmTP.Tag)
     End Sub
 
     <Fact>
@@ -250,6 +281,7 @@ Partial Public Class PresupuestosTests
                                      CType(GetType(FrmActualizacionTrabajos).GetProperty(redondeo, Flags).GetValue(frm), RadioButton).Checked = True
                                      frm.cbxTipo.Text = tipo
                                      frm.txtPorcentaje.Text = valor.ToString
+                                     Assert.True(frm.btnActualizar.Enabled)
                                      frm.Recalcular()
                                      ' As "Actualizar" saves the recalculated values (the form's own list, 0).
                                      frm.cls.PersistirPreciosActualizados(frm.cbxTipo.Text, frm.listaPrecioId)
