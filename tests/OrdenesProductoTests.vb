@@ -110,6 +110,35 @@ Public Class OrdenesProductoTests
     End Function
 
     <Fact>
+    Public Sub UnaOrdenNuevaGuardaElProductoDelCliente()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Assert.Equal("INGRESADA", o.v_Estado)
+                                 Assert.Equal("Heladera del cliente", o.vProductoCliente.Producto_stk.Producto.descripcion)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaListaDelClienteMuestraLaOrdenYSuInformacion()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Dim frm = Lista(o)
+                                 Try
+                                     Assert.Equal(1, frm.dgvOTrabajo.Rows.Count)
+                                     Assert.Equal(1, Privado(Of DataGridView)(frm, "_dgvOTrabLinea").Rows.Count)
+                                     Llamar(frm, "btnOrdDetalle_Click", Nothing, EventArgs.Empty)
+                                     Dim det = Privado(Of FrmOrdenDetalle)(frm, "frmOrdDet")
+                                     Assert.Contains("Producto: ", Privado(Of TextBox)(det, "txtDatos").Text)
+                                     Assert.Contains("Heladera del cliente", Privado(Of TextBox)(det, "txtDatos").Text)
+                                     Assert.Equal(1, Privado(Of DataGridView)(det, "dgvLineas").Rows.Count)
+                                     det.Close()
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub UnaOrdenDesdeUnPresupuestoTraeSusLineasPendientes()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim cli As New cliente With {.nombre = "Ana", .apellido = "Presupuesto"}

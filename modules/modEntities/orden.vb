@@ -654,7 +654,7 @@ Partial Public Class orden
         Get
             If vehiculo_id > 0 Then Return vVehiculo
             If equipo_id > 0 Then Return vEquipo
-            Return v_Productos
+            Return vProductoCliente.v_ProdCodDescripcion
         End Get
     End Property
 
@@ -699,7 +699,7 @@ Partial Public Class orden
     ''' <summary>The client's product line of the order (an empty one when there is none).</summary>
     Public ReadOnly Property vProductoCliente As orden_producto_stk
         Get
-            Return If(lst_OrdenProducto_stk.Find(Function(p) p.tipo = "PRODUCTO_STK" AndAlso p.EstadoFila <> "D"), New orden_producto_stk)
+            Return If(lst_OrdenProducto_stk.Find(Function(p) p.tipo = "CLIENTE" AndAlso p.EstadoFila <> "D"), New orden_producto_stk)
         End Get
     End Property
 
@@ -762,7 +762,7 @@ Partial Public Class orden
             f.cantidad += 1
             f.vDescuentoMostrar += ot.bonificacion_cliente
         Next
-        For Each op In lst_OrdenProducto_stk.FindAll(Function(x) x.EstadoFila <> "D" AndAlso x.tipo <> "PRODUCTO_STK" AndAlso Not (soloVigentes AndAlso x.vAnulado))
+        For Each op In lst_OrdenProducto_stk.FindAll(Function(x) x.EstadoFila <> "D" AndAlso x.tipo <> "CLIENTE" AndAlso Not (soloVigentes AndAlso x.vAnulado))
             Dim f = If(sinAgrupar, Nothing, filas.Find(Function(r) r.lstOP.Count > 0 AndAlso r.OrdenProducto.producto_id = op.producto_id AndAlso
                 (op.producto_stk_id = 0) = (r.OrdenProducto.producto_stk_id = 0) AndAlso r.precio = op.precio_pactado AndAlso
                 r.OrdenProducto.promocion_linea_id = op.promocion_linea_id AndAlso r.vDescripcionCompleta = op.v_ProdDescripcion AndAlso r.anulado = op.anulado))
