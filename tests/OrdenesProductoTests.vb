@@ -74,7 +74,7 @@ Public Class OrdenesProductoTests
         End If
         Using frm As New FrmOrdenProducto(cli)
             Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
-            Dim propio As New producto_stk With {.Producto = New producto With {.descripcion = "Heladera del cliente", .externo = True}, .EstadoFila = "N"}
+            Dim propio As New producto_stk With {.Producto = New producto With {.descripcion = "Heladera del cliente", .externo = True, .es_producto_stk = True}, .EstadoFila = "N"}
             propio.DatosFromProducto()
             cls.Orden.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto_stk = propio, .descripcion = "Heladera del cliente", .tipo = "CLIENTE", .EstadoFila = "N"})
             Dim t As New trabajo With {.trabajo = "Carga de gas"}
@@ -132,6 +132,38 @@ Public Class OrdenesProductoTests
                                      Assert.Contains("Heladera del cliente", Privado(Of TextBox)(det, "txtDatos").Text)
                                      Assert.Equal(1, Privado(Of DataGridView)(det, "dgvLineas").Rows.Count)
                                      det.Close()
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnaOrdenSupervisadaSePrefacturaSeSeniaYSePresupuesta()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Dim frm = Lista(o)
+                                 Try
+                                     Dim cls = Privado(Of ClsServicios)(frm, "Cls")
+                                     ' The mechanic as FrmTrabajosUsuario gives it, then the agile service as the supervision runs it.
+                                     cls.Orden.lst_OrdenTrabajo.ForEach(Sub(x) x.usuario_id = Sesion.Abrir().Usuario.id)
+                                     cls.PersistirTrabajosOrden(cls.Orden.lst_OrdenTrabajo)
+                                     cls.ServicioAgil(cls.Orden, Sesion.Abrir().Usuario)
+                                     frm.UbicarOrden(o)
+                                     Dim resp = ""
+                                     Assert.True(cls.sePuedeFacturar(cls.Orden, resp), resp)
+                                     Assert.True(Menu(frm).btnOpcionesFactura.Enabled)
+                                     Dim lst As New List(Of orden) From {cls.Orden}
+                                     Dim pre = CType(New modVentas.FrmFacturaExistencia(lst, "PREFACTURA", True, True, Nothing, False).Guardar(), factura)
+                                     Assert.Equal(pre.id, Cargar(o.id).lst_FacturaLinea.Single.factura_id)
+                                     frm.UbicarOrden(o)
+                                     Assert.False(Menu(frm).btnOpcionesFactura.Enabled)
+                                     Dim senia As New modVentas.FrmFacturaExistencia(lst, "PREFACTURA", True, True, Nothing, True)
+                                     senia.Lineas(0).precio = 50
+                                     Assert.Equal("SEÑA", CType(senia.Guardar(), factura).tipo_factura)
+                                     Dim pres As New modVentas.FrmFacturaExistencia(cls.ArmarPresupuestoDeOrden(), True, True, False)
+                                     pres.Lineas.Add(New modVentas.LineaVenta With {.descripcion = "Carga de gas", .precio = 150})
+                                     Assert.Equal(o.cliente_id, CType(pres.Guardar(), presupuesto).entidad_id)
                                  Finally
                                      frm.Close()
                                  End Try

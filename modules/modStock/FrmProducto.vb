@@ -40,7 +40,8 @@ Public Class FrmProducto
     Private propsPanel As PanelPropiedades
 
     Public Sub New(ses As ClsVariablesSesion, esProductoCliente As Boolean, esProductoStk As Boolean, nombreFormulario As String, mostrarPropiedades As Boolean)
-        Me.New(ses, New producto With {.es_producto_stk = esProductoStk, .EstadoFila = "N"}, True, esProductoStk, esProductoCliente, nombreFormulario, mostrarPropiedades, False)
+        ' A client's own product is kept as a unit of its own (producto_stk), so it starts as a stock product.
+        Me.New(ses, New producto With {.es_producto_stk = esProductoStk OrElse esProductoCliente, .EstadoFila = "N"}, True, esProductoStk, esProductoCliente, nombreFormulario, mostrarPropiedades, False)
     End Sub
 
     Public Sub New(ses As ClsVariablesSesion, producto As producto, permiteModificarDescripcion As Boolean, esProductoStk As Boolean, esProductoCliente As Boolean,
