@@ -35,17 +35,14 @@ Public Class OrdenesProductoTests
         Return o
     End Function
 
-    ''' <summary>A sales deposit and the order deposit of the sucursal (parameter DEPOSITO ORDEN TRABAJO).</summary>
-    Private Shared Function Depositos(trn As MySqlTransaction) As deposito()
+    ''' <summary>A sales deposit of the sucursal (the order deposit comes with the schema).</summary>
+    Private Shared Function DepositoVenta(trn As MySqlTransaction) As deposito
         Dim sector As New sector With {.descripcion = "Ventas", .sucursal_id = Suc(), .tipo = "VENTA"}
         sector.Insert(Sesion.Conn, trn)
         Dim venta As New deposito With {.nombre = "Salon", .sucursal_id = Suc(), .sector_id = sector.id, .activo = True}
         venta.Insert(Sesion.Conn, trn)
-        Dim taller As New deposito With {.nombre = "Taller OT", .sucursal_id = Suc(), .activo = True}
-        taller.Insert(Sesion.Conn, trn)
-        Parametro("DEPOSITO ORDEN TRABAJO", CStr(taller.id), trn, Suc())
         ClsEnumerados.Instancia.lst_Deposito = Nothing
-        Return {venta, taller}
+        Return venta
     End Function
 
     ''' <summary>A unit of a serialised product, entered into the deposit.</summary>
@@ -66,8 +63,6 @@ Public Class OrdenesProductoTests
     ''' the product search adds it; then saved as its Aceptar saves it.
     ''' </summary>
     Private Shared Function NuevaOrden(trn As MySqlTransaction, Optional unidad As producto_stk = Nothing, Optional cli As cliente = Nothing) As ClsOrdenProducto
-        ' Every saved order takes the client's product into the order deposit.
-        If modEntities.parametro.GetValor("DEPOSITO ORDEN TRABAJO", "0", "", Suc()) = "0" Then Depositos(trn)
         If cli Is Nothing Then
             cli = New cliente With {.nombre = "Eva", .apellido = "Producto"}
             cli.Insert(Sesion.Conn, trn)
@@ -171,6 +166,49 @@ Public Class OrdenesProductoTests
     End Sub
 
     <Fact>
+    Public Sub LaOrdenSupervisadaSeAvisaPorSmsYPorMail()
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim puerto = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Dim registro = Path.GetTempFileName(), carpeta = Path.Combine(Path.GetTempPath(), "op_mail_" & Guid.NewGuid.ToString("N"))
+        Dim gw As New SmsGateway.Servidor(puerto, registro)
+        gw.Iniciar()
+        Try
+            Sesion.EnTransaccion(Sub(trn)
+                                     Parametro("URL SMS ZENTANIX", "http://127.0.0.1:" & puerto & "/", trn)
+                                     Parametro("CARPETA MAIL SALIENTE", carpeta, trn)
+                                     Parametro("SERVIDOR SMTP", "", trn)
+                                     Dim cat As New salutacion_categoria With {.descripcion = "OT supervisada", .adicionales = "tipo=ORDEN DE TRABAJO SUPERVISADA"}
+                                     cat.Insert(Sesion.Conn, trn)
+                                     Call New salutacion With {.asunto = "Su orden", .cuerpo = "Hola {nombre}, su equipo esta listo.", .salutacion_categoria_id = cat.id}.Insert(Sesion.Conn, trn)
+                                     Dim cli As New cliente With {.nombre = "Sara", .apellido = "Aviso", .email = "sara@example.com", .celular = "3415550000"}
+                                     cli.Insert(Sesion.Conn, trn)
+                                     Dim cls = NuevaOrden(trn, cli:=cli)
+                                     cls.ServicioAgil(cls.Orden, Sesion.Abrir().Usuario)
+                                     Assert.Equal("SUPERVISADA", Cargar(cls.Orden.id).v_Estado)
+                                     ' As EnviarSMSOrdenSupervisada sends to the number FrmTelefonoSeleccion gives.
+                                     Dim resp As Object = Newtonsoft.Json.JsonConvert.DeserializeObject(modWebServices.sms_zentanix.EnviarMensaje(cli.celular,
+                                         New ClsMensajes().TextoMensajeOrdenTrabajoSupervisada(cls.Orden.Vehiculo), "3", "100"))
+                                     Assert.Equal("202", CStr(resp("error_code")))
+                                     ' As EnviarMailOTSupervisada sends once the user says yes.
+                                     Dim enviado As Boolean
+                                     ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                     Try
+                                         modEntidad.ClsCampaniaComunicacion.EnviarPlantilla(cli.id, "ORDEN DE TRABAJO SUPERVISADA", Nothing, Nothing, enviado, False, Nothing, False, 0)
+                                     Finally
+                                         ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                     End Try
+                                     Assert.True(enviado)
+                                     Assert.Contains("sara@example.com", File.ReadAllText(Directory.GetFiles(carpeta, "*.eml").Single))
+                                 End Sub)
+        Finally
+            gw.Detener()
+        End Try
+        Assert.Contains("ya esta listo", File.ReadAllText(registro))
+    End Sub
+
+    <Fact>
     Public Sub UnaOrdenDesdeUnPresupuestoTraeSusLineasPendientes()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim cli As New cliente With {.nombre = "Ana", .apellido = "Presupuesto"}
@@ -271,8 +309,8 @@ Public Class OrdenesProductoTests
     <Fact>
     Public Sub LaUnidadAsignadaSeDevuelveASuDeposito()
         Sesion.EnTransaccion(Sub(trn)
-                                 Dim deps = Depositos(trn)
-                                 Dim unidad = UnidadEnStock(trn, deps(0))
+                                 Dim dep = DepositoVenta(trn)
+                                 Dim unidad = UnidadEnStock(trn, dep)
                                  Dim cls = NuevaOrden(trn, unidad)
                                  Dim frm = Lista(Cargar(cls.Orden.id))
                                  Try
@@ -283,7 +321,7 @@ Public Class OrdenesProductoTests
                                      frm.Close()
                                  End Try
                                  unidad.lst_Movimiento = Nothing
-                                 Assert.Equal(deps(0).id, unidad.vUltimoMovimiento.deposito_id)
+                                 Assert.Equal(dep.id, unidad.vUltimoMovimiento.deposito_id)
                                  Assert.Equal(0, Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = unidad.producto_id).producto_stk_id)
                              End Sub)
     End Sub
@@ -369,12 +407,13 @@ Public Class OrdenesProductoTests
     <Fact>
     Public Sub UnaUnidadQueYaEstaEnOtraOrdenNoSeOfreceYSeDesvincula()
         Sesion.EnTransaccion(Sub(trn)
-                                 Dim deps = Depositos(trn)
-                                 Dim unidad = UnidadEnStock(trn, deps(0))
-                                 Dim prods = New List(Of producto) From {unidad.Producto}
-                                 Assert.Single(modStock.ClsProductoExistencia.Existencias(prods, New List(Of Integer) From {deps(0).id}, Nothing))
+                                 Dim dep = DepositoVenta(trn)
+                                 Dim unidad = UnidadEnStock(trn, dep)
+                                 ' As FrmOrdenProducto looks the code up (Enter in txtProducto): no deposit given.
+                                 Dim buscar = Function() New modStock.ClsProductoExistencia().GetProductosExistencias(unidad.Producto.cod_bar, "", 0, Nothing, "", True, False)
+                                 Assert.Equal(unidad.id, buscar().producto_stk_id)
                                  NuevaOrden(trn, unidad)
-                                 Assert.Empty(modStock.ClsProductoExistencia.Existencias(prods, New List(Of Integer) From {deps(0).id}, Nothing))
+                                 Assert.Equal(0, buscar().producto_stk_id)
                                  ' Linked all the same to a second order, the unit is unlinked by Corregir Stock Asignado.
                                  Dim otra = NuevaOrden(trn, unidad)
                                  Dim cor = otra.DiagnosticarStockAsignado().Single(Function(x) x.ProductoStk.id = unidad.id)
@@ -386,8 +425,8 @@ Public Class OrdenesProductoTests
     <Fact>
     Public Sub CorregirStockAsignadoEstaEnElMenuDeLaOrdenYDesvinculaLaUnidadRepetida()
         Sesion.EnTransaccion(Sub(trn)
-                                 Dim deps = Depositos(trn)
-                                 Dim unidad = UnidadEnStock(trn, deps(0))
+                                 Dim dep = DepositoVenta(trn)
+                                 Dim unidad = UnidadEnStock(trn, dep)
                                  Dim cls = NuevaOrden(trn, unidad)
                                  ' A second line of the same order linked to the same unit.
                                  Dim op = Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_stk_id = unidad.id)

@@ -123,3 +123,6 @@ CREATE TABLE equipo_estado (
   observaciones TEXT NOT NULL DEFAULT '',
   KEY (equipo_id)
 );
+-- No screen of this module keeps deposits or parameters: the start sucursal's order deposit, named by DEPOSITO ORDEN TRABAJO, so an order can be saved.
+INSERT INTO deposito (nro_deposito, nombre, sucursal_id) VALUES (0, 'Órdenes', 1);
+INSERT INTO parametro (nombre, valor, sucursal_id) VALUES ('DEPOSITO ORDEN TRABAJO', LAST_INSERT_ID(), 1);

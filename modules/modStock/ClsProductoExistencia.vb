@@ -43,7 +43,7 @@ Public Class ClsProductoExistencia
     End Function
 
     ''' <summary>
-    ''' The existences of the products in the deposits given (Nothing = any): one per unit of a
+    ''' The existences of the products in the deposits given (Nothing = any but the order deposits): one per unit of a
     ''' stock product, one per deposit of the others, less what the black list already holds.
     ''' </summary>
     Public Shared Function Existencias(prods As List(Of producto), depositos As List(Of Integer), blackList As List(Of npProductoExistencia),
@@ -53,6 +53,9 @@ Public Class ClsProductoExistencia
         Dim lst As New List(Of npProductoExistencia)
         If prods.Count = 0 Then Return lst
         Dim ids = prods.Select(Function(p) p.id).ToList
+        ' Without deposits given, the order deposits (parameter DEPOSITO ORDEN TRABAJO) are left out: what is there is held by an order.
+        Dim deOrdenes = EntidadBase.Lista(Of parametro)("WHERE t.nombre = @p0", conn, "DEPOSITO ORDEN TRABAJO").Select(Function(p) CInt(Val(p.valor))).ToList
+        Dim ofrece = Function(dep As Integer) If(depositos Is Nothing, Not deOrdenes.Contains(dep), depositos.Contains(dep))
         Dim unidades As New List(Of KeyValuePair(Of Integer, Integer))
         Using cmd As New MySqlCommand("SELECT ps.id, m.deposito_id FROM producto_stk ps JOIN movimiento m ON m.id = (SELECT m2.id FROM movimiento m2 WHERE m2.producto_stk_id = ps.id ORDER BY m2.fechahora DESC, m2.id DESC LIMIT 1) " &
                                       "JOIN movimiento_estado me ON me.id = m.movimiento_estado_id WHERE me.efecto = 'INGRESO' AND ps.producto_id IN (" & String.Join(",", ids.Select(Function(x, i) "@i" & i)) & ")", conn)
@@ -66,7 +69,7 @@ Public Class ClsProductoExistencia
             End Using
         End Using
         For Each u In unidades
-            If (depositos Is Nothing OrElse depositos.Contains(u.Value)) AndAlso Not bl.Exists(Function(b) b.producto_stk_id = u.Key) Then
+            If ofrece(u.Value) AndAlso Not bl.Exists(Function(b) b.producto_stk_id = u.Key) Then
                 Dim ps As New producto_stk
                 ps.FillByproducto_stk(u.Key, conn)
                 Dim pe As New npProductoExistencia(ps, 1)
@@ -75,7 +78,7 @@ Public Class ClsProductoExistencia
             End If
         Next
         For Each pc In EntidadBase.Lista(Of producto_cantidad)("WHERE t.producto_id IN (@p0) AND t.cantidad > 0 ORDER BY t.producto_id, t.deposito_id", conn, ids)
-            If depositos Is Nothing OrElse depositos.Contains(pc.deposito_id) Then
+            If ofrece(pc.deposito_id) Then
                 pc.cantidad -= bl.FindAll(Function(b) b.producto_stk_id = 0 AndAlso b.producto_id = pc.producto_id AndAlso b.deposito_id = pc.deposito_id).Sum(Function(b) b.cantidad)
                 If pc.cantidad > 0 Then lst.Add(New npProductoExistencia(pc))
             End If
