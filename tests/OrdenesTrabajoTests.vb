@@ -464,4 +464,34 @@ Public Class OrdenesTrabajoTests
                              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ElTallerDeLaBaseRecibeLaOrdenYLaDevuelve()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim taller = EntidadBase.Lista(Of proveedor)("WHERE t.fnombre = 'Taller'", Sesion.Conn).Single
+                                 Dim id = OrdenNueva(trn).Orden.id
+                                 For Each estado In {"ENVIADA", "RECIBIDA"}
+                                     ' As the workshop view's Enviar/Recibir Órdenes open FrmTratarOrden (loaded, not shown), with the order taken.
+                                     Dim frm As New FrmTratarOrden(estado, taller)
+                                     Invocar(frm, "FrmTratarOrden_Load", frm, EventArgs.Empty)
+                                     Invocar(frm, "FrmTratarOrden_Shown", frm, EventArgs.Empty)
+                                     CType(Campo(frm, "bgsOrdenes"), BindingSource).Position = Ofrecidas(frm).FindIndex(Function(o) o.id = id)
+                                     Invocar(frm, "AgregarOrden", Nothing, Nothing)
+                                     Invocar(frm, "BtnAceptarClick", Nothing, Nothing)
+                                     ' What ClsOrdenesTrabajo.OrdenesAProveedor / OrdenesDeProveedor do, on this transaction.
+                                     Dim s As New ClsServicios With {.Orden = CType(frm.Tag, List(Of orden)).Single}
+                                     s.PersistirOrden(False, Date.MinValue)
+                                     s.CambiarEstadoOrden(estado, False, taller, Nothing)
+                                     ' The item is in the workshop's deposit, then back in the service deposit; the slip lists the order.
+                                     Dim ord = Cargar(id)
+                                     Assert.Equal(estado, ord.v_Estado)
+                                     Assert.Equal(If(estado = "ENVIADA", "Taller", "Servicio Técnico"), ord.lst_OrdenProducto_stk.Single.Producto_stk.vUltimoMovimiento.Deposito.nombre)
+                                     Dim rep As New modReportes.rptEnvRecepCompostura(ClsVariablesSesion.Instancia)
+                                     rep.CargarDatos(If(estado = "ENVIADA", ord.v_lstOrdenLineaEnvios, ord.v_lstRecepciones).Last)
+                                     Dim visor As New Telerik.ReportViewer.WinForms.ReportViewer With {.Report = rep}
+                                     visor.RefreshReport()
+                                     Assert.Contains(visor.Controls.OfType(Of TextBox).Single.Lines, Function(l) l.StartsWith("OT Nº " & ord.nro_orden))
+                                 Next
+                             End Sub)
+    End Sub
+
 End Class
