@@ -115,13 +115,11 @@ Partial Public Class FrmAdmOrdenesTrabajo
 
     Private Sub TareaConTaller(sender As Object, e As EventArgs)
         Dim Ord As orden = Cls.Orden
-        ' Cls.Proveedor is reset only after an OK result. On cancel it keeps this provider.
-        Cls.Proveedor = sender.tag
+        ' The workshop of the task is sender.Tag; Cls.Proveedor (the workshop view's own) is left as it is.
         Dim tareaCategoriaId As Integer = tarea_categoria.getTareaCategoriaId("COMPROMISO CON TALLER", "ORDEN DE TRABAJO")
-        Dim frm As Form = loadForm(New modComunicacion.FrmTarea(Ord.lst_OrdenLinea.Last.Comunicacion_Linea, True, Nothing, Cls.Proveedor.Entidad, tareaCategoriaId), True)
+        Dim frm As Form = loadForm(New modComunicacion.FrmTarea(Ord.lst_OrdenLinea.Last.Comunicacion_Linea, True, Nothing, sender.tag.Entidad, tareaCategoriaId), True)
         frm.MdiParent = Nothing
         If frm.ShowDialog() = DialogResult.OK Then
-            Cls.Proveedor = Nothing
             BuscarOrdenes(Nothing, Nothing)
         End If
     End Sub
