@@ -72,7 +72,7 @@ Public Class OrdenesProductoTests
             Dim propio As New producto_stk With {.Producto = New producto With {.descripcion = "Heladera del cliente", .externo = True, .es_producto_stk = True}, .EstadoFila = "N"}
             propio.DatosFromProducto()
             cls.Orden.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto_stk = propio, .descripcion = "Heladera del cliente", .tipo = "CLIENTE", .EstadoFila = "N"})
-            Dim t As New trabajo With {.trabajo = "Carga de gas"}
+            Dim t As New trabajo With {.trabajo = "Carga de gas " & Guid.NewGuid.ToString("N").Substring(0, 6)}
             t.Insert(Sesion.Conn, trn)
             Dim tp As New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .costo = 100, .utilidad = 50}
             tp.Insert(Sesion.Conn, trn)
@@ -97,6 +97,18 @@ Public Class OrdenesProductoTests
         Return frm
     End Function
 
+
+    Private Shared Function PuertoLibre() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        PuertoLibre = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    ''' <summary>The text of a report as the stand-in renderer writes it into the PDF.</summary>
+    Private Shared Function TextoPdf(rpt As Telerik.Reporting.Report) As String
+        Return Text.Encoding.GetEncoding(1252).GetString(modReportes.ClsReportes.ReporteToPDFBytes(rpt, "", False))
+    End Function
 
     ''' <summary>The order's menu as the user opens it (its items follow the selected order).</summary>
     Private Shared Function Menu(frm As FrmAdmOrdenesProducto) As FrmAdmOrdenesProducto
@@ -167,10 +179,7 @@ Public Class OrdenesProductoTests
 
     <Fact>
     Public Sub LaOrdenSupervisadaSeAvisaPorSmsYPorMail()
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim puerto = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
+        Dim puerto = PuertoLibre()
         Dim registro = Path.GetTempFileName(), carpeta = Path.Combine(Path.GetTempPath(), "op_mail_" & Guid.NewGuid.ToString("N"))
         Dim gw As New SmsGateway.Servidor(puerto, registro)
         gw.Iniciar()
@@ -206,6 +215,82 @@ Public Class OrdenesProductoTests
             gw.Detener()
         End Try
         Assert.Contains("ya esta listo", File.ReadAllText(registro))
+    End Sub
+
+    <Fact>
+    Public Sub ElComprobanteSeMuestraYLaEtiquetaLlevaLaOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Dim frm = Lista(o)
+                                 Try
+                                     Parametro("USA WEBSERVICE FOTOS", "0", trn)
+                                     Llamar(frm, "btnImprimirOrden_Click", Privado(Of ToolStripMenuItem)(frm, "_btnImprimirOrden"), EventArgs.Empty)
+                                     Dim visor = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
+                                     Dim texto = TextoPdf(visor.ReportViewer1.Report)
+                                     visor.Close()
+                                     Assert.Contains("Orden de trabajo Nº " & o.nro_orden, texto)
+                                     Assert.Contains("Heladera del cliente", texto)
+                                     ' The label as ImprimirEtiqueta builds it, before it asks for the copies (FrmIngresar) and prints.
+                                     Dim etiqueta As New modReportes.rptEtiquetaOT
+                                     etiqueta.CargarDatos(Privado(Of ClsOrdenProducto)(frm, "ClsOT").Orden)
+                                     texto = TextoPdf(etiqueta)
+                                     Assert.Contains("OT Nº " & o.nro_orden, texto)
+                                     Assert.Contains("Heladera del cliente", texto)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Regenerar Archivo saves the voucher in its own transaction (SubirPDFOrden), so the order and
+    ''' the photo service setting are committed here; the setting is put back.
+    ''' </summary>
+    <Fact>
+    Public Sub ElComprobanteEnPdfSeSubeAlServicioDeFotosYSeEnviaPorMail()
+        Dim puerto = PuertoLibre()
+        Dim ws As New FotosWS.Servidor(puerto, Path.Combine(Path.GetTempPath(), "op_fotos_" & Guid.NewGuid.ToString("N")))
+        Dim carpeta = Path.Combine(Path.GetTempPath(), "op_mail_" & Guid.NewGuid.ToString("N"))
+        Sesion.Abrir().IniciarTrn()
+        Dim trn = ClsVariablesSesion.Instancia.getTrn
+        Dim cli As New cliente With {.nombre = "Ada", .apellido = "Comprobante", .email = "ada@example.com"}
+        cli.Insert(Sesion.Conn, trn)
+        Dim o = NuevaOrden(trn, cli:=cli).Orden
+        Parametro("USA WEBSERVICE FOTOS", "1", trn)
+        Parametro("URL WEBSERVICE FOTOS", "http://127.0.0.1:" & puerto & "/", trn)
+        trn.Commit()
+        ws.Iniciar()
+        Dim frm = Lista(Cargar(o.id))
+        Try
+            Dim cop = Privado(Of ClsOrdenProducto)(frm, "ClsOT")
+            ' What Regenerar Archivo does before it shows the PDF (FrmImagen, a dialog).
+            Dim pdf = CType(GetType(ClsServicios).GetMethod("SubirPDFOrden", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cop, Nothing), foto)
+            Assert.True(pdf.id > 0)
+            Sesion.EnTransaccion(Sub(t)
+                                     Parametro("CARPETA MAIL SALIENTE", carpeta, t)
+                                     Parametro("SERVIDOR SMTP", "", t)
+                                     Dim cat As New salutacion_categoria With {.descripcion = "OT", .adicionales = "tipo=ORDEN DE TRABAJO"}
+                                     cat.Insert(Sesion.Conn, t)
+                                     Call New salutacion With {.asunto = "Su orden", .cuerpo = "Hola {nombre}.", .salutacion_categoria_id = cat.id}.Insert(Sesion.Conn, t)
+                                     ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                     Try
+                                         ' As Enviar Mail OT does, the address left as the client's.
+                                         cop.ImprimirOrdenProducto(True, False, True, False)
+                                     Finally
+                                         ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                     End Try
+                                     Dim eml = File.ReadAllText(Directory.GetFiles(carpeta, "*.eml").Single)
+                                     Assert.Contains("ada@example.com", eml)
+                                     Assert.Contains(Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("%PDF-1.4")).Substring(0, 8), eml)
+                                     Assert.Contains(Cargar(o.id).lst_OrdenCaracteristica, Function(x) x.Caracteristica.tipo = "ORDEN.MAIL COMPROBANTE ENVIADO")
+                                 End Sub)
+        Finally
+            frm.Close()
+            ws.Detener()
+            Sesion.Abrir().IniciarTrn()
+            Parametro("USA WEBSERVICE FOTOS", "0", ClsVariablesSesion.Instancia.getTrn)
+            ClsVariablesSesion.Instancia.getTrn.Commit()
+        End Try
     End Sub
 
     <Fact>

@@ -654,7 +654,7 @@ Partial Public Class orden
         Get
             If vehiculo_id > 0 Then Return vVehiculo
             If equipo_id > 0 Then Return vEquipo
-            Return vProductoCliente.v_ProdCodDescripcion
+            Return v_Productos
         End Get
     End Property
 
@@ -689,10 +689,10 @@ Partial Public Class orden
         End Get
     End Property
 
-    ''' <summary>The client's own product(s) in for service, as text.</summary>
+    ''' <summary>The client's own product(s) in for service (tipo CLIENTE in product orders), as text.</summary>
     Public ReadOnly Property v_Productos As String
         Get
-            Return String.Join(vbCrLf, lst_OrdenProducto_stk.FindAll(Function(p) p.tipo = "PRODUCTO_STK" AndAlso Not p.vAnulado).Select(Function(p) p.v_ProdCodDescripcion))
+            Return String.Join(vbCrLf, lst_OrdenProducto_stk.FindAll(Function(p) (p.tipo = "PRODUCTO_STK" OrElse p.tipo = "CLIENTE") AndAlso Not p.vAnulado).Select(Function(p) p.v_ProdCodDescripcion))
         End Get
     End Property
 
