@@ -96,6 +96,27 @@ Public Class OrdenesTrabajoTests
         Return CType(Campo(frm, "bgsOrdenes"), BindingSource).List.Cast(Of orden).ToList
     End Function
 
+    ''' <summary>The general view (or f) shown on the orders of a state link, with the order of that number selected.</summary>
+    Private Shared Function Vista(nro As String, Optional link As String = "lklIngresada", Optional f As FrmAdmOrdenesTrabajo = Nothing) As FrmAdmOrdenesTrabajo
+        f = If(f, New FrmAdmOrdenesTrabajo)
+        f.Show()
+        Invocar(f, "lklEstadoOrden_LinkClicked", Hallar(Of LinkLabel)(f, link), Nothing)
+        Dim fila = Filas(f).Single(Function(r) CType(r.DataBoundItem, orden).nro_orden = nro)
+        fila.DataGridView.CurrentCell = fila.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+        Return f
+    End Function
+
+    Private Shared Function Filas(f As Form) As List(Of DataGridViewRow)
+        Return Hallar(Of DataGridView)(f, "dgvOrdenes").Rows.Cast(Of DataGridViewRow).ToList
+    End Function
+
+    ''' <summary>The text of the report the last viewer opened shows (the viewer is closed).</summary>
+    Private Shared Function Impreso() As String
+        Dim frm = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
+        Impreso = frm.ReportViewer1.Controls.OfType(Of TextBox).Single.Text
+        frm.Close()
+    End Function
+
     <Fact>
     Public Sub ElMenuAbreLasPantallasDeOrdenesDeTrabajo()
         Sesion.Abrir()
@@ -491,6 +512,87 @@ Public Class OrdenesTrabajoTests
                                      visor.RefreshReport()
                                      Assert.Contains(visor.Controls.OfType(Of TextBox).Single.Lines, Function(l) l.StartsWith("OT Nº " & ord.nro_orden))
                                  Next
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElFiltroDeSucursalQuitaLasOrdenesDeLaPropia()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim nro = OrdenNueva(trn).Orden.nro_orden
+                                 Dim f = Vista(nro)
+                                 Dim chk = Hallar(Of CheckBox)(f, "chkOrdenSuc")
+                                 chk.Checked = True
+                                 Assert.DoesNotContain(Filas(f), Function(r) CType(r.DataBoundItem, orden).nro_orden = nro)
+                                 chk.Checked = False
+                                 Assert.Contains(Filas(f), Function(r) CType(r.DataBoundItem, orden).nro_orden = nro)
+                                 f.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LasFotosYLosDialogosDeLaOrdenSeAbrenJuntoALaLista()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = OrdenNueva(trn).Orden
+                                 Dim f = Vista(o.nro_orden)
+                                 Invocar(f, "Button1_Click", Nothing, EventArgs.Empty)
+                                 Application.OpenForms.OfType(Of modImagenes.FrmImagenes).Single.Close()
+                                 Invocar(f, "btnOrdDialogos_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(o.id, CType(Application.OpenForms.OfType(Of modComunicacion.FrmDialogos).Single.Tag, orden).id)
+                                 ' A second click closes them.
+                                 Invocar(f, "btnOrdDialogos_Click", Nothing, EventArgs.Empty)
+                                 Assert.Empty(Application.OpenForms.OfType(Of modComunicacion.FrmDialogos))
+                                 f.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReimprimirLaOrdenMuestraLaCopiaPedida()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = OrdenNueva(trn).Orden
+                                 Dim f = Vista(o.nro_orden)
+                                 Invocar(f, "btnImprOrden_Click", Nothing, EventArgs.Empty)
+                                 Dim texto = Impreso()
+                                 Assert.Contains("Orden de trabajo Nº " & o.nro_orden, texto)
+                                 Assert.DoesNotContain("COPIA TALLER", texto)
+                                 Invocar(f, "btnImprOrdCliTaller_Click", Nothing, EventArgs.Empty)
+                                 Assert.Contains("COPIA TALLER", Impreso())
+                                 ' The pickup receipt of the customer view.
+                                 Invocar(f, "btnOrdConstanciaRetiro_Cli_Click", Nothing, EventArgs.Empty)
+                                 Assert.Contains("CONSTANCIA DE RETIRO", Impreso())
+                                 f.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaOrdenEnviadaAOtraSucursalSeRecibeAllaConSuRemito()
+        Dim ses = Sesion.Abrir()
+        Dim aqui = ses.Sucursal
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim otra As New sucursal With {.nombre = "Sucursal Remito", .nro = 98}
+                                 otra.Insert(Sesion.Conn, trn)
+                                 Dim id = OrdenNueva(trn).Orden.id
+                                 ' What ClsOrdenesTrabajo.OrdenesASucursal / OrdenesDeSucursal do with the order FrmTratarOrden returns, on this transaction.
+                                 Assert.Contains(id, Ofrecidas(Tratar("ENVIADA")).Select(Function(o) o.id))
+                                 Dim s As New ClsServicios With {.Orden = Cargar(id)}
+                                 s.PersistirOrden(False, Date.MinValue)
+                                 s.CambiarEstadoOrden("ENVIADA", False, Nothing, otra)
+                                 Dim envio = Cargar(id).vUltimaLinea
+                                 Assert.Equal({"ENVIADA", otra.id}, {envio.estado, CObj(envio.sucursal_id)})
+                                 ' Remito de Servicio.
+                                 Invocar(New FrmAdmOrdenesTrabajo, "btnOrdImprimirRemitoX_Click", New ToolStripMenuItem With {.Tag = envio}, EventArgs.Empty)
+                                 Assert.Contains("REMITO DE SERVICIO Nº " & envio.nro_comprobante, Impreso())
+                                 ses.Sucursal = otra
+                                 Try
+                                     ' What FrmTratarOrden("RECIBIDA") offers once the origin branch is picked.
+                                     Assert.True(Cargar(id).TransicionPermitida("RECIBIDA", 0, aqui.id))
+                                     s = New ClsServicios With {.Orden = Cargar(id)}
+                                     s.PersistirOrden(False, Date.MinValue)
+                                     s.CambiarEstadoOrden("RECIBIDA", False, Nothing, otra)
+                                 Finally
+                                     ses.Sucursal = aqui
+                                 End Try
+                                 Dim recep = Cargar(id).vUltimaLinea
+                                 Assert.Equal({"RECIBIDA", otra.id, aqui.id}, {recep.estado, CObj(recep.sucursal_id), CObj(recep.sucursal_origen_id)})
                              End Sub)
     End Sub
 

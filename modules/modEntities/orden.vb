@@ -499,11 +499,11 @@ Partial Public Class orden
         End Get
     End Property
 
-    ''' <summary>The line just before ol by time (an empty line when ol is the first).</summary>
+    ''' <summary>The line just before ol by time (an empty line when ol is the first; the last line when ol is a new one not yet among them).</summary>
     Public Function vLineaAnterior(ol As orden_linea) As orden_linea
         Dim lineas = LineasOrdenadas
         Dim i = lineas.IndexOf(ol)
-        If i < 0 Then i = lineas.FindIndex(Function(l) l.id = ol.id AndAlso ol.id <> 0)
+        If i < 0 Then i = If(ol.id = 0, lineas.Count, lineas.FindIndex(Function(l) l.id = ol.id))
         Return If(i > 0, lineas(i - 1), New orden_linea)
     End Function
 
