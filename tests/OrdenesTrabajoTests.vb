@@ -117,6 +117,14 @@ Public Class OrdenesTrabajoTests
         frm.Close()
     End Function
 
+    ''' <summary>The order passed to a state as ClsServicios.CambiarEstadoOrdenes does it for each order (COT.OrdenesASucursal, OrdenesParaEntrega ...), on this transaction.</summary>
+    Private Shared Function Pasar(id As Integer, estado As String, Optional suc As sucursal = Nothing) As orden
+        Dim s As New ClsServicios With {.Orden = Cargar(id)}
+        s.PersistirOrden(False, Date.MinValue)
+        s.CambiarEstadoOrden(estado, False, Nothing, suc)
+        Return Cargar(id)
+    End Function
+
     <Fact>
     Public Sub ElMenuAbreLasPantallasDeOrdenesDeTrabajo()
         Sesion.Abrir()
@@ -573,10 +581,7 @@ Public Class OrdenesTrabajoTests
                                  Dim id = OrdenNueva(trn).Orden.id
                                  ' What ClsOrdenesTrabajo.OrdenesASucursal / OrdenesDeSucursal do with the order FrmTratarOrden returns, on this transaction.
                                  Assert.Contains(id, Ofrecidas(Tratar("ENVIADA")).Select(Function(o) o.id))
-                                 Dim s As New ClsServicios With {.Orden = Cargar(id)}
-                                 s.PersistirOrden(False, Date.MinValue)
-                                 s.CambiarEstadoOrden("ENVIADA", False, Nothing, otra)
-                                 Dim envio = Cargar(id).vUltimaLinea
+                                 Dim envio = Pasar(id, "ENVIADA", otra).vUltimaLinea
                                  Assert.Equal({"ENVIADA", otra.id}, {envio.estado, CObj(envio.sucursal_id)})
                                  ' Remito de Servicio.
                                  Invocar(New FrmAdmOrdenesTrabajo, "btnOrdImprimirRemitoX_Click", New ToolStripMenuItem With {.Tag = envio}, EventArgs.Empty)
@@ -585,14 +590,105 @@ Public Class OrdenesTrabajoTests
                                  Try
                                      ' What FrmTratarOrden("RECIBIDA") offers once the origin branch is picked.
                                      Assert.True(Cargar(id).TransicionPermitida("RECIBIDA", 0, aqui.id))
-                                     s = New ClsServicios With {.Orden = Cargar(id)}
-                                     s.PersistirOrden(False, Date.MinValue)
-                                     s.CambiarEstadoOrden("RECIBIDA", False, Nothing, otra)
+                                     Pasar(id, "RECIBIDA", otra)
                                  Finally
                                      ses.Sucursal = aqui
                                  End Try
                                  Dim recep = Cargar(id).vUltimaLinea
                                  Assert.Equal({"RECIBIDA", otra.id, aqui.id}, {recep.estado, CObj(recep.sucursal_id), CObj(recep.sucursal_origen_id)})
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElMenuDeLaOrdenOfreceDeshacerSuEstadoYLevantarLaSuspension()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Pasar(OrdenNueva(trn).Orden.id, "EN LOGISTICA")
+                                 Dim f = Vista(o.nro_orden, "lklLogistica")
+                                 Dim item = Function(n As String) CType(Campo(f, n), ToolStripMenuItem)
+                                 Invocar(f, "cmsOrdenes_Opening", Nothing, New ComponentModel.CancelEventArgs)
+                                 Assert.True(item("btnDeshacerEstado").Available)
+                                 Assert.Equal("Deshacer EN LOGISTICA", item("btnDeshacerEstado").Text)
+                                 Assert.Equal("Suspender Servicio", item("btnAnularOrden").Text)
+                                 ' Suspended meanwhile: the menu reads the order again.
+                                 o.anulado = True
+                                 o.Update(Sesion.Conn, trn)
+                                 Invocar(f, "cmsOrdenes_Opening", Nothing, New ComponentModel.CancelEventArgs)
+                                 Assert.Equal("Deshacer Suspensión de Servicio", item("btnAnularOrden").Text)
+                                 Assert.False(item("btnModificarOrd").Enabled)
+                                 f.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LosMenusDeLaOrdenOfrecenCerrarLoQueTieneAbierto()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = OrdenNueva(trn).Orden
+                                 Dim menus As New Dictionary(Of String, String) From {{"ESTADO ORDEN PENDIENTE", "btnOrdSuspension"}, {"SITUACION ORDEN", "btnOrdSituacion"}, {"SUGERENCIA ORDEN", "btnOrdSugerencia"}, {"CONTROL DE CALIDAD ORDEN", "btnOrdControlCalidad"}}
+                                 For Each tipo In menus.Keys
+                                     Dim c As New caracteristica With {.descripcion = "Abierta " & tipo, .tipo = tipo, .activa = True}
+                                     c.Insert(Sesion.Conn, trn)
+                                     Call New orden_caracteristica With {.orden_id = o.id, .caracteristica_id = c.id, .inicio = ClsMain.FechaHora}.Insert(Sesion.Conn, trn)
+                                 Next
+                                 Dim f = Vista(o.nro_orden)
+                                 For Each par In menus
+                                     Dim mnu = CType(Campo(f, par.Value), ToolStripMenuItem)
+                                     Invocar(f, par.Value & "_DropDownOpening", mnu, EventArgs.Empty)
+                                     Dim textos = mnu.DropDownItems.OfType(Of ToolStripMenuItem).Select(Function(i) i.Text).ToList
+                                     Assert.Contains(If(par.Key = "SUGERENCIA ORDEN", "Quitar: ", "Finalizar: ") & "Abierta " & par.Key, textos)
+                                 Next
+                                 f.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElAvisoDeVencimientoGuardaLosDiasDeAnticipacion()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Assert.False(o.vVenceCliente)
+                                 ' What Aviso de Vencimiento› Cliente saves with the days FrmIngresar returns (the customer's date is 7 days away).
+                                 o.setAdicional(orden.vNombreAdicVenceCli, 10)
+                                 o.Update(Sesion.Conn, trn)
+                                 o = Cargar(o.id)
+                                 Assert.Equal(10, o.vAdicDiasVenceCli)
+                                 Assert.True(o.vVenceCliente)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CambiarClienteLlevaLaOrdenAlOtroYLoMarca()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim otro As New cliente With {.nombre = "Luis", .apellido = "Nuevo"}
+                                 otro.Insert(Sesion.Conn, trn)
+                                 ' What Cambiar Cliente saves once DlgCliente and the motive are given, on this transaction.
+                                 Dim cot As New ClsOrdenesTrabajo
+                                 Dim car = cot.CaracteristicaCambioCliente(New List(Of orden) From {o}, "Era de su hermano").Single
+                                 cot.CambiarClienteOrden(o, otro, car)
+                                 o = Cargar(o.id)
+                                 Assert.Equal(otro.id, o.cliente_id)
+                                 Assert.Equal("CAMBIO DE CLIENTE", o.lst_OrdenCaracteristica.Single.Caracteristica.descripcion)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaOrdenDelTallerPasaAListaSeEntregaYSeReingresa()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim taller = EntidadBase.Lista(Of proveedor)("WHERE t.fnombre = 'Taller'", Sesion.Conn).Single
+                                 Dim id = OrdenRecibidaDelTaller(trn, taller)
+                                 ' Enviar a Listas: FrmTratarOrden takes the order (its works came back from the workshop).
+                                 Dim frm = Tratar("LISTA PARA ENTREGA")
+                                 CType(Campo(frm, "bgsOrdenes"), BindingSource).Position = Ofrecidas(frm).FindIndex(Function(o) o.id = id)
+                                 Invocar(frm, "AgregarOrden", Nothing, Nothing)
+                                 Invocar(frm, "BtnAceptarClick", Nothing, Nothing)
+                                 Assert.Equal(id, CType(frm.Tag, List(Of orden)).Single.id)
+                                 Assert.Equal("LISTA PARA ENTREGA", Pasar(id, "LISTA PARA ENTREGA").v_Estado)
+                                 Pasar(id, "ENTREGADA")
+                                 ' The customer view offers Reingresar for the delivered order.
+                                 Dim f = Vista(Cargar(id).nro_orden, "lklEntregada", New FrmAdmOrdenesTrabajo(Cargar(id).Cliente))
+                                 Invocar(f, "cmsOrdenes_Cli_Opening", Nothing, New ComponentModel.CancelEventArgs)
+                                 Assert.True(CType(Campo(f, "btnReingresarOrden_Cli"), ToolStripMenuItem).Enabled)
+                                 f.Close()
+                                 Assert.Equal("REINGRESADA", Pasar(id, "REINGRESADA").v_Estado)
                              End Sub)
     End Sub
 
