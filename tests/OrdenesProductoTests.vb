@@ -35,17 +35,14 @@ Public Class OrdenesProductoTests
         Return o
     End Function
 
-    ''' <summary>A sales deposit and the order deposit of the sucursal (parameter DEPOSITO ORDEN TRABAJO).</summary>
-    Private Shared Function Depositos(trn As MySqlTransaction) As deposito()
+    ''' <summary>A sales deposit of the sucursal (the order deposit comes with the schema).</summary>
+    Private Shared Function DepositoVenta(trn As MySqlTransaction) As deposito
         Dim sector As New sector With {.descripcion = "Ventas", .sucursal_id = Suc(), .tipo = "VENTA"}
         sector.Insert(Sesion.Conn, trn)
         Dim venta As New deposito With {.nombre = "Salon", .sucursal_id = Suc(), .sector_id = sector.id, .activo = True}
         venta.Insert(Sesion.Conn, trn)
-        Dim taller As New deposito With {.nombre = "Taller OT", .sucursal_id = Suc(), .activo = True}
-        taller.Insert(Sesion.Conn, trn)
-        Parametro("DEPOSITO ORDEN TRABAJO", CStr(taller.id), trn, Suc())
         ClsEnumerados.Instancia.lst_Deposito = Nothing
-        Return {venta, taller}
+        Return venta
     End Function
 
     ''' <summary>A unit of a serialised product, entered into the deposit.</summary>
@@ -66,15 +63,13 @@ Public Class OrdenesProductoTests
     ''' the product search adds it; then saved as its Aceptar saves it.
     ''' </summary>
     Private Shared Function NuevaOrden(trn As MySqlTransaction, Optional unidad As producto_stk = Nothing, Optional cli As cliente = Nothing) As ClsOrdenProducto
-        ' Every saved order takes the client's product into the order deposit.
-        If modEntities.parametro.GetValor("DEPOSITO ORDEN TRABAJO", "0", "", Suc()) = "0" Then Depositos(trn)
         If cli Is Nothing Then
             cli = New cliente With {.nombre = "Eva", .apellido = "Producto"}
             cli.Insert(Sesion.Conn, trn)
         End If
         Using frm As New FrmOrdenProducto(cli)
             Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
-            Dim propio As New producto_stk With {.Producto = New producto With {.descripcion = "Heladera del cliente", .externo = True}, .EstadoFila = "N"}
+            Dim propio As New producto_stk With {.Producto = New producto With {.descripcion = "Heladera del cliente", .externo = True, .es_producto_stk = True}, .EstadoFila = "N"}
             propio.DatosFromProducto()
             cls.Orden.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto_stk = propio, .descripcion = "Heladera del cliente", .tipo = "CLIENTE", .EstadoFila = "N"})
             Dim t As New trabajo With {.trabajo = "Carga de gas"}
@@ -108,6 +103,110 @@ Public Class OrdenesProductoTests
         Llamar(frm, "cmsOTrabajo_Opening", frm.cmsOTrabajo, New ComponentModel.CancelEventArgs)
         Return frm
     End Function
+
+    <Fact>
+    Public Sub UnaOrdenNuevaGuardaElProductoDelCliente()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Assert.Equal("INGRESADA", o.v_Estado)
+                                 Assert.Equal("Heladera del cliente", o.vProductoCliente.Producto_stk.Producto.descripcion)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaListaDelClienteMuestraLaOrdenYSuInformacion()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Dim frm = Lista(o)
+                                 Try
+                                     Assert.Equal(1, frm.dgvOTrabajo.Rows.Count)
+                                     Assert.Equal(1, Privado(Of DataGridView)(frm, "_dgvOTrabLinea").Rows.Count)
+                                     Llamar(frm, "btnOrdDetalle_Click", Nothing, EventArgs.Empty)
+                                     Dim det = Privado(Of FrmOrdenDetalle)(frm, "frmOrdDet")
+                                     Assert.Contains("Producto: ", Privado(Of TextBox)(det, "txtDatos").Text)
+                                     Assert.Contains("Heladera del cliente", Privado(Of TextBox)(det, "txtDatos").Text)
+                                     Assert.Equal(1, Privado(Of DataGridView)(det, "dgvLineas").Rows.Count)
+                                     det.Close()
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnaOrdenSupervisadaSePrefacturaSeSeniaYSePresupuesta()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Dim frm = Lista(o)
+                                 Try
+                                     Dim cls = Privado(Of ClsServicios)(frm, "Cls")
+                                     ' The mechanic as FrmTrabajosUsuario gives it, then the agile service as the supervision runs it.
+                                     cls.Orden.lst_OrdenTrabajo.ForEach(Sub(x) x.usuario_id = Sesion.Abrir().Usuario.id)
+                                     cls.PersistirTrabajosOrden(cls.Orden.lst_OrdenTrabajo)
+                                     cls.ServicioAgil(cls.Orden, Sesion.Abrir().Usuario)
+                                     frm.UbicarOrden(o)
+                                     Dim resp = ""
+                                     Assert.True(cls.sePuedeFacturar(cls.Orden, resp), resp)
+                                     Assert.True(Menu(frm).btnOpcionesFactura.Enabled)
+                                     Dim lst As New List(Of orden) From {cls.Orden}
+                                     Dim pre = CType(New modVentas.FrmFacturaExistencia(lst, "PREFACTURA", True, True, Nothing, False).Guardar(), factura)
+                                     Assert.Equal(pre.id, Cargar(o.id).lst_FacturaLinea.Single.factura_id)
+                                     frm.UbicarOrden(o)
+                                     Assert.False(Menu(frm).btnOpcionesFactura.Enabled)
+                                     Dim senia As New modVentas.FrmFacturaExistencia(lst, "PREFACTURA", True, True, Nothing, True)
+                                     senia.Lineas(0).precio = 50
+                                     Assert.Equal("SEÑA", CType(senia.Guardar(), factura).tipo_factura)
+                                     Dim pres As New modVentas.FrmFacturaExistencia(cls.ArmarPresupuestoDeOrden(), True, True, False)
+                                     pres.Lineas.Add(New modVentas.LineaVenta With {.descripcion = "Carga de gas", .precio = 150})
+                                     Assert.Equal(o.cliente_id, CType(pres.Guardar(), presupuesto).entidad_id)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaOrdenSupervisadaSeAvisaPorSmsYPorMail()
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim puerto = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Dim registro = Path.GetTempFileName(), carpeta = Path.Combine(Path.GetTempPath(), "op_mail_" & Guid.NewGuid.ToString("N"))
+        Dim gw As New SmsGateway.Servidor(puerto, registro)
+        gw.Iniciar()
+        Try
+            Sesion.EnTransaccion(Sub(trn)
+                                     Parametro("URL SMS ZENTANIX", "http://127.0.0.1:" & puerto & "/", trn)
+                                     Parametro("CARPETA MAIL SALIENTE", carpeta, trn)
+                                     Parametro("SERVIDOR SMTP", "", trn)
+                                     Dim cat As New salutacion_categoria With {.descripcion = "OT supervisada", .adicionales = "tipo=ORDEN DE TRABAJO SUPERVISADA"}
+                                     cat.Insert(Sesion.Conn, trn)
+                                     Call New salutacion With {.asunto = "Su orden", .cuerpo = "Hola {nombre}, su equipo esta listo.", .salutacion_categoria_id = cat.id}.Insert(Sesion.Conn, trn)
+                                     Dim cli As New cliente With {.nombre = "Sara", .apellido = "Aviso", .email = "sara@example.com", .celular = "3415550000"}
+                                     cli.Insert(Sesion.Conn, trn)
+                                     Dim cls = NuevaOrden(trn, cli:=cli)
+                                     cls.ServicioAgil(cls.Orden, Sesion.Abrir().Usuario)
+                                     Assert.Equal("SUPERVISADA", Cargar(cls.Orden.id).v_Estado)
+                                     ' As EnviarSMSOrdenSupervisada sends to the number FrmTelefonoSeleccion gives.
+                                     Dim resp As Object = Newtonsoft.Json.JsonConvert.DeserializeObject(modWebServices.sms_zentanix.EnviarMensaje(cli.celular,
+                                         New ClsMensajes().TextoMensajeOrdenTrabajoSupervisada(cls.Orden.Vehiculo), "3", "100"))
+                                     Assert.Equal("202", CStr(resp("error_code")))
+                                     ' As EnviarMailOTSupervisada sends once the user says yes.
+                                     Dim enviado As Boolean
+                                     ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                     Try
+                                         modEntidad.ClsCampaniaComunicacion.EnviarPlantilla(cli.id, "ORDEN DE TRABAJO SUPERVISADA", Nothing, Nothing, enviado, False, Nothing, False, 0)
+                                     Finally
+                                         ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                     End Try
+                                     Assert.True(enviado)
+                                     Assert.Contains("sara@example.com", File.ReadAllText(Directory.GetFiles(carpeta, "*.eml").Single))
+                                 End Sub)
+        Finally
+            gw.Detener()
+        End Try
+        Assert.Contains("ya esta listo", File.ReadAllText(registro))
+    End Sub
 
     <Fact>
     Public Sub UnaOrdenDesdeUnPresupuestoTraeSusLineasPendientes()
@@ -210,8 +309,8 @@ Public Class OrdenesProductoTests
     <Fact>
     Public Sub LaUnidadAsignadaSeDevuelveASuDeposito()
         Sesion.EnTransaccion(Sub(trn)
-                                 Dim deps = Depositos(trn)
-                                 Dim unidad = UnidadEnStock(trn, deps(0))
+                                 Dim dep = DepositoVenta(trn)
+                                 Dim unidad = UnidadEnStock(trn, dep)
                                  Dim cls = NuevaOrden(trn, unidad)
                                  Dim frm = Lista(Cargar(cls.Orden.id))
                                  Try
@@ -222,7 +321,7 @@ Public Class OrdenesProductoTests
                                      frm.Close()
                                  End Try
                                  unidad.lst_Movimiento = Nothing
-                                 Assert.Equal(deps(0).id, unidad.vUltimoMovimiento.deposito_id)
+                                 Assert.Equal(dep.id, unidad.vUltimoMovimiento.deposito_id)
                                  Assert.Equal(0, Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = unidad.producto_id).producto_stk_id)
                              End Sub)
     End Sub
@@ -308,12 +407,13 @@ Public Class OrdenesProductoTests
     <Fact>
     Public Sub UnaUnidadQueYaEstaEnOtraOrdenNoSeOfreceYSeDesvincula()
         Sesion.EnTransaccion(Sub(trn)
-                                 Dim deps = Depositos(trn)
-                                 Dim unidad = UnidadEnStock(trn, deps(0))
-                                 Dim prods = New List(Of producto) From {unidad.Producto}
-                                 Assert.Single(modStock.ClsProductoExistencia.Existencias(prods, New List(Of Integer) From {deps(0).id}, Nothing))
+                                 Dim dep = DepositoVenta(trn)
+                                 Dim unidad = UnidadEnStock(trn, dep)
+                                 ' As FrmOrdenProducto looks the code up (Enter in txtProducto): no deposit given.
+                                 Dim buscar = Function() New modStock.ClsProductoExistencia().GetProductosExistencias(unidad.Producto.cod_bar, "", 0, Nothing, "", True, False)
+                                 Assert.Equal(unidad.id, buscar().producto_stk_id)
                                  NuevaOrden(trn, unidad)
-                                 Assert.Empty(modStock.ClsProductoExistencia.Existencias(prods, New List(Of Integer) From {deps(0).id}, Nothing))
+                                 Assert.Equal(0, buscar().producto_stk_id)
                                  ' Linked all the same to a second order, the unit is unlinked by Corregir Stock Asignado.
                                  Dim otra = NuevaOrden(trn, unidad)
                                  Dim cor = otra.DiagnosticarStockAsignado().Single(Function(x) x.ProductoStk.id = unidad.id)
@@ -325,8 +425,8 @@ Public Class OrdenesProductoTests
     <Fact>
     Public Sub CorregirStockAsignadoEstaEnElMenuDeLaOrdenYDesvinculaLaUnidadRepetida()
         Sesion.EnTransaccion(Sub(trn)
-                                 Dim deps = Depositos(trn)
-                                 Dim unidad = UnidadEnStock(trn, deps(0))
+                                 Dim dep = DepositoVenta(trn)
+                                 Dim unidad = UnidadEnStock(trn, dep)
                                  Dim cls = NuevaOrden(trn, unidad)
                                  ' A second line of the same order linked to the same unit.
                                  Dim op = Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_stk_id = unidad.id)
