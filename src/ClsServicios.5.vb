@@ -59,7 +59,7 @@ Partial Public Class ClsServicios
                         If frmStk.ShowDialog = DialogResult.OK Then
 
                             'CON EL STOCK ELEGIDO, HAGO LAS VALIDACIONES DE ANTES DE PROSEGUIR
-                            Dim lstPSaCargar As List(Of npProductoExistencia) = DirectCast(frmStk.Tag, List(Of npProductoExistencia)).FindAll(Function(x) x.producto_id = op.producto_id AndAlso x.deposito_id = op.deposito_id)
+                            Dim lstPSaCargar As List(Of npProductoExistencia) = DirectCast(frmStk.Tag, List(Of npProductoExistencia)).FindAll(Function(x) x.producto_id = op.producto_id)
                             Dim cantPSaCargar As Decimal = lstPSaCargar.Sum(Function(x) x.cantidad)
 
                             ' Selecting more than the order needs is rejected before any line is
@@ -79,7 +79,7 @@ Partial Public Class ClsServicios
 
 
                             'VALIDO QUE LA UNIDAD ELEGIDA NO YA ESTE ASIGNADA EN UNA LINEA DE LA ORDEN
-                            Dim pes2 As npProductoExistencia = lstPSaCargar.Find(Function(x) CType(x.ProductoStk, modEntities.producto).cod_bar = op.Producto_stk.cod_bar)
+                            Dim pes2 As npProductoExistencia = lstPSaCargar.Find(Function(x) x.producto_stk_id > 0 AndAlso CType(x.ProductoStk, modEntities.producto).cod_bar = op.Producto_stk.cod_bar)
                             ' If a selected unit's barcode matches the one on this line, nothing
                             ' is changed and the call returns False.
                             If Not pes2 Is Nothing Then
@@ -98,10 +98,10 @@ Partial Public Class ClsServicios
                                     'COMO EN UN MISMO STOCK PUEDE HABER MUCHOS PRODUCTOS, NECESITO FILTRAR AQUELLOS PARA SERIALIZADOS
                                     If pes.Producto.es_producto_stk Then
                                         'ACÁ TENGO QUE BUSCAR CON EL DETALLE (PROD_ID, DEPÓSITO, PROD_STK_ID)
-                                        Dim opFound As orden_producto_stk = lstOP.Find(Function(x) x.producto_id = pes.producto_id AndAlso x.deposito_id = pes.deposito_id AndAlso
-                                                                                       x.producto_stk_id = pes.producto_stk_id)
-                                        ' A selected unit with no matching line is skipped without
-                                        ' a message.
+                                        Dim opFound As orden_producto_stk = lstOP.Find(Function(x) x.producto_id = pes.producto_id AndAlso x.deposito_id = 0 AndAlso
+                                                                                       x.producto_stk_id = 0)
+                                        ' A selected unit with no unassigned line left for it is
+                                        ' skipped without a message.
                                         If Not opFound Is Nothing Then
                                             'AGREGO EL PROD_SKt
                                             opFound.Producto_stk = pes.ProductoStk
@@ -110,9 +110,9 @@ Partial Public Class ClsServicios
                                         End If
 
                                     Else
-                                        ' All lines for the same product and warehouse receive
+                                        ' The lines of the product still without a warehouse receive
                                         ' this selection's quantity.
-                                        Dim aglst As List(Of modEntities.orden_producto_stk) = lstOP.FindAll(Function(x) x.producto_id = pes.producto_id AndAlso x.deposito_id = pes.deposito_id)
+                                        Dim aglst As List(Of modEntities.orden_producto_stk) = lstOP.FindAll(Function(x) x.producto_id = pes.producto_id AndAlso x.deposito_id = 0)
 
                                         'ACÁ LO HAGO PARA QUE SE AGREGUEN LOS LOTES DE PRODUCTOS
                                         'PARA CADA UNO, VEO QUE RESTO TECNICAMENTE ENTRE LO CAPTURADO

@@ -62,7 +62,7 @@ Public Class OrdenesProductoTests
     ''' FrmProductoCliente's Nuevo returns it), a job line and, where given, a stock unit added as
     ''' the product search adds it; then saved as its Aceptar saves it.
     ''' </summary>
-    Private Shared Function NuevaOrden(trn As MySqlTransaction, Optional unidad As producto_stk = Nothing, Optional cli As cliente = Nothing) As ClsOrdenProducto
+    Private Shared Function NuevaOrden(trn As MySqlTransaction, Optional unidad As producto_stk = Nothing, Optional cli As cliente = Nothing, Optional tomada As producto_cantidad = Nothing) As ClsOrdenProducto
         If cli Is Nothing Then
             cli = New cliente With {.nombre = "Eva", .apellido = "Producto"}
             cli.Insert(Sesion.Conn, trn)
@@ -78,6 +78,7 @@ Public Class OrdenesProductoTests
             tp.Insert(Sesion.Conn, trn)
             cls.Orden.lst_OrdenTrabajo.Add(New orden_trabajo With {.trabajo_precio_id = tp.id, .Trabajo_precio = tp, .costo_pactado = tp.costo, .precio_pactado = tp.precio, .EstadoFila = "N"})
             If unidad IsNot Nothing Then cls.AgregarLinea(Nothing, unidad.Producto, unidad, 1)
+            If tomada IsNot Nothing Then cls.AgregarLinea(Nothing, tomada.Producto, Nothing, 1, tomada)
             With cls.Orden
                 .sucursal_id = Suc()
                 .nro_orden = "OP-" & Guid.NewGuid.ToString("N").Substring(0, 8)
@@ -408,6 +409,32 @@ Public Class OrdenesProductoTests
                                  unidad.lst_Movimiento = Nothing
                                  Assert.Equal(dep.id, unidad.vUltimoMovimiento.deposito_id)
                                  Assert.Equal(0, Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = unidad.producto_id).producto_stk_id)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaCantidadTomadaDeUnDepositoVuelveAlQuitarla()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim dep = DepositoVenta(trn)
+                                 Dim prod As New producto With {.descripcion = "Aceite", .cod_bar = "A" & Guid.NewGuid.ToString("N").Substring(0, 8)}
+                                 prod.Insert(Sesion.Conn, trn)
+                                 Dim existencia = Function() CDec(modStock.ClsProductoCantidad.Existencia(prod.id, dep.id, Sesion.Conn, trn))
+                                 modStock.ClsProductoCantidad.ActualizarStock("INGRESO", "INGRESO", False, New List(Of producto_cantidad) From {New producto_cantidad With {.producto_id = prod.id, .deposito_id = dep.id, .cantidad = 5}}, Nothing, Nothing, Nothing, False, 0, Nothing)
+                                 Dim cls = NuevaOrden(trn, tomada:=New producto_cantidad With {.producto_id = prod.id, .deposito_id = dep.id, .cantidad = 2})
+                                 Assert.Equal(3D, existencia())
+                                 Dim frm = Lista(Cargar(cls.Orden.id))
+                                 Try
+                                     Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
+                                     dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing AndAlso r.Cells("colOrdenProducto").Value.producto_id = prod.id).Cells("colDescripcion")
+                                     Llamar(frm, "cmsOrdenLinea_Opening", frm.cmsOrdenLinea, New ComponentModel.CancelEventArgs)
+                                     Assert.Equal("Quitar Producto de Stock", frm.btnAsignarStock.Text)
+                                     Dim lcls = Privado(Of ClsServicios)(frm, "Cls")
+                                     Assert.True(lcls.DesasignarProductosStk(New List(Of orden_producto_stk) From {lcls.Orden_producto_stk}, True, True, trn, "", ""))
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                                 Assert.Equal(5D, existencia())
+                                 Assert.Equal(0, Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).deposito_id)
                              End Sub)
     End Sub
 

@@ -83,13 +83,12 @@ Partial Public Class orden_producto_stk
     End Property
 
     Private _ProductoCantidad As producto_cantidad
-    ''' <summary>The quantity stock of the product in the line's deposit (a new one when there is none).</summary>
+    ''' <summary>The quantity the line took from its deposit (an empty one when it took none).</summary>
     Public Property ProductoCantidad As producto_cantidad
         Get
             If _ProductoCantidad Is Nothing Then
-                _ProductoCantidad = If(producto_id = 0 OrElse deposito_id = 0, Nothing,
-                    Lista(Of producto_cantidad)("WHERE t.producto_id = @p0 AND t.deposito_id = @p1 LIMIT 1", Conexion, producto_id, deposito_id).FirstOrDefault)
-                If _ProductoCantidad Is Nothing Then _ProductoCantidad = New producto_cantidad
+                _ProductoCantidad = If(producto_id = 0 OrElse deposito_id = 0, New producto_cantidad,
+                    New producto_cantidad With {.producto_id = producto_id, .deposito_id = deposito_id, .cantidad = cantidad})
             End If
             Return _ProductoCantidad
         End Get
