@@ -431,7 +431,7 @@ Partial Public Class FrmOrden
     ''' orden_fornitura is set.
     ''' </summary>
     Public Function ProductoSeleccionado() As orden_producto_stk
-        If bgsFornituras.Position <> -1 Then
+        If bgsFornituras.Position <> -1 AndAlso bgsFornituras.Position < bgsFornituras.Count Then
             ' The row is read late-bound, so tipo, orden_producto_stk and orden_fornitura are
             ' resolved only at run time.
             With bgsFornituras(bgsFornituras.Position)
@@ -443,7 +443,7 @@ Partial Public Class FrmOrden
         Return Nothing
     End Function
     Public Function FornituraSeleccionada() As orden_fornitura
-        If bgsFornituras.Position <> -1 Then
+        If bgsFornituras.Position <> -1 AndAlso bgsFornituras.Position < bgsFornituras.Count Then
             With bgsFornituras(bgsFornituras.Position)
                 If .tipo = "F" Then
                     Return .orden_fornitura

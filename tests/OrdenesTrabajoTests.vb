@@ -125,6 +125,26 @@ Public Class OrdenesTrabajoTests
         Return Cargar(id)
     End Function
 
+    ''' <summary>A unit of a product entered into the deposit.</summary>
+    Private Shared Function Unidad(trn As MySqlTransaction, dep As deposito) As producto_stk
+        Dim prod As New producto With {.descripcion = "Unidad OT", .cod_bar = "U" & Guid.NewGuid.ToString("N").Substring(0, 8), .es_producto_stk = True}
+        prod.Insert(Sesion.Conn, trn)
+        Dim ps As New producto_stk With {.producto_id = prod.id, .cod_bar = prod.cod_bar}
+        ps.Insert(Sesion.Conn, trn)
+        Call New movimiento With {.producto_stk_id = ps.id, .deposito_id = dep.id, .fechahora = ClsMain.FechaHora.AddMinutes(-5), .movimiento_estado_id = movimiento_estado.getIdEstado("INGRESO", "INGRESO")}.Insert(Sesion.Conn, trn)
+        ps.FillByproducto_stk(ps.id, Sesion.Conn)
+        Return ps
+    End Function
+
+    ''' <summary>The order with a line added as FrmOrden adds it, saved as Guardar saves an edit (after FrmComunicacion), on this transaction.</summary>
+    Private Shared Function Agregar(id As Integer, linea As Object) As orden
+        Dim s As New ClsServicios With {.Orden = Cargar(id)}
+        s.Orden.EstadoFila = "U"
+        If TypeOf linea Is orden_fornitura Then s.Orden.lst_OrdenFornitura.Add(linea) Else s.Orden.lst_OrdenProducto_stk.Add(linea)
+        s.PersistirOrden(False, Date.MinValue)
+        Return Cargar(id)
+    End Function
+
     <Fact>
     Public Sub ElMenuAbreLasPantallasDeOrdenesDeTrabajo()
         Sesion.Abrir()
@@ -689,6 +709,72 @@ Public Class OrdenesTrabajoTests
                                  Assert.True(CType(Campo(f, "btnReingresarOrden_Cli"), ToolStripMenuItem).Enabled)
                                  f.Close()
                                  Assert.Equal("REINGRESADA", Pasar(id, "REINGRESADA").v_Estado)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElProductoPrestadoSaleConLaOrdenYSeReingresaASuDeposito()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim dep As New deposito With {.nombre = "Prestamos OT", .sucursal_id = Suc()}
+                                 dep.Insert(Sesion.Conn, trn)
+                                 Dim ps = Unidad(trn, dep)
+                                 ' Préstamo: the unit DlgProducto_Stk returns, added as PRODUCTO_PRESTAMO.
+                                 Dim o = Agregar(OrdenNueva(trn).Orden.id, New orden_producto_stk With {.Producto_stk = ps, .producto_stk_id = ps.id, .tipo = "PRODUCTO_PRESTAMO", .EstadoFila = "N"})
+                                 Dim prestado = o.lst_OrdenProducto_stk.Single(Function(x) x.tipo = "PRODUCTO_PRESTAMO")
+                                 Assert.True(prestado.PrestadoFaltaDevolver())
+                                 Assert.False(prestado.Producto_stk.isStock(0))
+                                 ' Lent an hour ago; the product menu's Reingresar, on this transaction.
+                                 Using cmd As New MySqlCommand("UPDATE movimiento SET fechahora = fechahora - INTERVAL 1 HOUR WHERE producto_stk_id = @p", Sesion.Conn, trn)
+                                     cmd.Parameters.AddWithValue("@p", ps.id)
+                                     cmd.ExecuteNonQuery()
+                                 End Using
+                                 Dim cot As New ClsOrdenesTrabajo With {.Orden = o, .OrdenProductoStk = prestado}
+                                 cot.ReingresarProductoPrestamo()
+                                 Assert.False(prestado.PrestadoFaltaDevolver())
+                                 Assert.True(prestado.Producto_stk.isStock(dep))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaFornituraRealReemplazaALaGenericaEnLaOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim fornitura As New fornitura With {.descripcion = "Malla OT", .precio = 20}
+                                 fornitura.Insert(Sesion.Conn, trn)
+                                 Dim o = Agregar(OrdenNueva(trn).Orden.id, New orden_fornitura With {.fornitura_id = fornitura.id, .precio_pactado = 20, .EstadoFila = "N"})
+                                 Dim ps = Unidad(trn, o.v_Deposito)
+                                 ' The swap Fornitura Real makes once DlgProducto_Stk returns the unit at the same price, saved on this transaction.
+                                 Dim cot As New ClsOrdenesTrabajo With {.Orden = o, .OrdenFornitura = o.lst_OrdenFornitura.Single}
+                                 cot.OrdenFornitura.EstadoFila = "D"
+                                 o.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto_stk = ps, .producto_stk_id = ps.id, .precio_pactado = 20, .tipo = "FORNITURA", .EstadoFila = "N"})
+                                 cot.PersistirFornituraReal()
+                                 o = Cargar(o.id)
+                                 Assert.Empty(o.lst_OrdenFornitura)
+                                 Assert.Equal(o.id, o.lst_OrdenProducto_stk.Single(Function(x) x.tipo = "FORNITURA").Producto_stk.vUltimoMovimiento.Orden_linea.orden_id)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QuitarElTrabajoQuitaSusFornituras()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim fornitura As New fornitura With {.descripcion = "Pila OT", .precio = 5}
+                                 fornitura.Insert(Sesion.Conn, trn)
+                                 Call New trabajo_fornitura With {.trabajo_precio_id = o.lst_OrdenTrabajo.Single.trabajo_precio_id, .fornitura_id = fornitura.id}.Insert(Sesion.Conn, trn)
+                                 o = Agregar(o.id, New orden_fornitura With {.fornitura_id = fornitura.id, .EstadoFila = "N"})
+                                 Dim frm As New FrmOrden(o, False)
+                                 frm.Show()
+                                 Dim grilla = Hallar(Of DataGridView)(frm, "dgvTrabajosOrden")
+                                 grilla.CurrentCell = grilla.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                 Invocar(frm, "tsbEliminarTrabajo_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(0, grilla.Rows.Count)
+                                 Assert.Equal(0, Hallar(Of DataGridView)(frm, "dgvFornituras").Rows.Count)
+                                 ' What Guardar saves once FrmComunicacion is accepted, on this transaction.
+                                 Dim cls = CType(Campo(frm, "Cls"), ClsServicios)
+                                 cls.PersistirOrden(False, Date.MinValue)
+                                 o = Cargar(o.id)
+                                 Assert.Empty(o.lst_OrdenTrabajo)
+                                 Assert.Empty(o.lst_OrdenFornitura)
+                                 frm.Close()
                              End Sub)
     End Sub
 

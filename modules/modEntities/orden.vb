@@ -975,11 +975,11 @@ Partial Public Class orden
         End Get
     End Property
 
-    ''' <summary>The generic fornituras and the fornitura products of the order, for one grid.</summary>
-    Public ReadOnly Property v_lstFornituras As List(Of Object)
+    ''' <summary>The generic fornituras and the fornitura products of the order, as the rows of one grid.</summary>
+    Public ReadOnly Property v_lstFornituras As List(Of orden_fornitura_fila)
         Get
             Return lst_OrdenFornitura.FindAll(Function(x) x.EstadoFila <> "D").Cast(Of Object).
-                Concat(lst_OrdenProducto_stk.FindAll(Function(x) x.tipo = "FORNITURA" AndAlso x.EstadoFila <> "D")).ToList
+                Concat(lst_OrdenProducto_stk.FindAll(Function(x) x.tipo = "FORNITURA" AndAlso x.EstadoFila <> "D")).Select(Function(x) New orden_fornitura_fila(x)).ToList
         End Get
     End Property
 
