@@ -274,7 +274,7 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
-    Public Sub ParaAsignarTrabajosSeOfrecenLosMecanicosYLosTrabajos()
+    Public Sub ElMecanicoElegidoQuedaAsignadoALosTrabajosMarcados()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim rol As New rol With {.nombre = "MECANICO OT"}
                                  rol.Insert(Sesion.Conn, trn)
@@ -295,6 +295,9 @@ Public Class OrdenesTrabajoTests
                                      Dim clb = Hallar(Of CheckedListBox)(frm, "clbTrabajos")
                                      Assert.Equal(1, clb.Items.Count)
                                      Assert.Equal(1, clb.CheckedItems.Count)
+                                     Invocar(frm, "btnAsignar_Click", Nothing, EventArgs.Empty)
+                                     Assert.Equal(mecanico.id, o.lst_OrdenTrabajo.Single.usuario_id)
+                                     Assert.Equal(0, clb.CheckedItems.Count)
                                      frm.Close()
                                  Finally
                                      With ClsEnumerados.Instancia
@@ -458,14 +461,22 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
-    Public Sub BuscarOrdenesLaHallaPorSuNumero()
+    Public Sub BuscarOrdenesLaHallaPorSuNumeroYLaDevuelve()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = OrdenNueva(trn).Orden
-                                 ' What DlgOrdenes' Buscar asks, by number and date of entry.
-                                 Dim s As New ClsServicios
-                                 s.FindOrdenes(o.nro_orden, "", "O", ClsMain.FechaHoy, ClsMain.FechaHoy)
-                                 Assert.Equal(o.id, s.lst_Orden.Single.id)
-                                 Assert.Equal(1, s.lst_Orden.Single.lst_OrdenTrabajo.Count)
+                                 Dim dlg As New DlgOrdenes
+                                 dlg.Show()
+                                 ' By date of entry (the link's third mode), then typing the number filters in memory.
+                                 Invocar(dlg, "lklFecha_LinkClicked", Hallar(Of LinkLabel)(dlg, "lklFecha"), Nothing)
+                                 Invocar(dlg, "btnBuscar_Click", Nothing, EventArgs.Empty)
+                                 Hallar(Of TextBox)(dlg, "txtNroOrden").Text = o.nro_orden
+                                 Dim grilla = Hallar(Of DataGridView)(dlg, "dgvOrdenes")
+                                 Assert.Equal(o.id, CType(grilla.Rows.Cast(Of DataGridViewRow).Single.DataBoundItem, orden).id)
+                                 grilla.Rows(0).Selected = True
+                                 Invocar(dlg, "OrdenDeTrabajoToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                                 Assert.Contains("Orden de trabajo Nº " & o.nro_orden, Impreso())
+                                 Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(o.id, CType(dlg.Tag, List(Of orden)).Single.id)
                              End Sub)
     End Sub
 
@@ -487,12 +498,17 @@ Public Class OrdenesTrabajoTests
                                  Dim taller As New proveedor With {.razon_social = "Taller Envios", .fnombre = "Taller Envios"}
                                  taller.Insert(Sesion.Conn, trn)
                                  Dim id = OrdenRecibidaDelTaller(trn, taller)
-                                 ' What FrmAdmEnviosOT of the workshop searches and shows.
-                                 Dim cot As New ClsOrdenesTrabajo With {.Proveedor = taller}
-                                 cot.CargarEnvios(ClsMain.FechaHoy, ClsMain.FechaHoy, taller.id)
-                                 Dim envio = cot.lstOrdenLinea.Single(Function(l) l.estado = "ENVIADA")
+                                 ' The workshop's FrmAdmEnviosOT searches on opening; the reception filter narrows what it found.
+                                 Dim frm As New FrmAdmEnviosOT(taller)
+                                 frm.Show()
+                                 Dim grilla = Hallar(Of DataGridView)(frm, "dgvEnvios")
+                                 grilla.CurrentCell = grilla.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                 Dim envio = frm.getLineasEnvio.Single
+                                 Assert.Equal({"ENVIADA", "RECIBIDA"}, {envio.estado, envio.vOrdenLineaRecepcion.estado})
                                  Assert.Equal(id, envio.orden_id)
-                                 Assert.Equal("RECIBIDA", envio.vOrdenLineaRecepcion.estado)
+                                 Hallar(Of ComboBox)(frm, "cbxRecepcion").SelectedValue = "PENDIENTE"
+                                 Assert.Equal(0, grilla.Rows.Count)
+                                 frm.Close()
                              End Sub)
     End Sub
 
@@ -775,6 +791,35 @@ Public Class OrdenesTrabajoTests
                                  Assert.Empty(o.lst_OrdenTrabajo)
                                  Assert.Empty(o.lst_OrdenFornitura)
                                  frm.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElMailDeOrdenListaLlegaAlClienteSalvoEnServicioAgil()
+        Dim carpeta = IO.Path.Combine(IO.Path.GetTempPath, "mailot" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(carpeta)
+        Sesion.EnTransaccion(Sub(trn)
+                                 Parametro("CARPETA MAIL SALIENTE", carpeta, trn)
+                                 Parametro("SERVIDOR SMTP", "", trn)
+                                 Dim cat As New salutacion_categoria With {.descripcion = "OT lista", .adicionales = "tipo=ORDEN DE TRABAJO"}
+                                 cat.Insert(Sesion.Conn, trn)
+                                 Call New salutacion With {.asunto = "Su orden", .cuerpo = "Hola {nombre}, la orden {nro_orden} esta lista.", .salutacion_categoria_id = cat.id}.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                 Try
+                                     Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                     o.Cliente.email = "eva@example.com"
+                                     ' An order of Servicio Ágil is never notified (nothing is asked).
+                                     o.vAdicServicioAgil = True
+                                     ClsServicios.EnviarMailsOrdenLista(New List(Of orden) From {o})
+                                     Assert.Empty(IO.Directory.GetFiles(carpeta))
+                                     ' What Enviar Mail Orden Lista sends for the order once confirmed.
+                                     Assert.True(modEntidad.ClsCampaniaComunicacion.EnviarPlantillaOrden(o, "ORDEN DE TRABAJO"))
+                                     Dim eml = IO.File.ReadAllText(IO.Directory.GetFiles(carpeta).Single)
+                                     Assert.Contains("eva@example.com", eml)
+                                     Assert.Contains(Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Hola Eva, la orden " & o.nro_orden & " esta lista.")), eml)
+                                 Finally
+                                     ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                 End Try
                              End Sub)
     End Sub
 
