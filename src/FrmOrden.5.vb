@@ -113,7 +113,7 @@ Partial Public Class FrmOrden
                         ocar.EstadoFila = "D"
                     Next
 
-                    For Each c In clbCaracteristicas.CheckedItems
+                    For Each c In ClsEnumerados.Instancia.lstCaracteristicaActivas.FindAll(Function(y) y.tipo = "CARACTERISTICA ORDEN" AndAlso clbCaracteristicas.CheckedItems.Contains(y.descripcion))
                         Dim orden_caracteristica As modEntities.orden_caracteristica = .lst_OrdenCaracteristica.Find(Function(x As modEntities.orden_caracteristica) x.caracteristica_id = DirectCast(c, modEntities.caracteristica).id)
                         If orden_caracteristica IsNot Nothing Then
                             ' Rows already stored (id > 0) get Chr(0) instead of "N"; only unsaved

@@ -208,6 +208,10 @@ Public Class OrdenesTrabajoTests
                                  Dim bgs = CType(Campo(frm, "bgsOrdenes"), BindingSource)
                                  bgs.Position = Ofrecidas(frm).FindIndex(Function(o) o.id = id)
                                  Invocar(frm, "AgregarOrden", Nothing, Nothing)
+                                 ' Taken, put back, taken again.
+                                 Invocar(frm, "QuitarOrden", Nothing, Nothing)
+                                 bgs.Position = Ofrecidas(frm).FindIndex(Function(o) o.id = id)
+                                 Invocar(frm, "AgregarOrden", Nothing, Nothing)
                                  Invocar(frm, "BtnAceptarClick", Nothing, Nothing)
                                  Dim lst = CType(frm.Tag, IList).Cast(Of orden).ToList
                                  Assert.Equal(id, lst.Single.id)
@@ -334,9 +338,13 @@ Public Class OrdenesTrabajoTests
         Sesion.EnTransaccion(Sub(trn)
                                  Dim cli As New cliente With {.nombre = "Ines", .apellido = "Nueva"}
                                  cli.Insert(Sesion.Conn, trn)
+                                 Parametro("ORDEN_TRABAJO_DIFERENCIA_FECHA_CLIENTE_TALLER", "2", trn)
                                  ' As the customer view's Nueva Orden opens it.
                                  Dim frm As New FrmOrden(cli)
                                  frm.Show()
+                                 ' The workshop's date follows the customer's, by the parameter's days.
+                                 Hallar(Of DateTimePicker)(frm, "dtpCliente").Value = ClsMain.FechaHoy.AddDays(10)
+                                 Assert.Equal(ClsMain.FechaHoy.AddDays(8), Hallar(Of DateTimePicker)(frm, "dtpTrabajo").Value.Date)
                                  Assert.StartsWith("Nueva Orden de Trabajo del cliente", frm.Text)
                                  Dim args As New ComponentModel.CancelEventArgs
                                  Invocar(frm, "dgvTrabajosOrden_Validating", Nothing, args)
@@ -374,7 +382,8 @@ Public Class OrdenesTrabajoTests
                                  Invocar(frm, "dgv_KeyDown", grilla, New KeyEventArgs(Keys.F2))
                                  Assert.Equal(100D, o.lst_OrdenTrabajo.Single.costo_pactado)
                                  Assert.False(CType(Campo(frm, "btnTrabModifCosto"), ToolStripMenuItem).Enabled)
-                                 frm.Close()
+                                 Invocar(frm, "btnCancelar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(DialogResult.Cancel, frm.DialogResult)
                              End Sub)
     End Sub
 
@@ -619,6 +628,7 @@ Public Class OrdenesTrabajoTests
                                  Assert.Contains(id, Ofrecidas(Tratar("ENVIADA")).Select(Function(o) o.id))
                                  Dim envio = Pasar(id, "ENVIADA", otra).vUltimaLinea
                                  Assert.Equal({"ENVIADA", otra.id}, {envio.estado, CObj(envio.sucursal_id)})
+                                 Vista(Cargar(id).nro_orden, "lklTransito").Close()
                                  ' Remito de Servicio.
                                  Invocar(New FrmAdmOrdenesTrabajo, "btnOrdImprimirRemitoX_Click", New ToolStripMenuItem With {.Tag = envio}, EventArgs.Empty)
                                  Assert.Contains("REMITO DE SERVICIO Nº " & envio.nro_comprobante, Impreso())
