@@ -125,6 +125,26 @@ Public Class OrdenesTrabajoTests
         Return Cargar(id)
     End Function
 
+    ''' <summary>A unit of a product entered into the deposit.</summary>
+    Private Shared Function Unidad(trn As MySqlTransaction, dep As deposito) As producto_stk
+        Dim prod As New producto With {.descripcion = "Unidad OT", .cod_bar = "U" & Guid.NewGuid.ToString("N").Substring(0, 8), .es_producto_stk = True}
+        prod.Insert(Sesion.Conn, trn)
+        Dim ps As New producto_stk With {.producto_id = prod.id, .cod_bar = prod.cod_bar}
+        ps.Insert(Sesion.Conn, trn)
+        Call New movimiento With {.producto_stk_id = ps.id, .deposito_id = dep.id, .fechahora = ClsMain.FechaHora.AddMinutes(-5), .movimiento_estado_id = movimiento_estado.getIdEstado("INGRESO", "INGRESO")}.Insert(Sesion.Conn, trn)
+        ps.FillByproducto_stk(ps.id, Sesion.Conn)
+        Return ps
+    End Function
+
+    ''' <summary>The order with a line added as FrmOrden adds it, saved as Guardar saves an edit (after FrmComunicacion), on this transaction.</summary>
+    Private Shared Function Agregar(id As Integer, linea As Object) As orden
+        Dim s As New ClsServicios With {.Orden = Cargar(id)}
+        s.Orden.EstadoFila = "U"
+        If TypeOf linea Is orden_fornitura Then s.Orden.lst_OrdenFornitura.Add(linea) Else s.Orden.lst_OrdenProducto_stk.Add(linea)
+        s.PersistirOrden(False, Date.MinValue)
+        Return Cargar(id)
+    End Function
+
     <Fact>
     Public Sub ElMenuAbreLasPantallasDeOrdenesDeTrabajo()
         Sesion.Abrir()
@@ -186,6 +206,10 @@ Public Class OrdenesTrabajoTests
                                  Dim id = OrdenNueva(trn).Orden.id
                                  Dim frm = Tratar("EN LOGISTICA")
                                  Dim bgs = CType(Campo(frm, "bgsOrdenes"), BindingSource)
+                                 bgs.Position = Ofrecidas(frm).FindIndex(Function(o) o.id = id)
+                                 Invocar(frm, "AgregarOrden", Nothing, Nothing)
+                                 ' Taken, put back, taken again.
+                                 Invocar(frm, "QuitarOrden", Nothing, Nothing)
                                  bgs.Position = Ofrecidas(frm).FindIndex(Function(o) o.id = id)
                                  Invocar(frm, "AgregarOrden", Nothing, Nothing)
                                  Invocar(frm, "BtnAceptarClick", Nothing, Nothing)
@@ -254,7 +278,7 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
-    Public Sub ParaAsignarTrabajosSeOfrecenLosMecanicosYLosTrabajos()
+    Public Sub ElMecanicoElegidoQuedaAsignadoALosTrabajosMarcados()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim rol As New rol With {.nombre = "MECANICO OT"}
                                  rol.Insert(Sesion.Conn, trn)
@@ -275,6 +299,9 @@ Public Class OrdenesTrabajoTests
                                      Dim clb = Hallar(Of CheckedListBox)(frm, "clbTrabajos")
                                      Assert.Equal(1, clb.Items.Count)
                                      Assert.Equal(1, clb.CheckedItems.Count)
+                                     Invocar(frm, "btnAsignar_Click", Nothing, EventArgs.Empty)
+                                     Assert.Equal(mecanico.id, o.lst_OrdenTrabajo.Single.usuario_id)
+                                     Assert.Equal(0, clb.CheckedItems.Count)
                                      frm.Close()
                                  Finally
                                      With ClsEnumerados.Instancia
@@ -311,9 +338,13 @@ Public Class OrdenesTrabajoTests
         Sesion.EnTransaccion(Sub(trn)
                                  Dim cli As New cliente With {.nombre = "Ines", .apellido = "Nueva"}
                                  cli.Insert(Sesion.Conn, trn)
+                                 Parametro("ORDEN_TRABAJO_DIFERENCIA_FECHA_CLIENTE_TALLER", "2", trn)
                                  ' As the customer view's Nueva Orden opens it.
                                  Dim frm As New FrmOrden(cli)
                                  frm.Show()
+                                 ' The workshop's date follows the customer's, by the parameter's days.
+                                 Hallar(Of DateTimePicker)(frm, "dtpCliente").Value = ClsMain.FechaHoy.AddDays(10)
+                                 Assert.Equal(ClsMain.FechaHoy.AddDays(8), Hallar(Of DateTimePicker)(frm, "dtpTrabajo").Value.Date)
                                  Assert.StartsWith("Nueva Orden de Trabajo del cliente", frm.Text)
                                  Dim args As New ComponentModel.CancelEventArgs
                                  Invocar(frm, "dgvTrabajosOrden_Validating", Nothing, args)
@@ -351,7 +382,8 @@ Public Class OrdenesTrabajoTests
                                  Invocar(frm, "dgv_KeyDown", grilla, New KeyEventArgs(Keys.F2))
                                  Assert.Equal(100D, o.lst_OrdenTrabajo.Single.costo_pactado)
                                  Assert.False(CType(Campo(frm, "btnTrabModifCosto"), ToolStripMenuItem).Enabled)
-                                 frm.Close()
+                                 Invocar(frm, "btnCancelar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(DialogResult.Cancel, frm.DialogResult)
                              End Sub)
     End Sub
 
@@ -438,14 +470,22 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
-    Public Sub BuscarOrdenesLaHallaPorSuNumero()
+    Public Sub BuscarOrdenesLaHallaPorSuNumeroYLaDevuelve()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = OrdenNueva(trn).Orden
-                                 ' What DlgOrdenes' Buscar asks, by number and date of entry.
-                                 Dim s As New ClsServicios
-                                 s.FindOrdenes(o.nro_orden, "", "O", ClsMain.FechaHoy, ClsMain.FechaHoy)
-                                 Assert.Equal(o.id, s.lst_Orden.Single.id)
-                                 Assert.Equal(1, s.lst_Orden.Single.lst_OrdenTrabajo.Count)
+                                 Dim dlg As New DlgOrdenes
+                                 dlg.Show()
+                                 ' By date of entry (the link's third mode), then typing the number filters in memory.
+                                 Invocar(dlg, "lklFecha_LinkClicked", Hallar(Of LinkLabel)(dlg, "lklFecha"), Nothing)
+                                 Invocar(dlg, "btnBuscar_Click", Nothing, EventArgs.Empty)
+                                 Hallar(Of TextBox)(dlg, "txtNroOrden").Text = o.nro_orden
+                                 Dim grilla = Hallar(Of DataGridView)(dlg, "dgvOrdenes")
+                                 Assert.Equal(o.id, CType(grilla.Rows.Cast(Of DataGridViewRow).Single.DataBoundItem, orden).id)
+                                 grilla.Rows(0).Selected = True
+                                 Invocar(dlg, "OrdenDeTrabajoToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                                 Assert.Contains("Orden de trabajo Nº " & o.nro_orden, Impreso())
+                                 Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(o.id, CType(dlg.Tag, List(Of orden)).Single.id)
                              End Sub)
     End Sub
 
@@ -467,12 +507,17 @@ Public Class OrdenesTrabajoTests
                                  Dim taller As New proveedor With {.razon_social = "Taller Envios", .fnombre = "Taller Envios"}
                                  taller.Insert(Sesion.Conn, trn)
                                  Dim id = OrdenRecibidaDelTaller(trn, taller)
-                                 ' What FrmAdmEnviosOT of the workshop searches and shows.
-                                 Dim cot As New ClsOrdenesTrabajo With {.Proveedor = taller}
-                                 cot.CargarEnvios(ClsMain.FechaHoy, ClsMain.FechaHoy, taller.id)
-                                 Dim envio = cot.lstOrdenLinea.Single(Function(l) l.estado = "ENVIADA")
+                                 ' The workshop's FrmAdmEnviosOT searches on opening; the reception filter narrows what it found.
+                                 Dim frm As New FrmAdmEnviosOT(taller)
+                                 frm.Show()
+                                 Dim grilla = Hallar(Of DataGridView)(frm, "dgvEnvios")
+                                 grilla.CurrentCell = grilla.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                 Dim envio = frm.getLineasEnvio.Single
+                                 Assert.Equal({"ENVIADA", "RECIBIDA"}, {envio.estado, envio.vOrdenLineaRecepcion.estado})
                                  Assert.Equal(id, envio.orden_id)
-                                 Assert.Equal("RECIBIDA", envio.vOrdenLineaRecepcion.estado)
+                                 Hallar(Of ComboBox)(frm, "cbxRecepcion").SelectedValue = "PENDIENTE"
+                                 Assert.Equal(0, grilla.Rows.Count)
+                                 frm.Close()
                              End Sub)
     End Sub
 
@@ -583,6 +628,7 @@ Public Class OrdenesTrabajoTests
                                  Assert.Contains(id, Ofrecidas(Tratar("ENVIADA")).Select(Function(o) o.id))
                                  Dim envio = Pasar(id, "ENVIADA", otra).vUltimaLinea
                                  Assert.Equal({"ENVIADA", otra.id}, {envio.estado, CObj(envio.sucursal_id)})
+                                 Vista(Cargar(id).nro_orden, "lklTransito").Close()
                                  ' Remito de Servicio.
                                  Invocar(New FrmAdmOrdenesTrabajo, "btnOrdImprimirRemitoX_Click", New ToolStripMenuItem With {.Tag = envio}, EventArgs.Empty)
                                  Assert.Contains("REMITO DE SERVICIO Nº " & envio.nro_comprobante, Impreso())
@@ -689,6 +735,101 @@ Public Class OrdenesTrabajoTests
                                  Assert.True(CType(Campo(f, "btnReingresarOrden_Cli"), ToolStripMenuItem).Enabled)
                                  f.Close()
                                  Assert.Equal("REINGRESADA", Pasar(id, "REINGRESADA").v_Estado)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElProductoPrestadoSaleConLaOrdenYSeReingresaASuDeposito()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim dep As New deposito With {.nombre = "Prestamos OT", .sucursal_id = Suc()}
+                                 dep.Insert(Sesion.Conn, trn)
+                                 Dim ps = Unidad(trn, dep)
+                                 ' Préstamo: the unit DlgProducto_Stk returns, added as PRODUCTO_PRESTAMO.
+                                 Dim o = Agregar(OrdenNueva(trn).Orden.id, New orden_producto_stk With {.Producto_stk = ps, .producto_stk_id = ps.id, .tipo = "PRODUCTO_PRESTAMO", .EstadoFila = "N"})
+                                 Dim prestado = o.lst_OrdenProducto_stk.Single(Function(x) x.tipo = "PRODUCTO_PRESTAMO")
+                                 Assert.True(prestado.PrestadoFaltaDevolver())
+                                 Assert.False(prestado.Producto_stk.isStock(0))
+                                 ' Lent an hour ago; the product menu's Reingresar, on this transaction.
+                                 Using cmd As New MySqlCommand("UPDATE movimiento SET fechahora = fechahora - INTERVAL 1 HOUR WHERE producto_stk_id = @p", Sesion.Conn, trn)
+                                     cmd.Parameters.AddWithValue("@p", ps.id)
+                                     cmd.ExecuteNonQuery()
+                                 End Using
+                                 Dim cot As New ClsOrdenesTrabajo With {.Orden = o, .OrdenProductoStk = prestado}
+                                 cot.ReingresarProductoPrestamo()
+                                 Assert.False(prestado.PrestadoFaltaDevolver())
+                                 Assert.True(prestado.Producto_stk.isStock(dep))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaFornituraRealReemplazaALaGenericaEnLaOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim fornitura As New fornitura With {.descripcion = "Malla OT", .precio = 20}
+                                 fornitura.Insert(Sesion.Conn, trn)
+                                 Dim o = Agregar(OrdenNueva(trn).Orden.id, New orden_fornitura With {.fornitura_id = fornitura.id, .precio_pactado = 20, .EstadoFila = "N"})
+                                 Dim ps = Unidad(trn, o.v_Deposito)
+                                 ' The swap Fornitura Real makes once DlgProducto_Stk returns the unit at the same price, saved on this transaction.
+                                 Dim cot As New ClsOrdenesTrabajo With {.Orden = o, .OrdenFornitura = o.lst_OrdenFornitura.Single}
+                                 cot.OrdenFornitura.EstadoFila = "D"
+                                 o.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto_stk = ps, .producto_stk_id = ps.id, .precio_pactado = 20, .tipo = "FORNITURA", .EstadoFila = "N"})
+                                 cot.PersistirFornituraReal()
+                                 o = Cargar(o.id)
+                                 Assert.Empty(o.lst_OrdenFornitura)
+                                 Assert.Equal(o.id, o.lst_OrdenProducto_stk.Single(Function(x) x.tipo = "FORNITURA").Producto_stk.vUltimoMovimiento.Orden_linea.orden_id)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QuitarElTrabajoQuitaSusFornituras()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim fornitura As New fornitura With {.descripcion = "Pila OT", .precio = 5}
+                                 fornitura.Insert(Sesion.Conn, trn)
+                                 Call New trabajo_fornitura With {.trabajo_precio_id = o.lst_OrdenTrabajo.Single.trabajo_precio_id, .fornitura_id = fornitura.id}.Insert(Sesion.Conn, trn)
+                                 o = Agregar(o.id, New orden_fornitura With {.fornitura_id = fornitura.id, .EstadoFila = "N"})
+                                 Dim frm As New FrmOrden(o, False)
+                                 frm.Show()
+                                 Dim grilla = Hallar(Of DataGridView)(frm, "dgvTrabajosOrden")
+                                 grilla.CurrentCell = grilla.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                 Invocar(frm, "tsbEliminarTrabajo_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(0, grilla.Rows.Count)
+                                 Assert.Equal(0, Hallar(Of DataGridView)(frm, "dgvFornituras").Rows.Count)
+                                 ' What Guardar saves once FrmComunicacion is accepted, on this transaction.
+                                 Dim cls = CType(Campo(frm, "Cls"), ClsServicios)
+                                 cls.PersistirOrden(False, Date.MinValue)
+                                 o = Cargar(o.id)
+                                 Assert.Empty(o.lst_OrdenTrabajo)
+                                 Assert.Empty(o.lst_OrdenFornitura)
+                                 frm.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElMailDeOrdenListaLlegaAlClienteSalvoEnServicioAgil()
+        Dim carpeta = IO.Path.Combine(IO.Path.GetTempPath, "mailot" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(carpeta)
+        Sesion.EnTransaccion(Sub(trn)
+                                 Parametro("CARPETA MAIL SALIENTE", carpeta, trn)
+                                 Parametro("SERVIDOR SMTP", "", trn)
+                                 Dim cat As New salutacion_categoria With {.descripcion = "OT lista", .adicionales = "tipo=ORDEN DE TRABAJO"}
+                                 cat.Insert(Sesion.Conn, trn)
+                                 Call New salutacion With {.asunto = "Su orden", .cuerpo = "Hola {nombre}, la orden {nro_orden} esta lista.", .salutacion_categoria_id = cat.id}.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                 Try
+                                     Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                     o.Cliente.email = "eva@example.com"
+                                     ' An order of Servicio Ágil is never notified (nothing is asked).
+                                     o.vAdicServicioAgil = True
+                                     ClsServicios.EnviarMailsOrdenLista(New List(Of orden) From {o})
+                                     Assert.Empty(IO.Directory.GetFiles(carpeta))
+                                     ' What Enviar Mail Orden Lista sends for the order once confirmed.
+                                     Assert.True(modEntidad.ClsCampaniaComunicacion.EnviarPlantillaOrden(o, "ORDEN DE TRABAJO"))
+                                     Dim eml = IO.File.ReadAllText(IO.Directory.GetFiles(carpeta).Single)
+                                     Assert.Contains("eva@example.com", eml)
+                                     Assert.Contains(Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Hola Eva, la orden " & o.nro_orden & " esta lista.")), eml)
+                                 Finally
+                                     ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                 End Try
                              End Sub)
     End Sub
 
