@@ -412,16 +412,23 @@ Public Class OrdenesProductoTests
                              End Sub)
     End Sub
 
+    ''' <summary>An order that took 2 of the 5 litres of a product kept by quantity in a sales deposit.</summary>
+    Private Shared Function OrdenConAceite(trn As MySqlTransaction, ByRef prod As producto, ByRef existencia As Func(Of Decimal)) As ClsOrdenProducto
+        Dim dep = DepositoVenta(trn)
+        Dim p As New producto With {.descripcion = "Aceite", .cod_bar = "A" & Guid.NewGuid.ToString("N").Substring(0, 8)}
+        p.Insert(Sesion.Conn, trn)
+        existencia = Function() CDec(modStock.ClsProductoCantidad.Existencia(p.id, dep.id, Sesion.Conn, trn))
+        modStock.ClsProductoCantidad.ActualizarStock("INGRESO", "INGRESO", False, New List(Of producto_cantidad) From {New producto_cantidad With {.producto_id = p.id, .deposito_id = dep.id, .cantidad = 5}}, Nothing, Nothing, Nothing, False, 0, Nothing)
+        prod = p
+        OrdenConAceite = NuevaOrden(trn, tomada:=New producto_cantidad With {.producto_id = p.id, .deposito_id = dep.id, .cantidad = 2})
+        Assert.Equal(3D, existencia())
+    End Function
+
     <Fact>
     Public Sub LaCantidadTomadaDeUnDepositoVuelveAlQuitarla()
         Sesion.EnTransaccion(Sub(trn)
-                                 Dim dep = DepositoVenta(trn)
-                                 Dim prod As New producto With {.descripcion = "Aceite", .cod_bar = "A" & Guid.NewGuid.ToString("N").Substring(0, 8)}
-                                 prod.Insert(Sesion.Conn, trn)
-                                 Dim existencia = Function() CDec(modStock.ClsProductoCantidad.Existencia(prod.id, dep.id, Sesion.Conn, trn))
-                                 modStock.ClsProductoCantidad.ActualizarStock("INGRESO", "INGRESO", False, New List(Of producto_cantidad) From {New producto_cantidad With {.producto_id = prod.id, .deposito_id = dep.id, .cantidad = 5}}, Nothing, Nothing, Nothing, False, 0, Nothing)
-                                 Dim cls = NuevaOrden(trn, tomada:=New producto_cantidad With {.producto_id = prod.id, .deposito_id = dep.id, .cantidad = 2})
-                                 Assert.Equal(3D, existencia())
+                                 Dim prod As producto = Nothing, existencia As Func(Of Decimal) = Nothing
+                                 Dim cls = OrdenConAceite(trn, prod, existencia)
                                  Dim frm = Lista(Cargar(cls.Orden.id))
                                  Try
                                      Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
@@ -436,6 +443,60 @@ Public Class OrdenesProductoTests
                                  Assert.Equal(5D, existencia())
                                  Assert.Equal(0, Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).deposito_id)
                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaLineaAnuladaAlModificarLaOrdenDevuelveLaCantidad()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim prod As producto = Nothing, existencia As Func(Of Decimal) = Nothing
+                                 Dim id = OrdenConAceite(trn, prod, existencia).Orden.id
+                                 ' As Modificar opens the order, and Anular leaves the line once the reason is given.
+                                 Using frm As New FrmOrdenProducto(Cargar(id).Clone(), True)
+                                     Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
+                                     cls.Orden.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).anulado = ClsMain.FechaHora
+                                     cls.PersistirOrdenProductoBasica()
+                                 End Using
+                                 Assert.Equal(5D, existencia())
+                                 Assert.True(Cargar(id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).vAnulado)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaHistoriaYLasPropiedadesDelProductoSeVenDesdeLaLista()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Dim prop As New propiedad With {.nombre = "Color", .pertenece = "PRODUCTO_STK"}
+                                 prop.Insert(Sesion.Conn, trn)
+                                 Call New propiedad_producto_stk With {.producto_stk_id = o.vProductoCliente.producto_stk_id, .propiedad_id = prop.id, .valor = "Blanco"}.Insert(Sesion.Conn, trn)
+                                 Dim frm = Lista(o)
+                                 Try
+                                     Llamar(frm, "btnOrdDialogos_Click", Nothing, EventArgs.Empty)
+                                     Dim dlg = Privado(Of modComunicacion.FrmDialogos)(frm, "frmDialogos")
+                                     Assert.Equal("Orden Nro: " & o.nro_orden, dlg.gbxComunicacion.Text)
+                                     Assert.Contains("INGRESADA", Privado(Of RichTextBox)(dlg, "rtbDialogos").Text)
+                                     dlg.Close()
+                                     Llamar(frm, "btnVerPropiedades_Click", Nothing, EventArgs.Empty)
+                                     Dim tabla = Privado(Of Panel)(frm, "_pnlDatosProducto").Controls.OfType(Of TableLayoutPanel).Single
+                                     Assert.Contains(tabla.Controls.Cast(Of Control), Function(c) c.Text = "Color: Blanco")
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    ''' <summary>Liberar Stock Bloqueado runs its own transaction, so the order is committed first.</summary>
+    <Fact>
+    Public Sub LiberarElStockBloqueadoDevuelveLaUnidadQueYaNoEstaEnLaOrden()
+        Sesion.Abrir().IniciarTrn()
+        Dim trn = ClsVariablesSesion.Instancia.getTrn
+        Dim dep = DepositoVenta(trn)
+        Dim unidad = UnidadEnStock(trn, dep)
+        Dim o = Cargar(NuevaOrden(trn, unidad).Orden.id)
+        o.lst_OrdenProducto_stk.Single(Function(x) x.producto_stk_id = unidad.id).Delete(Sesion.Conn, trn)
+        trn.Commit()
+        ClsServicios.ArreglarProductosBloqueadosOT(o)
+        unidad.lst_Movimiento = Nothing
+        Assert.Equal(dep.id, unidad.vUltimoMovimiento.deposito_id)
     End Sub
 
     <Fact>
