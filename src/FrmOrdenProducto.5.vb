@@ -198,7 +198,8 @@ Partial Public Class FrmOrdenProducto
     ''' the row is, and the other handlers read these two fields rather than the grid.
     ''' </summary>
     Private Sub dgvLineas_SelectionChanged(sender As Object, e As EventArgs) Handles dgvLineas.SelectionChanged
-        If dgvLineas.CurrentRow Is Nothing Then
+        ' Mono raises this while the rows of an emptied source are cleared, when a row has no item left.
+        If dgvLineas.CurrentRow?.DataBoundItem Is Nothing Then
             Cls.Orden_trabajo = Nothing : Cls.Orden_producto_stk = Nothing
         Else
             Cls.Orden_trabajo = dgvLineas.CurrentRow.DataBoundItem.OrdenTrabajo
@@ -464,6 +465,11 @@ Partial Public Class FrmOrdenProducto
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
             Me.Close()
         End If
+    End Sub
+
+    Private Sub FrmOrdenProducto_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' AutoValidate is EnableAllowFocusChange: an order left without lines, client or product does not keep Cancelar from closing (Mono cancels the close).
+        If e.CloseReason = CloseReason.UserClosing Then e.Cancel = False
     End Sub
 
     ''' <summary>

@@ -462,6 +462,57 @@ Public Class OrdenesProductoTests
     End Sub
 
     <Fact>
+    Public Sub EnUnaOrdenNuevaSeQuitanElDescuentoYLaLineaYSeCancelaSinPreguntar()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli As New cliente With {.nombre = "Lia", .apellido = "Lineas"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 Dim prod As New producto With {.descripcion = "Filtro", .precio_vta = 100}
+                                 prod.Insert(Sesion.Conn, trn)
+                                 Dim frm As New FrmOrdenProducto(cli)
+                                 frm.Show()
+                                 Assert.Matches("^\d{4}-\d{8}$", frm.lblNroOrden.Text)
+                                 Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
+                                 cls.AgregarLinea(Nothing, prod, Nothing, 1, Nothing, New npProductoExistencia With {.cantidad = 1})
+                                 Dim linea = cls.Orden.lst_OrdenProducto_stk.Single
+                                 linea.promocion_linea_id = 1 : linea.bonificacion = 10
+                                 Llamar(frm, "ActualizarSource")
+                                 Llamar(frm, "cmsLineas_Opening", frm.cmsLineas, New ComponentModel.CancelEventArgs)
+                                 Assert.True(frm.btnQuitarPromo.Available)
+                                 Assert.True(frm.btnQuitar.Enabled)
+                                 Llamar(frm, "btnQuitarPromo_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(0D, linea.bonificacion)
+                                 Llamar(frm, "btnQuitar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(0, frm.dgvLineas.RowCount)
+                                 Llamar(frm, "btnCancelar_Click", Nothing, EventArgs.Empty)
+                                 Assert.True(frm.IsDisposed)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OtraListaDePreciosVuelveAPreciarLasLineas()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim lp As New lista_precio With {.nombre = "Mayorista", .lista_precio_depende_id = 1, .porcentaje = -10, .requiere_autorizacion = True}
+                                 lp.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstListaPrecio = Nothing
+                                 Dim prod As New producto With {.descripcion = "Filtro", .precio_vta = 100}
+                                 prod.Insert(Sesion.Conn, trn)
+                                 Dim cls = NuevaOrden(trn)
+                                 Using frm As New FrmOrdenProducto(cls.Orden.Cliente)
+                                     frm.Show()
+                                     Dim c = Privado(Of ClsOrdenProducto)(frm, "Cls")
+                                     c.AgregarLinea(Nothing, prod, Nothing, 1, Nothing, New npProductoExistencia With {.cantidad = 1})
+                                     Llamar(frm, "ActualizarSource")
+                                     frm.cbxListaPrecios.SelectedValue = lp.id
+                                     Assert.Equal(90D, c.Orden.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).precio_pactado)
+                                     ' The list asks for an authorization, which the superuser holds.
+                                     Assert.True(frm.btnAutorizarLP.Visible)
+                                     Assert.False(frm.btnAutorizarLP.Enabled)
+                                 End Using
+                             End Sub)
+        ClsEnumerados.Instancia.lstListaPrecio = Nothing
+    End Sub
+
+    <Fact>
     Public Sub LaHistoriaYLasPropiedadesDelProductoSeVenDesdeLaLista()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = Cargar(NuevaOrden(trn).Orden.id)
