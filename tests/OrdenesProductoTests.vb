@@ -117,6 +117,28 @@ Public Class OrdenesProductoTests
         Return frm
     End Function
 
+    ''' <summary>The menu of the order's selected line (its job line first).</summary>
+    Private Shared Function MenuLinea(frm As FrmAdmOrdenesProducto) As FrmAdmOrdenesProducto
+        Llamar(frm, "cmsOrdenLinea_Opening", frm.cmsOrdenLinea, New ComponentModel.CancelEventArgs)
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub LasPantallasSeAbrenDesdeElMenu()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = NuevaOrden(trn).Orden
+                                 Dim entradas = MenuPrincipal.Entradas.Where(Function(x) {"Órdenes de producto", "Gestión de equipos de clientes"}.Contains(x.Key)).ToList
+                                 Assert.Equal(2, entradas.Count)
+                                 For Each f In entradas.Select(Function(x) x.Value.Invoke)
+                                     f.Show()
+                                     Application.DoEvents()
+                                     Assert.True(f.Visible)
+                                     If TypeOf f Is FrmAdmOrdenesProducto Then Assert.Contains(CType(f, FrmAdmOrdenesProducto).dgvOTrabajo.Rows.Cast(Of DataGridViewRow), Function(r) r.DataBoundItem.id = o.id)
+                                     f.Close()
+                                 Next
+                             End Sub)
+    End Sub
+
     <Fact>
     Public Sub UnaOrdenNuevaGuardaElProductoDelCliente()
         Sesion.EnTransaccion(Sub(trn)
@@ -324,6 +346,7 @@ Public Class OrdenesProductoTests
                                      Dim cls = Privado(Of ClsServicios)(frm, "Cls")
                                      Assert.True(Menu(frm).btnIniciarServicio.Enabled)
                                      Assert.False(Menu(frm).btnFinalizarServicio.Enabled)
+                                     Assert.False(MenuLinea(frm).btnQuitarMecanico.Enabled)
                                      cls.IniciarOrden()
                                      frm.UbicarOrden(o)
                                      ' The mechanic, as FrmTrabajosUsuario returns the lines.
@@ -333,6 +356,7 @@ Public Class OrdenesProductoTests
                                      frm.UbicarOrden(o)
                                      Assert.Equal("EN CURSO", cls.Orden.v_Estado)
                                      Assert.True(Menu(frm).btnFinalizarServicio.Enabled)
+                                     Assert.True(MenuLinea(frm).btnQuitarMecanico.Enabled)
                                      cls.FinalizarOrden(New List(Of orden) From {cls.Orden})
                                      frm.UbicarOrden(o)
                                      Assert.True(Menu(frm).btnSupervisarServicio.Enabled)
@@ -433,8 +457,7 @@ Public Class OrdenesProductoTests
                                  Try
                                      Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
                                      dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing AndAlso r.Cells("colOrdenProducto").Value.producto_id = prod.id).Cells("colDescripcion")
-                                     Llamar(frm, "cmsOrdenLinea_Opening", frm.cmsOrdenLinea, New ComponentModel.CancelEventArgs)
-                                     Assert.Equal("Quitar Producto de Stock", frm.btnAsignarStock.Text)
+                                     Assert.Equal("Quitar Producto de Stock", MenuLinea(frm).btnAsignarStock.Text)
                                      Dim lcls = Privado(Of ClsServicios)(frm, "Cls")
                                      Assert.True(lcls.DesasignarProductosStk(New List(Of orden_producto_stk) From {lcls.Orden_producto_stk}, True, True, trn, "", ""))
                                  Finally
@@ -452,6 +475,8 @@ Public Class OrdenesProductoTests
                                  Dim id = OrdenConAceite(trn, prod, existencia).Orden.id
                                  ' As Modificar opens the order, and Anular leaves the line once the reason is given.
                                  Using frm As New FrmOrdenProducto(Cargar(id).Clone(), True)
+                                     frm.Show()
+                                     Assert.Equal(Cargar(id).nro_orden, frm.lblNroOrden.Text)
                                      Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
                                      cls.Orden.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).anulado = ClsMain.FechaHora
                                      cls.PersistirOrdenProductoBasica()
@@ -510,6 +535,29 @@ Public Class OrdenesProductoTests
                                  End Using
                              End Sub)
         ClsEnumerados.Instancia.lstListaPrecio = Nothing
+    End Sub
+
+    <Fact>
+    Public Sub UnaFotoAgregadaAlModificarLaOrdenSeVeDesdeLaLista()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Parametro("USA WEBSERVICE FOTOS", "0", trn)
+                                 Dim id = NuevaOrden(trn).Orden.id
+                                 Dim png As New MemoryStream
+                                 Call New Bitmap(4, 4).Save(png, Drawing.Imaging.ImageFormat.Png)
+                                 Using frm As New FrmOrdenProducto(Cargar(id).Clone(), True)
+                                     Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
+                                     ' Importar Foto's screen works on the order's own list; Agregar leaves the file in it.
+                                     Call New modImagenes.FrmImagenesOrden(cls.Orden, True, True, "ORDEN.CARACTERISTICA", False, False).FrmImagenesLoad()
+                                     cls.Orden.lst_Foto.Add(New foto With {.foto = png.ToArray, .observacion = "Frente", .EstadoFila = "N"})
+                                     cls.PersistirOrdenProductoBasica()
+                                 End Using
+                                 ' As Ver Fotos opens it (shown here without waiting).
+                                 Using fotos As New modImagenes.FrmImagenesOrden(Cargar(id), True, True, "ORDEN.CARACTERISTICA", True, True)
+                                     fotos.Show()
+                                     Dim lvw = CType(GetType(modImagenes.FrmImagenes).GetField("lvw", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fotos), ListView)
+                                     Assert.Equal({"Frente"}, lvw.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
+                                 End Using
+                             End Sub)
     End Sub
 
     <Fact>
