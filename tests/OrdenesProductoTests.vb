@@ -514,24 +514,32 @@ Public Class OrdenesProductoTests
     End Sub
 
     <Fact>
-    Public Sub OtraListaDePreciosVuelveAPreciarLasLineas()
+    Public Sub ElClienteElegidoTraeSuListaYOtraListaVuelveAPreciarLasLineas()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim lp As New lista_precio With {.nombre = "Mayorista", .lista_precio_depende_id = 1, .porcentaje = -10, .requiere_autorizacion = True}
                                  lp.Insert(Sesion.Conn, trn)
                                  ClsEnumerados.Instancia.lstListaPrecio = Nothing
+                                 Dim cli As New cliente With {.nombre = "Mia", .apellido = "Mayorista", .lista_precio_id = lp.id}
+                                 cli.Insert(Sesion.Conn, trn)
                                  Dim prod As New producto With {.descripcion = "Filtro", .precio_vta = 100}
                                  prod.Insert(Sesion.Conn, trn)
-                                 Dim cls = NuevaOrden(trn)
-                                 Using frm As New FrmOrdenProducto(cls.Orden.Cliente)
+                                 Using frm As New FrmOrdenProducto(NuevaOrden(trn).Orden.Cliente)
                                      frm.Show()
                                      Dim c = Privado(Of ClsOrdenProducto)(frm, "Cls")
-                                     c.AgregarLinea(Nothing, prod, Nothing, 1, Nothing, New npProductoExistencia With {.cantidad = 1})
-                                     Llamar(frm, "ActualizarSource")
-                                     frm.cbxListaPrecios.SelectedValue = lp.id
-                                     Assert.Equal(90D, c.Orden.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).precio_pactado)
+                                     ' As Buscar Cliente goes on once DlgCliente returns the client.
+                                     c.Orden.Cliente = cli
+                                     Llamar(frm, "MostrarDatosCliente", True)
+                                     Assert.Equal(cli.ApeyNom, frm.lblCliente.Text)
+                                     Assert.Equal(lp.id, frm.cbxListaPrecios.SelectedValue)
                                      ' The list asks for an authorization, which the superuser holds.
                                      Assert.True(frm.btnAutorizarLP.Visible)
                                      Assert.False(frm.btnAutorizarLP.Enabled)
+                                     c.AgregarLinea(Nothing, prod, Nothing, lp.id, Nothing, New npProductoExistencia With {.cantidad = 1})
+                                     Llamar(frm, "ActualizarSource")
+                                     Dim linea = c.Orden.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id)
+                                     Assert.Equal(90D, linea.precio_pactado)
+                                     frm.cbxListaPrecios.SelectedValue = 1
+                                     Assert.Equal(100D, linea.precio_pactado)
                                  End Using
                              End Sub)
         ClsEnumerados.Instancia.lstListaPrecio = Nothing
@@ -557,6 +565,35 @@ Public Class OrdenesProductoTests
                                      Dim lvw = CType(GetType(modImagenes.FrmImagenes).GetField("lvw", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fotos), ListView)
                                      Assert.Equal({"Frente"}, lvw.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
                                  End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaListaMuestraLasAnuladasAlPedirlasYFiltraPorAdvertenciaAbierta()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim a = Cargar(NuevaOrden(trn).Orden.id)
+                                 Dim b = NuevaOrden(trn, cli:=a.Cliente).Orden
+                                 b.anulado = True
+                                 b.Update(Sesion.Conn, trn)
+                                 Dim car As New caracteristica With {.descripcion = "Falta repuesto", .tipo = "ADVERTENCIA ORDEN"}
+                                 car.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstCaracteristica = Nothing
+                                 ClsEnumerados.Instancia.lstTiposCaracteristicas = Nothing
+                                 Call New orden_caracteristica With {.orden_id = b.id, .caracteristica_id = car.id, .inicio = ClsMain.FechaHora, .usuario_inicio_id = Sesion.Abrir().Usuario.id}.Insert(Sesion.Conn, trn)
+                                 Dim frm = Lista(a)
+                                 Try
+                                     Dim ids = Function() frm.dgvOTrabajo.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, orden).id).ToArray
+                                     Assert.Equal({a.id}, ids())
+                                     frm.chkVerOrdenAnulados.Checked = True
+                                     Llamar(frm, "btnBuscar_Click", Nothing, EventArgs.Empty)
+                                     Assert.Equal({a.id, b.id}.OrderBy(Function(x) x), ids().OrderBy(Function(x) x))
+                                     frm.cbxOrdTipoCaracteristica.SelectedItem = "ADVERTENCIA ORDEN"
+                                     frm.chkOrdenCaract.Checked = True
+                                     Llamar(frm, "btnBuscar_Click", Nothing, EventArgs.Empty)
+                                     Assert.Equal({b.id}, ids())
+                                 Finally
+                                     frm.Close()
+                                 End Try
                              End Sub)
     End Sub
 
