@@ -208,10 +208,10 @@ Public Class OrdenesTrabajoTests
                                  Dim bgs = CType(Campo(frm, "bgsOrdenes"), BindingSource)
                                  bgs.Position = Ofrecidas(frm).FindIndex(Function(o) o.id = id)
                                  Invocar(frm, "AgregarOrden", Nothing, Nothing)
-                                 ' Taken, put back, taken again.
+                                 ' Taken, put back, taken again by its number.
                                  Invocar(frm, "QuitarOrden", Nothing, Nothing)
-                                 bgs.Position = Ofrecidas(frm).FindIndex(Function(o) o.id = id)
-                                 Invocar(frm, "AgregarOrden", Nothing, Nothing)
+                                 Hallar(Of TextBox)(frm, "txtNroOrden").Text = Cargar(id).nro_orden
+                                 Invocar(frm, "TxtNroOrdenKeyPress", Nothing, New KeyPressEventArgs(ChrW(13)))
                                  Invocar(frm, "BtnAceptarClick", Nothing, Nothing)
                                  Dim lst = CType(frm.Tag, IList).Cast(Of orden).ToList
                                  Assert.Equal(id, lst.Single.id)
@@ -768,11 +768,17 @@ Public Class OrdenesTrabajoTests
                                  fornitura.Insert(Sesion.Conn, trn)
                                  Dim o = Agregar(OrdenNueva(trn).Orden.id, New orden_fornitura With {.fornitura_id = fornitura.id, .precio_pactado = 20, .EstadoFila = "N"})
                                  Dim ps = Unidad(trn, o.v_Deposito)
-                                 ' The swap Fornitura Real makes once DlgProducto_Stk returns the unit at the same price, saved on this transaction.
-                                 Dim cot As New ClsOrdenesTrabajo With {.Orden = o, .OrdenFornitura = o.lst_OrdenFornitura.Single}
+                                 ' The fornitura selected in the list's detail is the one Fornitura Real replaces.
+                                 Dim f = Vista(o.nro_orden)
+                                 Dim grilla = Hallar(Of DataGridView)(f, "dgvFornituras")
+                                 grilla.CurrentCell = grilla.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                 Dim cot = CType(Campo(f, "Cls"), ClsOrdenesTrabajo)
+                                 Assert.Equal(o.lst_OrdenFornitura.Single.id, cot.OrdenFornitura.id)
+                                 ' The swap it makes once DlgProducto_Stk returns the unit at the same price, saved on this transaction.
                                  cot.OrdenFornitura.EstadoFila = "D"
-                                 o.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto_stk = ps, .producto_stk_id = ps.id, .precio_pactado = 20, .tipo = "FORNITURA", .EstadoFila = "N"})
+                                 cot.Orden.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto_stk = ps, .producto_stk_id = ps.id, .precio_pactado = 20, .tipo = "FORNITURA", .EstadoFila = "N"})
                                  cot.PersistirFornituraReal()
+                                 f.Close()
                                  o = Cargar(o.id)
                                  Assert.Empty(o.lst_OrdenFornitura)
                                  Assert.Equal(o.id, o.lst_OrdenProducto_stk.Single(Function(x) x.tipo = "FORNITURA").Producto_stk.vUltimoMovimiento.Orden_linea.orden_id)
@@ -831,6 +837,16 @@ Public Class OrdenesTrabajoTests
                                      ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
                                  End Try
                              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LasTareasYLosDialogosDeLaOrdenTienenSuCategoriaYSuMotivo()
+        Sesion.Abrir()
+        ' What Nueva Tarea› Cliente/Taller and Agregar Diálogo look up before FrmTarea / FrmComunicacion open.
+        For Each cat In {"COMPROMISO CON CLIENTE", "COMPROMISO CON TALLER"}
+            Assert.True(tarea_categoria.getTareaCategoriaId(cat, "ORDEN DE TRABAJO") > 0)
+        Next
+        Assert.True(New modComunicacion.ClsComunicacion().getMotivoId("ORDEN DE TRABAJO", 0) > 0)
     End Sub
 
 End Class
