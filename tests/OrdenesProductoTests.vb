@@ -62,7 +62,7 @@ Public Class OrdenesProductoTests
     ''' FrmProductoCliente's Nuevo returns it), a job line and, where given, a stock unit added as
     ''' the product search adds it; then saved as its Aceptar saves it.
     ''' </summary>
-    Private Shared Function NuevaOrden(trn As MySqlTransaction, Optional unidad As producto_stk = Nothing, Optional cli As cliente = Nothing) As ClsOrdenProducto
+    Private Shared Function NuevaOrden(trn As MySqlTransaction, Optional unidad As producto_stk = Nothing, Optional cli As cliente = Nothing, Optional tomada As producto_cantidad = Nothing) As ClsOrdenProducto
         If cli Is Nothing Then
             cli = New cliente With {.nombre = "Eva", .apellido = "Producto"}
             cli.Insert(Sesion.Conn, trn)
@@ -78,6 +78,7 @@ Public Class OrdenesProductoTests
             tp.Insert(Sesion.Conn, trn)
             cls.Orden.lst_OrdenTrabajo.Add(New orden_trabajo With {.trabajo_precio_id = tp.id, .Trabajo_precio = tp, .costo_pactado = tp.costo, .precio_pactado = tp.precio, .EstadoFila = "N"})
             If unidad IsNot Nothing Then cls.AgregarLinea(Nothing, unidad.Producto, unidad, 1)
+            If tomada IsNot Nothing Then cls.AgregarLinea(Nothing, tomada.Producto, Nothing, 1, tomada)
             With cls.Orden
                 .sucursal_id = Suc()
                 .nro_orden = "OP-" & Guid.NewGuid.ToString("N").Substring(0, 8)
@@ -409,6 +410,144 @@ Public Class OrdenesProductoTests
                                  Assert.Equal(dep.id, unidad.vUltimoMovimiento.deposito_id)
                                  Assert.Equal(0, Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = unidad.producto_id).producto_stk_id)
                              End Sub)
+    End Sub
+
+    ''' <summary>An order that took 2 of the 5 litres of a product kept by quantity in a sales deposit.</summary>
+    Private Shared Function OrdenConAceite(trn As MySqlTransaction, ByRef prod As producto, ByRef existencia As Func(Of Decimal)) As ClsOrdenProducto
+        Dim dep = DepositoVenta(trn)
+        Dim p As New producto With {.descripcion = "Aceite", .cod_bar = "A" & Guid.NewGuid.ToString("N").Substring(0, 8)}
+        p.Insert(Sesion.Conn, trn)
+        existencia = Function() CDec(modStock.ClsProductoCantidad.Existencia(p.id, dep.id, Sesion.Conn, trn))
+        modStock.ClsProductoCantidad.ActualizarStock("INGRESO", "INGRESO", False, New List(Of producto_cantidad) From {New producto_cantidad With {.producto_id = p.id, .deposito_id = dep.id, .cantidad = 5}}, Nothing, Nothing, Nothing, False, 0, Nothing)
+        prod = p
+        OrdenConAceite = NuevaOrden(trn, tomada:=New producto_cantidad With {.producto_id = p.id, .deposito_id = dep.id, .cantidad = 2})
+        Assert.Equal(3D, existencia())
+    End Function
+
+    <Fact>
+    Public Sub LaCantidadTomadaDeUnDepositoVuelveAlQuitarla()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim prod As producto = Nothing, existencia As Func(Of Decimal) = Nothing
+                                 Dim cls = OrdenConAceite(trn, prod, existencia)
+                                 Dim frm = Lista(Cargar(cls.Orden.id))
+                                 Try
+                                     Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
+                                     dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing AndAlso r.Cells("colOrdenProducto").Value.producto_id = prod.id).Cells("colDescripcion")
+                                     Llamar(frm, "cmsOrdenLinea_Opening", frm.cmsOrdenLinea, New ComponentModel.CancelEventArgs)
+                                     Assert.Equal("Quitar Producto de Stock", frm.btnAsignarStock.Text)
+                                     Dim lcls = Privado(Of ClsServicios)(frm, "Cls")
+                                     Assert.True(lcls.DesasignarProductosStk(New List(Of orden_producto_stk) From {lcls.Orden_producto_stk}, True, True, trn, "", ""))
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                                 Assert.Equal(5D, existencia())
+                                 Assert.Equal(0, Cargar(cls.Orden.id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).deposito_id)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaLineaAnuladaAlModificarLaOrdenDevuelveLaCantidad()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim prod As producto = Nothing, existencia As Func(Of Decimal) = Nothing
+                                 Dim id = OrdenConAceite(trn, prod, existencia).Orden.id
+                                 ' As Modificar opens the order, and Anular leaves the line once the reason is given.
+                                 Using frm As New FrmOrdenProducto(Cargar(id).Clone(), True)
+                                     Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
+                                     cls.Orden.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).anulado = ClsMain.FechaHora
+                                     cls.PersistirOrdenProductoBasica()
+                                 End Using
+                                 Assert.Equal(5D, existencia())
+                                 Assert.True(Cargar(id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).vAnulado)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EnUnaOrdenNuevaSeQuitanElDescuentoYLaLineaYSeCancelaSinPreguntar()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli As New cliente With {.nombre = "Lia", .apellido = "Lineas"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 Dim prod As New producto With {.descripcion = "Filtro", .precio_vta = 100}
+                                 prod.Insert(Sesion.Conn, trn)
+                                 Dim frm As New FrmOrdenProducto(cli)
+                                 frm.Show()
+                                 Assert.Matches("^\d{4}-\d{8}$", frm.lblNroOrden.Text)
+                                 Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
+                                 cls.AgregarLinea(Nothing, prod, Nothing, 1, Nothing, New npProductoExistencia With {.cantidad = 1})
+                                 Dim linea = cls.Orden.lst_OrdenProducto_stk.Single
+                                 linea.promocion_linea_id = 1 : linea.bonificacion = 10
+                                 Llamar(frm, "ActualizarSource")
+                                 Llamar(frm, "cmsLineas_Opening", frm.cmsLineas, New ComponentModel.CancelEventArgs)
+                                 Assert.True(frm.btnQuitarPromo.Available)
+                                 Assert.True(frm.btnQuitar.Enabled)
+                                 Llamar(frm, "btnQuitarPromo_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(0D, linea.bonificacion)
+                                 Llamar(frm, "btnQuitar_Click", Nothing, EventArgs.Empty)
+                                 Assert.Equal(0, frm.dgvLineas.RowCount)
+                                 Llamar(frm, "btnCancelar_Click", Nothing, EventArgs.Empty)
+                                 Assert.True(frm.IsDisposed)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OtraListaDePreciosVuelveAPreciarLasLineas()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim lp As New lista_precio With {.nombre = "Mayorista", .lista_precio_depende_id = 1, .porcentaje = -10, .requiere_autorizacion = True}
+                                 lp.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstListaPrecio = Nothing
+                                 Dim prod As New producto With {.descripcion = "Filtro", .precio_vta = 100}
+                                 prod.Insert(Sesion.Conn, trn)
+                                 Dim cls = NuevaOrden(trn)
+                                 Using frm As New FrmOrdenProducto(cls.Orden.Cliente)
+                                     frm.Show()
+                                     Dim c = Privado(Of ClsOrdenProducto)(frm, "Cls")
+                                     c.AgregarLinea(Nothing, prod, Nothing, 1, Nothing, New npProductoExistencia With {.cantidad = 1})
+                                     Llamar(frm, "ActualizarSource")
+                                     frm.cbxListaPrecios.SelectedValue = lp.id
+                                     Assert.Equal(90D, c.Orden.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).precio_pactado)
+                                     ' The list asks for an authorization, which the superuser holds.
+                                     Assert.True(frm.btnAutorizarLP.Visible)
+                                     Assert.False(frm.btnAutorizarLP.Enabled)
+                                 End Using
+                             End Sub)
+        ClsEnumerados.Instancia.lstListaPrecio = Nothing
+    End Sub
+
+    <Fact>
+    Public Sub LaHistoriaYLasPropiedadesDelProductoSeVenDesdeLaLista()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Dim prop As New propiedad With {.nombre = "Color", .pertenece = "PRODUCTO_STK"}
+                                 prop.Insert(Sesion.Conn, trn)
+                                 Call New propiedad_producto_stk With {.producto_stk_id = o.vProductoCliente.producto_stk_id, .propiedad_id = prop.id, .valor = "Blanco"}.Insert(Sesion.Conn, trn)
+                                 Dim frm = Lista(o)
+                                 Try
+                                     Llamar(frm, "btnOrdDialogos_Click", Nothing, EventArgs.Empty)
+                                     Dim dlg = Privado(Of modComunicacion.FrmDialogos)(frm, "frmDialogos")
+                                     Assert.Equal("Orden Nro: " & o.nro_orden, dlg.gbxComunicacion.Text)
+                                     Assert.Contains("INGRESADA", Privado(Of RichTextBox)(dlg, "rtbDialogos").Text)
+                                     dlg.Close()
+                                     Llamar(frm, "btnVerPropiedades_Click", Nothing, EventArgs.Empty)
+                                     Dim tabla = Privado(Of Panel)(frm, "_pnlDatosProducto").Controls.OfType(Of TableLayoutPanel).Single
+                                     Assert.Contains(tabla.Controls.Cast(Of Control), Function(c) c.Text = "Color: Blanco")
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    ''' <summary>Liberar Stock Bloqueado runs its own transaction, so the order is committed first.</summary>
+    <Fact>
+    Public Sub LiberarElStockBloqueadoDevuelveLaUnidadQueYaNoEstaEnLaOrden()
+        Sesion.Abrir().IniciarTrn()
+        Dim trn = ClsVariablesSesion.Instancia.getTrn
+        Dim dep = DepositoVenta(trn)
+        Dim unidad = UnidadEnStock(trn, dep)
+        Dim o = Cargar(NuevaOrden(trn, unidad).Orden.id)
+        o.lst_OrdenProducto_stk.Single(Function(x) x.producto_stk_id = unidad.id).Delete(Sesion.Conn, trn)
+        trn.Commit()
+        ClsServicios.ArreglarProductosBloqueadosOT(o)
+        unidad.lst_Movimiento = Nothing
+        Assert.Equal(dep.id, unidad.vUltimoMovimiento.deposito_id)
     End Sub
 
     <Fact>
