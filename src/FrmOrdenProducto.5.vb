@@ -436,7 +436,7 @@ Partial Public Class FrmOrdenProducto
         For Each oc As orden_caracteristica In Cls.Orden.lst_OrdenCaracteristica.FindAll(Function(x) x.Caracteristica.tipo = "ORDEN.CARACTERISTICA")
             oc.EstadoFila = "D"
         Next
-        For Each t In clbCaracteristicas.CheckedItems
+        For Each t In ClsEnumerados.Instancia.lstCaracteristicaActivas.FindAll(Function(y) y.tipo = "ORDEN.CARACTERISTICA" AndAlso clbCaracteristicas.CheckedItems.Contains(y.descripcion))
             Dim oc As orden_caracteristica = Cls.Orden.lst_OrdenCaracteristica.Find(Function(x) x.caracteristica_id = t.id)
             If oc IsNot Nothing Then
                 If oc.id > 0 Then

@@ -598,6 +598,25 @@ Public Class OrdenesProductoTests
     End Sub
 
     <Fact>
+    Public Sub LaCaracteristicaMarcadaSeGuardaConLaOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim car As New caracteristica With {.descripcion = "Con cargador", .tipo = "ORDEN.CARACTERISTICA"}
+                                 car.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstCaracteristica = Nothing
+                                 Dim id = NuevaOrden(trn).Orden.id
+                                 Using frm As New FrmOrdenProducto(Cargar(id).Clone(), True)
+                                     frm.Show()
+                                     frm.clbCaracteristicas.SetItemChecked(frm.clbCaracteristicas.Items.IndexOf("Con cargador"), True)
+                                     ' What Aceptar saves once the user confirms.
+                                     Llamar(frm, "GuardarCaracteristicas")
+                                     Privado(Of ClsOrdenProducto)(frm, "Cls").PersistirOrdenProductoBasica()
+                                 End Using
+                                 Assert.Contains(Cargar(id).lst_OrdenCaracteristica, Function(x) x.caracteristica_id = car.id)
+                             End Sub)
+        ClsEnumerados.Instancia.lstCaracteristica = Nothing
+    End Sub
+
+    <Fact>
     Public Sub LaHistoriaYLasPropiedadesDelProductoSeVenDesdeLaLista()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = Cargar(NuevaOrden(trn).Orden.id)
