@@ -603,6 +603,7 @@ Public Class OrdenesProductoTests
                                  Dim car As New caracteristica With {.descripcion = "Con cargador", .tipo = "ORDEN.CARACTERISTICA"}
                                  car.Insert(Sesion.Conn, trn)
                                  ClsEnumerados.Instancia.lstCaracteristica = Nothing
+                                 ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
                                  Dim id = NuevaOrden(trn).Orden.id
                                  Using frm As New FrmOrdenProducto(Cargar(id).Clone(), True)
                                      frm.Show()
@@ -614,6 +615,7 @@ Public Class OrdenesProductoTests
                                  Assert.Contains(Cargar(id).lst_OrdenCaracteristica, Function(x) x.caracteristica_id = car.id)
                              End Sub)
         ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
     End Sub
 
     <Fact>
