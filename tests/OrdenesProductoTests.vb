@@ -498,11 +498,15 @@ Public Class OrdenesProductoTests
                                  Assert.Matches("^\d{4}-\d{8}$", frm.lblNroOrden.Text)
                                  Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
                                  cls.AgregarLinea(Nothing, prod, Nothing, 1, Nothing, New npProductoExistencia With {.cantidad = 1})
+                                 Llamar(frm, "ActualizarSource")
+                                 Dim menu = Function() As FrmOrdenProducto
+                                                Llamar(frm, "cmsLineas_Opening", frm.cmsLineas, New ComponentModel.CancelEventArgs)
+                                                Return frm
+                                            End Function
+                                 Assert.False(menu().btnQuitarPromo.Available)
                                  Dim linea = cls.Orden.lst_OrdenProducto_stk.Single
                                  linea.promocion_linea_id = 1 : linea.bonificacion = 10
-                                 Llamar(frm, "ActualizarSource")
-                                 Llamar(frm, "cmsLineas_Opening", frm.cmsLineas, New ComponentModel.CancelEventArgs)
-                                 Assert.True(frm.btnQuitarPromo.Available)
+                                 Assert.True(menu().btnQuitarPromo.Available)
                                  Assert.True(frm.btnQuitar.Enabled)
                                  Llamar(frm, "btnQuitarPromo_Click", Nothing, EventArgs.Empty)
                                  Assert.Equal(0D, linea.bonificacion)
