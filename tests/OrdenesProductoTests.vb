@@ -780,4 +780,61 @@ Public Class OrdenesProductoTests
                              End Sub)
     End Sub
 
+    ''' <summary>Setup committed, as the calls below save in a transaction of their own.</summary>
+    Private Shared Function Guardado(Of T)(codigo As Func(Of MySqlTransaction, T)) As T
+        Sesion.Abrir().IniciarTrn()
+        Guardado = codigo(ClsVariablesSesion.Instancia.getTrn)
+        ClsVariablesSesion.Instancia.getTrn.Commit()
+    End Function
+
+    Private Shared Sub Elegir(f As Form, texto As String)
+        Dim l = Dialogos.Controles(Of ListBox)(f).First
+        l.SelectedIndex = l.FindStringExact(texto)
+        Dialogos.Pulsar(f)
+    End Sub
+
+    <Fact>
+    Public Sub UnaAdvertenciaSeAbreYSeCierraConSuMotivo()
+        Dim car As New caracteristica With {.descripcion = "Revisar " & Guid.NewGuid.ToString("N").Substring(0, 6), .tipo = "ADVERTENCIA ORDEN"}
+        Dim id = Guardado(Function(trn)
+                              car.Insert(Sesion.Conn, trn)
+                              Return NuevaOrden(trn).Orden.id
+                          End Function)
+        ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
+        Dim frm = Lista(Cargar(id))
+        Try
+            Dialogos.Responder(Of modEntidad.FrmCaracteristica)(Sub(f) Elegir(f, car.descripcion))
+            Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Escribir(f, "Sin repuesto"))
+            Dialogos.Mensaje()
+            Dialogos.Durante(Sub() Llamar(frm, "btnOrdNuevaAdvertencia_Click", Nothing, EventArgs.Empty))
+            Llamar(frm, "btnOrdAdvertencia_DropDownOpening", Nothing, EventArgs.Empty)
+            Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Escribir(f, "Llegó"))
+            Dialogos.Mensaje()
+            Dialogos.Durante(Sub() frm.btnOrdAdvertencia.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Finalizar: " & car.descripcion).PerformClick())
+        Finally
+            frm.Close()
+        End Try
+        Dim oc = Cargar(id).lst_OrdenCaracteristica.Single
+        Assert.Equal({"Sin repuesto", "Llegó"}, {oc.observacion_inicio, oc.observacion_fin})
+        Assert.Equal(Date.Today, oc.inicio.Date)
+    End Sub
+
+    <Fact>
+    Public Sub UnTrabajoTecleadoSeAgregaConLaCantidadIndicada()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim t As New trabajo With {.trabajo = "Pulido " & Guid.NewGuid.ToString("N").Substring(0, 6)}
+                                 t.Insert(Sesion.Conn, trn)
+                                 Dim tp As New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .costo = 10, .utilidad = 50, .nro_trabajo = t.trabajo}
+                                 tp.Insert(Sesion.Conn, trn)
+                                 Using frm As New FrmOrdenProducto(New cliente With {.nombre = "Teo"})
+                                     frm.Show()
+                                     frm.txtTrabajo.Text = tp.nro_trabajo
+                                     Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Escribir(f, "2"))
+                                     Dialogos.Durante(Sub() Llamar(frm, "txtTrabajo_KeyDown", frm.txtTrabajo, New KeyEventArgs(Keys.Enter)))
+                                     Assert.Equal(2, Privado(Of ClsOrdenProducto)(frm, "Cls").Orden.lst_OrdenTrabajo.Where(Function(x) x.trabajo_precio_id = tp.id).Count)
+                                 End Using
+                             End Sub)
+    End Sub
+
 End Class

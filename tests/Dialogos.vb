@@ -1,0 +1,68 @@
+' Dialogos.Responder(Of F)(Sub(f) ...) / Dialogos.Mensaje(DialogResult.Yes) queue answers; Dialogos.Durante(Sub() call) runs the call answering them in order
+' as each modal dialog shows (Application.Idle); it fails, never hangs, where one was not seen or another was shown (that one is cancelled). Escribir/Pulsar act as the user.
+Public Module Dialogos
+
+    Private ReadOnly pendientes As New Queue(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private ReadOnly fallas As New List(Of String)
+    Private ReadOnly respondidos As New List(Of Form)
+
+    ''' <summary>A MessageBox's window (under Mono a Form of this private type).</summary>
+    Public ReadOnly TipoMensaje As Type = GetType(MessageBox).GetNestedType("MessageBoxForm", Reflection.BindingFlags.NonPublic)
+
+    Public Sub Responder(Of F As Form)(accion As Action(Of F))
+        pendientes.Enqueue(New KeyValuePair(Of Type, Action(Of Form))(GetType(F), Sub(x) accion(CType(x, F))))
+    End Sub
+
+    Public Sub Mensaje(Optional respuesta As DialogResult = DialogResult.OK)
+        pendientes.Enqueue(New KeyValuePair(Of Type, Action(Of Form))(TipoMensaje, Sub(x) x.DialogResult = respuesta))
+    End Sub
+
+    Public Sub Durante(llamada As Action)
+        fallas.Clear()
+        respondidos.Clear()
+        AddHandler Application.Idle, AddressOf EnReposo
+        Try
+            llamada()
+        Finally
+            RemoveHandler Application.Idle, AddressOf EnReposo
+            fallas.AddRange(pendientes.Select(Function(p) "no se abrió " & p.Key.Name))
+            pendientes.Clear()
+        End Try
+        If fallas.Any Then Throw New Xunit.Sdk.XunitException(String.Join("; ", fallas))
+    End Sub
+
+    ''' <summary>The dialog on top gets the next answer when it is of its type; else it is cancelled and noted.</summary>
+    Private Sub EnReposo(sender As Object, e As EventArgs)
+        Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
+        If f Is Nothing OrElse f.DialogResult <> DialogResult.None Then Return
+        If respondidos.Contains(f) OrElse pendientes.Count = 0 OrElse Not pendientes.Peek.Key.IsInstanceOfType(f) Then
+            fallas.Add("no se esperaba " & f.GetType.Name & " """ & f.Text & """ " & If(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f), String.Join(" ", Controles(Of Control)(f).Select(Function(c) c.Text))))
+            f.DialogResult = DialogResult.Cancel
+            Return
+        End If
+        respondidos.Add(f)
+        Try
+            pendientes.Dequeue().Value.Invoke(f)
+        Catch ex As Exception
+            fallas.Add(f.GetType.Name & ": " & ex.Message)
+            f.DialogResult = DialogResult.Cancel
+        End Try
+    End Sub
+
+    ''' <summary>The controls of type C inside padre, nested ones included, in order.</summary>
+    Public Function Controles(Of C As Control)(padre As Control) As List(Of C)
+        Return padre.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is C, {CType(x, C)}, New C() {}).Concat(Controles(Of C)(x))).ToList
+    End Function
+
+    ''' <summary>Clicks the button whose text starts with texto.</summary>
+    Public Sub Pulsar(f As Form, Optional texto As String = "Aceptar")
+        Controles(Of Button)(f).First(Function(b) b.Text.StartsWith(texto)).PerformClick()
+    End Sub
+
+    ''' <summary>Types the text into the dialog's first text box and accepts it.</summary>
+    Public Sub Escribir(f As Form, texto As String)
+        Controles(Of TextBox)(f).First.Text = texto
+        Pulsar(f)
+    End Sub
+
+End Module
