@@ -171,14 +171,8 @@ Public Class OrdenesTrabajoTests
     <Fact>
     Public Sub LaVistaGeneralListaLasOrdenesIngresadas()
         Sesion.EnTransaccion(Sub(trn)
-                                 Dim nro = OrdenNueva(trn).Orden.nro_orden
-                                 Dim f As New FrmAdmOrdenesTrabajo
-                                 f.Show()
-                                 Invocar(f, "lklEstadoOrden_LinkClicked", Hallar(Of LinkLabel)(f, "lklIngresada"), Nothing)
-                                 Dim grilla = Hallar(Of DataGridView)(f, "dgvOrdenes")
-                                 Dim fila = grilla.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, orden).nro_orden = nro)
                                  ' Selecting it shows its detail.
-                                 grilla.CurrentCell = fila.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                 Dim f = Vista(OrdenNueva(trn).Orden.nro_orden)
                                  Assert.StartsWith("Orden ingresada", Hallar(Of Label)(f, "lblTitOrden").Text)
                                  Assert.Equal("Reloj del cliente", CType(Hallar(Of DataGridView)(f, "dgvProdOrden").Rows(0).DataBoundItem, orden_producto_stk).Producto_stk.Producto.descripcion)
                                  f.Close()
@@ -847,6 +841,32 @@ Public Class OrdenesTrabajoTests
             Assert.True(tarea_categoria.getTareaCategoriaId(cat, "ORDEN DE TRABAJO") > 0)
         Next
         Assert.True(New modComunicacion.ClsComunicacion().getMotivoId("ORDEN DE TRABAJO", 0) > 0)
+    End Sub
+
+    <Fact>
+    Public Sub ModificarEnviosPoneEnElEnvioElTrabajoAgregadoDespues()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim taller = EntidadBase.Lista(Of proveedor)("WHERE t.fnombre = 'Taller'", Sesion.Conn).Single
+                                 Dim s As New ClsServicios With {.Proveedor = taller, .Orden = Cargar(OrdenNueva(trn).Orden.id)}
+                                 Assert.True(s.AdecuarEnvio())
+                                 s.PersistirOrden(False, Date.MinValue)
+                                 s.CambiarEstadoOrden("ENVIADA", False, taller, Nothing)
+                                 ' A second work added to the sent order.
+                                 Dim o = Cargar(s.Orden.id)
+                                 o.EstadoFila = "U"
+                                 o.lst_OrdenTrabajo.Add(New orden_trabajo With {.trabajo_precio_id = o.lst_OrdenTrabajo(0).trabajo_precio_id, .EstadoFila = "N"})
+                                 Call New ClsServicios With {.Orden = o}.PersistirOrden(False, Date.MinValue)
+                                 ' lklEnvios opens FrmEnvioOrden: the new work is dragged into the shipment.
+                                 Dim frm As New FrmEnvioOrden(Cargar(o.id), Nothing, "ENVIADA")
+                                 frm.Show()
+                                 Dim envio = frm.Controls.Find("pnlEnvios", True).Single.Controls.OfType(Of Panel).Single.Controls.OfType(Of Telerik.WinControls.UI.RadListControl).First
+                                 Assert.True(CType(Campo(frm, "ddTrabajos"), RadItemDragDropManager).Mover(Hallar(Of Telerik.WinControls.UI.RadListControl)(frm, "rlcTrabajos").Items.Single, envio))
+                                 Invocar(frm, "btnAceptar_Click", Nothing, Nothing)
+                                 ' What ClsServicios.ModificarEnvios then saves, on this transaction.
+                                 Invocar(New ClsServicios With {.Orden = CType(frm.Tag, orden)}, "PersistirOrdenesExtraordinarias")
+                                 Assert.Equal(2, Cargar(o.id).vUltimaLinea.lst_orden_extraordinaria.Count)
+                                 frm.Close()
+                             End Sub)
     End Sub
 
 End Class
