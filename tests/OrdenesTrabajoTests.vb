@@ -869,4 +869,32 @@ Public Class OrdenesTrabajoTests
                              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub GuardarLaOrdenTomaLasCaracteristicasMarcadas()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim c As New caracteristica With {.descripcion = "Con garantia OT", .tipo = "CARACTERISTICA ORDEN", .activa = True}
+                                 c.Insert(Sesion.Conn, trn)
+                                 ' Without the ORDEN DE TRABAJO motive Guardar stops before FrmComunicacion, after taking the form's data.
+                                 Using cmd As New MySqlCommand("UPDATE motivo SET activo = 0 WHERE descripcion = 'ORDEN DE TRABAJO'", Sesion.Conn, trn)
+                                     cmd.ExecuteNonQuery()
+                                 End Using
+                                 With ClsEnumerados.Instancia
+                                     .lstCaracteristica = Nothing : .lstCaracteristicaActivas = Nothing
+                                 End With
+                                 Try
+                                     Dim frm As New FrmOrden(Cargar(OrdenNueva(trn).Orden.id), False)
+                                     frm.Show()
+                                     Dim clb = Hallar(Of CheckedListBox)(frm, "clbCaracteristicas")
+                                     clb.SetItemChecked(clb.Items.IndexOf(c.descripcion), True)
+                                     Invocar(frm, "btnGuardar_Click", Nothing, EventArgs.Empty)
+                                     Assert.Contains(CType(Campo(frm, "Cls"), ClsServicios).Orden.lst_OrdenCaracteristica, Function(x) x.caracteristica_id = c.id AndAlso x.EstadoFila = "N")
+                                     frm.Close()
+                                 Finally
+                                     With ClsEnumerados.Instancia
+                                         .lstCaracteristica = Nothing : .lstCaracteristicaActivas = Nothing
+                                     End With
+                                 End Try
+                             End Sub)
+    End Sub
+
 End Class
