@@ -829,6 +829,7 @@ Public Class OrdenesTrabajoTests
                                      Assert.Contains(Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("Hola Eva, la orden " & o.nro_orden & " esta lista.")), eml)
                                  Finally
                                      ClsEnumerados.Instancia.lstSalutacionPlantillaActiva = Nothing
+                                     IO.Directory.Delete(carpeta, True)
                                  End Try
                              End Sub)
     End Sub
