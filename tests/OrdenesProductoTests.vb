@@ -62,7 +62,7 @@ Public Class OrdenesProductoTests
     ''' FrmProductoCliente's Nuevo returns it), a job line and, where given, a stock unit added as
     ''' the product search adds it; then saved as its Aceptar saves it.
     ''' </summary>
-    Private Shared Function NuevaOrden(trn As MySqlTransaction, Optional unidad As producto_stk = Nothing, Optional cli As cliente = Nothing, Optional tomada As producto_cantidad = Nothing) As ClsOrdenProducto
+    Private Shared Function NuevaOrden(trn As MySqlTransaction, Optional unidad As producto_stk = Nothing, Optional cli As cliente = Nothing, Optional tomada As producto_cantidad = Nothing, Optional sinAsignar As producto = Nothing) As ClsOrdenProducto
         If cli Is Nothing Then
             cli = New cliente With {.nombre = "Eva", .apellido = "Producto"}
             cli.Insert(Sesion.Conn, trn)
@@ -79,6 +79,7 @@ Public Class OrdenesProductoTests
             cls.Orden.lst_OrdenTrabajo.Add(New orden_trabajo With {.trabajo_precio_id = tp.id, .Trabajo_precio = tp, .costo_pactado = tp.costo, .precio_pactado = tp.precio, .EstadoFila = "N"})
             If unidad IsNot Nothing Then cls.AgregarLinea(Nothing, unidad.Producto, unidad, 1)
             If tomada IsNot Nothing Then cls.AgregarLinea(Nothing, tomada.Producto, Nothing, 1, tomada)
+            If sinAsignar IsNot Nothing Then cls.AgregarLinea(Nothing, sinAsignar, Nothing, 1, Nothing, New npProductoExistencia With {.cantidad = 1})
             With cls.Orden
                 .sucursal_id = Suc()
                 .nro_orden = "OP-" & Guid.NewGuid.ToString("N").Substring(0, 8)
@@ -833,6 +834,106 @@ Public Class OrdenesProductoTests
                                      Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Escribir(f, "2"))
                                      Dialogos.Durante(Sub() Llamar(frm, "txtTrabajo_KeyDown", frm.txtTrabajo, New KeyEventArgs(Keys.Enter)))
                                      Assert.Equal(2, Privado(Of ClsOrdenProducto)(frm, "Cls").Orden.lst_OrdenTrabajo.Where(Function(x) x.trabajo_precio_id = tp.id).Count)
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnularLaOrdenLaSuspendeConSuMotivo()
+        Dim car As New caracteristica With {.descripcion = "Cliente desiste " & Guid.NewGuid.ToString("N").Substring(0, 6), .tipo = "ORDEN.ANULADA"}
+        Dim id = Guardado(Function(trn)
+                              car.Insert(Sesion.Conn, trn)
+                              Return NuevaOrden(trn).Orden.id
+                          End Function)
+        ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
+        Dim frm = Lista(Cargar(id))
+        Try
+            Dim lcls = Privado(Of ClsServicios)(frm, "Cls")
+            Assert.Equal(id, lcls.Orden.id)
+            Dialogos.Responder(Of modEntidad.FrmCaracteristica)(Sub(f) Elegir(f, car.descripcion))
+            Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Escribir(f, "No vuelve"))
+            Dialogos.Responder(Of modComunicacion.FrmComunicacion)(Sub(f) Dialogos.Pulsar(f))
+            Dialogos.Mensaje()
+            ' As Anular calls it once the user confirms and holds the authorisation.
+            Dialogos.Durante(Sub() Assert.True(lcls.AnularOrden(True, "ORDEN.ANULADA", False)))
+        Finally
+            frm.Close()
+        End Try
+        Dim o = Cargar(id)
+        Assert.True(o.anulado)
+        Assert.Equal("No vuelve", o.lst_OrdenCaracteristica.Single(Function(x) x.caracteristica_id = car.id).observacion_inicio)
+    End Sub
+
+    <Fact>
+    Public Sub LaGarantiaElegidaSeAplicaAlTrabajo()
+        Dim pl As New promocion_linea With {.descripcion = "Garantia " & Guid.NewGuid.ToString("N").Substring(0, 6), .tipo = "PORCENTAJE", .descuento = 100}
+        Dim id = Guardado(Function(trn)
+                              Dim promo As New promocion With {.descripcion = "Garantías", .tipo = "GARANTIA", .aplica_a = "ORDEN CLIENTE"}
+                              promo.Insert(Sesion.Conn, trn)
+                              pl.promocion_id = promo.id
+                              pl.Insert(Sesion.Conn, trn)
+                              Return NuevaOrden(trn).Orden.id
+                          End Function)
+        Dim frm = MenuLinea(Lista(Cargar(id)))
+        Try
+            Llamar(frm, "btnGarantias_DropDownOpening", Nothing, EventArgs.Empty)
+            Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Pulsar(f))
+            Dialogos.Mensaje()
+            Dialogos.Durante(Sub() frm.btnGarantias.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Tag.id = pl.id).PerformClick())
+        Finally
+            frm.Close()
+        End Try
+        Dim ot = Cargar(id).lst_OrdenTrabajo.Single
+        Assert.Equal(pl.id, ot.promocion_linea_cliente_id)
+        Assert.True(ot.bonificacion_cliente > 0 AndAlso ot.bonificacion_cliente = ot.precio_pactado)
+    End Sub
+
+    ''' <summary>The existences dialog answered with the unit, as the user picks it.</summary>
+    Private Shared Sub ElegirUnidad(unidad As producto_stk)
+        Dialogos.Responder(Of modStock.DlgProductoExistencias)(Sub(f)
+                                                                   Dialogos.Controles(Of DataGridView)(f).First.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.DataBoundItem.Existencia.producto_stk_id = unidad.id).Selected = True
+                                                                   Dialogos.Pulsar(f)
+                                                               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AsignarStockDesdeLaListaLlevaLaUnidadAlDepositoDeOrdenes()
+        Dim unidad As producto_stk = Nothing
+        Dim id = Guardado(Function(trn)
+                              unidad = UnidadEnStock(trn, DepositoVenta(trn))
+                              Return NuevaOrden(trn, sinAsignar:=unidad.Producto).Orden.id
+                          End Function)
+        Dim frm = Lista(Cargar(id))
+        Try
+            Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
+            dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing AndAlso r.Cells("colOrdenProducto").Value.producto_id = unidad.producto_id).Cells("colDescripcion")
+            MenuLinea(frm)
+            ElegirUnidad(unidad)
+            Dialogos.Mensaje(DialogResult.Yes)
+            Dialogos.Mensaje()
+            Dialogos.Durante(Sub() frm.btnAsignarStock.PerformClick())
+            unidad.lst_Movimiento = Nothing
+            Assert.Equal(Privado(Of ClsServicios)(frm, "Cls").DepositoOrden.id, unidad.vUltimoMovimiento.deposito_id)
+        Finally
+            frm.Close()
+        End Try
+        Assert.Equal(unidad.id, Cargar(id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = unidad.producto_id).producto_stk_id)
+    End Sub
+
+    <Fact>
+    Public Sub AsignarStockAlCargarLaOrdenPoneLaUnidadEnLaLinea()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim unidad = UnidadEnStock(trn, DepositoVenta(trn))
+                                 Using frm As New FrmOrdenProducto(New cliente With {.nombre = "Leo"})
+                                     frm.Show()
+                                     Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
+                                     cls.AgregarLinea(Nothing, unidad.Producto, Nothing, 1, Nothing, New npProductoExistencia With {.cantidad = 1})
+                                     Llamar(frm, "ActualizarSource")
+                                     frm.dgvLineas.CurrentCell = frm.dgvLineas.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing).Cells("colDescripcion")
+                                     ElegirUnidad(unidad)
+                                     Dialogos.Durante(Sub() Llamar(frm, "btnProductoStk_Click", frm.btnProductoStk, EventArgs.Empty))
+                                     Assert.Equal(unidad.id, cls.Orden.lst_OrdenProducto_stk.Single.producto_stk_id)
                                  End Using
                              End Sub)
     End Sub
