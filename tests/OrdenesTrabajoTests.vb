@@ -96,11 +96,11 @@ Public Class OrdenesTrabajoTests
         Return CType(Campo(frm, "bgsOrdenes"), BindingSource).List.Cast(Of orden).ToList
     End Function
 
-    ''' <summary>The general view (or f) shown on the orders of a state link, with the order of that number selected.</summary>
+    ''' <summary>The general view (or f) shown on the orders of a state link (none: as listed), with the order of that number selected.</summary>
     Private Shared Function Vista(nro As String, Optional link As String = "lklIngresada", Optional f As FrmAdmOrdenesTrabajo = Nothing) As FrmAdmOrdenesTrabajo
         f = If(f, New FrmAdmOrdenesTrabajo)
         f.Show()
-        Invocar(f, "lklEstadoOrden_LinkClicked", Hallar(Of LinkLabel)(f, link), Nothing)
+        If link IsNot Nothing Then Invocar(f, "lklEstadoOrden_LinkClicked", Hallar(Of LinkLabel)(f, link), Nothing)
         Dim fila = Filas(f).Single(Function(r) CType(r.DataBoundItem, orden).nro_orden = nro)
         fila.DataGridView.CurrentCell = fila.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
         Return f

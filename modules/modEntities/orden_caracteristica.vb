@@ -5,7 +5,7 @@ Partial Public Class orden_caracteristica
     Public Property orden_id As Integer
     Public Property caracteristica_id As Integer
     Public Property usuario_inicio_id As Integer
-    Public Property inicio As Date
+    Public Property inicio As Date = ClsMain.FechaHora
     Public Property observacion_inicio As String = ""
     Public Property usuario_fin_id As Integer
     Public Property fin As Date = #1/1/1900#

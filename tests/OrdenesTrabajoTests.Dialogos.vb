@@ -1,0 +1,131 @@
+''' <summary>The work-order jobs that open modal dialogs, answered as a user would (Dialogos). Those that save in a transaction of their own get their rows committed first.</summary>
+Partial Public Class OrdenesTrabajoTests
+
+    Private Shared Function Guardado(Of T)(codigo As Func(Of MySqlTransaction, T)) As T
+        Sesion.Abrir().IniciarTrn()
+        Guardado = codigo(ClsVariablesSesion.Instancia.getTrn)
+        ClsVariablesSesion.Instancia.getTrn.Commit()
+    End Function
+
+    ''' <summary>A new active characteristic of the type, committed, with the cached lists read afresh.</summary>
+    Private Shared Function Caracteristica(tipo As String) As caracteristica
+        Caracteristica = New caracteristica With {.descripcion = "OT " & Guid.NewGuid.ToString("N").Substring(0, 8).ToUpper, .tipo = tipo, .activa = True}
+        Dim c = Caracteristica
+        Guardado(Function(trn) c.Insert(Sesion.Conn, trn))
+        ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
+    End Function
+
+    Private Shared Sub Elegir(f As Form, texto As String)
+        Dim l = Dialogos.Controles(Of ListBox)(f).First
+        l.SelectedIndex = l.FindStringExact(texto)
+        Dialogos.Pulsar(f)
+    End Sub
+
+    Private Shared Sub Escribir(texto As String)
+        Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(d) Dialogos.Escribir(d, texto))
+    End Sub
+
+    <Fact>
+    Public Sub SuspenderLaOrdenLaMarcaConSuMotivoYDeshacerlaLaLevanta()
+        Dim car = Caracteristica("SUSPENSION ORDEN")
+        Dim o = Guardado(Function(trn) OrdenNueva(trn).Orden)
+        Dim f = Vista(o.nro_orden)
+        Try
+            Invocar(f, "cmsOrdenes_Opening", Nothing, New ComponentModel.CancelEventArgs)
+            Dialogos.Mensaje(DialogResult.Yes)
+            Dialogos.Responder(Of modEntidad.FrmCaracteristica)(Sub(d) Elegir(d, car.descripcion))
+            Escribir("No trajo la garantía")
+            Dialogos.Responder(Of modComunicacion.FrmComunicacion)(Sub(d) Dialogos.Pulsar(d))
+            Dialogos.Mensaje()
+            Dialogos.Durante(Sub() Invocar(f, "btnAnularOrden_Click", Campo(f, "btnAnularOrden"), EventArgs.Empty))
+            Assert.True(Cargar(o.id).anulado)
+            ' Deshacer Suspensión de Servicio, as the menu then reads.
+            Vista(o.nro_orden, Nothing, f)
+            Invocar(f, "cmsOrdenes_Opening", Nothing, New ComponentModel.CancelEventArgs)
+            Dialogos.Mensaje(DialogResult.Yes)
+            Escribir("La trajo")
+            Dialogos.Responder(Of modComunicacion.FrmComunicacion)(Sub(d) Dialogos.Pulsar(d))
+            Dialogos.Mensaje()
+            Dialogos.Durante(Sub() Invocar(f, "btnAnularOrden_Click", Campo(f, "btnAnularOrden"), EventArgs.Empty))
+        Finally
+            f.Close()
+        End Try
+        o = Cargar(o.id)
+        Assert.False(o.anulado)
+        Dim oc = o.lst_OrdenCaracteristica.Single(Function(x) x.caracteristica_id = car.id)
+        Assert.Equal({"No trajo la garantía", "La trajo"}, {oc.observacion_inicio, oc.observacion_fin})
+        Assert.Contains("SE HA SUSPENDIDO EL SERVICIO.", o.observaciones)
+    End Sub
+
+    ''' <summary>The order's menu opened on its row (reading it afresh), then the submenu.</summary>
+    Private Shared Sub Abrir(f As FrmAdmOrdenesTrabajo, nro As String, submenu As String)
+        Invocar(Vista(nro, Nothing, f), "cmsOrdenes_Opening", Nothing, New ComponentModel.CancelEventArgs)
+        Invocar(f, submenu & "_DropDownOpening", Campo(f, submenu), EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub ElEstadoPendienteLaSituacionLaSugerenciaYElControlSeAbrenYSeCierran()
+        Dim menus = {("ESTADO ORDEN PENDIENTE", "btnOrdNuevoPendiente_Click", "btnOrdSuspension", "Finalizar: "), ("SITUACION ORDEN", "btnOrdNuevaSituacion_Click", "btnOrdSituacion", "Finalizar: "),
+                     ("SUGERENCIA ORDEN", "btnOrdNuevaSugerencia_Click", "btnOrdSugerencia", "Quitar: "), ("CONTROL DE CALIDAD ORDEN", Nothing, "btnOrdControlCalidad", "Finalizar: ")}
+        Dim cars = menus.Select(Function(m) Caracteristica(m.Item1)).ToList
+        ' The quality check is opened elsewhere: the order comes with it.
+        Dim o = Guardado(Function(trn)
+                             Dim x = OrdenNueva(trn).Orden
+                             Call New orden_caracteristica With {.orden_id = x.id, .caracteristica_id = cars(3).id, .inicio = ClsMain.FechaHora, .observacion_inicio = "Abre"}.Insert(Sesion.Conn, trn)
+                             Return x
+                         End Function)
+        Dim f = Vista(o.nro_orden)
+        Try
+            For i = 0 To 3
+                Dim m = menus(i), car = cars(i)
+                Dim mnu = CType(Campo(f, m.Item3), ToolStripMenuItem)
+                Dim item = Function(texto As String) mnu.DropDownItems.OfType(Of ToolStripMenuItem).Single(Function(x) x.Text = texto & car.descripcion)
+                Abrir(f, o.nro_orden, m.Item3)
+                If m.Item2 IsNot Nothing Then
+                    Dialogos.Responder(Of modEntidad.FrmCaracteristica)(Sub(d) Elegir(d, car.descripcion))
+                    Escribir("Abre")
+                    Dialogos.Mensaje()
+                    Dialogos.Durante(Sub() Invocar(f, m.Item2, Nothing, EventArgs.Empty))
+                    Abrir(f, o.nro_orden, m.Item3)
+                End If
+                If m.Item4 = "Quitar: " Then
+                    Escribir("Cambia")
+                    Dialogos.Mensaje()
+                    Dialogos.Durante(Sub() item("Modificar: ").PerformClick())
+                    Abrir(f, o.nro_orden, m.Item3)
+                End If
+                Escribir("Cierra")
+                Dialogos.Mensaje()
+                Dialogos.Durante(Sub() item(m.Item4).PerformClick())
+            Next
+        Finally
+            f.Close()
+        End Try
+        Dim ocs = Cargar(o.id).lst_OrdenCaracteristica
+        Assert.Equal(4, ocs.Count)
+        For Each oc In ocs
+            Assert.Equal({If(oc.caracteristica_id = cars(2).id, "Cambia", "Abre"), "Cierra"}, {oc.observacion_inicio, oc.observacion_fin})
+            Assert.Equal(Sesion.Abrir().Usuario.id, oc.usuario_fin_id)
+            Assert.Equal(Date.Today, oc.inicio.Date)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub DeshacerElEstadoBorraSuLineaYLaOrdenVuelveAlAnterior()
+        Dim o = Guardado(Function(trn) Pasar(OrdenNueva(trn).Orden.id, "EN LOGISTICA"))
+        Dim f = Vista(o.nro_orden, "lklLogistica")
+        Try
+            Dialogos.Mensaje(DialogResult.Yes)
+            Dialogos.Responder(Of modComunicacion.FrmComunicacion)(Sub(d) Dialogos.Pulsar(d))
+            Dialogos.Mensaje()
+            Dialogos.Durante(Sub() Invocar(f, "btnDeshacerLista_Click", Campo(f, "btnDeshacerEstado"), EventArgs.Empty))
+        Finally
+            f.Close()
+        End Try
+        o = Cargar(o.id)
+        Assert.Equal("INGRESADA", o.v_Estado)
+        Assert.Single(o.lst_OrdenLinea)
+    End Sub
+
+End Class
