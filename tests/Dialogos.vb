@@ -13,9 +13,18 @@ Public Module Dialogos
         pendientes.Enqueue(New KeyValuePair(Of Type, Action(Of Form))(GetType(F), Sub(x) accion(CType(x, F))))
     End Sub
 
-    Public Sub Mensaje(Optional respuesta As DialogResult = DialogResult.OK)
-        pendientes.Enqueue(New KeyValuePair(Of Type, Action(Of Form))(TipoMensaje, Sub(x) x.DialogResult = respuesta))
+    ''' <summary>Answers the next MessageBox, failing where its text does not hold texto.</summary>
+    Public Sub Mensaje(Optional respuesta As DialogResult = DialogResult.OK, Optional texto As String = "")
+        pendientes.Enqueue(New KeyValuePair(Of Type, Action(Of Form))(TipoMensaje, Sub(x)
+                                                                                      If Not Dialogos.Texto(x).Contains(texto) Then Throw New Exception("el mensaje dice: " & Dialogos.Texto(x))
+                                                                                      x.DialogResult = respuesta
+                                                                                  End Sub))
     End Sub
+
+    ''' <summary>A MessageBox's text, or the texts of a dialog's controls.</summary>
+    Public Function Texto(f As Form) As String
+        Return If(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f), String.Join(" ", Controles(Of Control)(f).Select(Function(c) c.Text)))
+    End Function
 
     Public Sub Durante(llamada As Action)
         fallas.Clear()
@@ -23,6 +32,8 @@ Public Module Dialogos
         AddHandler Application.Idle, AddressOf EnReposo
         Try
             llamada()
+        Catch ex As Exception
+            fallas.Add(ex.Message)
         Finally
             RemoveHandler Application.Idle, AddressOf EnReposo
             fallas.AddRange(pendientes.Select(Function(p) "no se abrió " & p.Key.Name))
@@ -36,7 +47,7 @@ Public Module Dialogos
         Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
         If f Is Nothing OrElse f.DialogResult <> DialogResult.None Then Return
         If respondidos.Contains(f) OrElse pendientes.Count = 0 OrElse Not pendientes.Peek.Key.IsInstanceOfType(f) Then
-            fallas.Add("no se esperaba " & f.GetType.Name & " """ & f.Text & """ " & If(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(f), String.Join(" ", Controles(Of Control)(f).Select(Function(c) c.Text))))
+            fallas.Add("no se esperaba " & f.GetType.Name & " """ & f.Text & """ " & Texto(f))
             f.DialogResult = DialogResult.Cancel
             Return
         End If

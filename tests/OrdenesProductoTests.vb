@@ -854,7 +854,7 @@ Public Class OrdenesProductoTests
             Dialogos.Responder(Of modEntidad.FrmCaracteristica)(Sub(f) Elegir(f, car.descripcion))
             Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Escribir(f, "No vuelve"))
             Dialogos.Responder(Of modComunicacion.FrmComunicacion)(Sub(f) Dialogos.Pulsar(f))
-            Dialogos.Mensaje()
+            Dialogos.Mensaje(texto:="suspendido")
             ' As Anular calls it once the user confirms and holds the authorisation.
             Dialogos.Durante(Sub() Assert.True(lcls.AnularOrden(True, "ORDEN.ANULADA", False)))
         Finally
