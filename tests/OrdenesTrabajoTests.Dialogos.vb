@@ -128,4 +128,78 @@ Partial Public Class OrdenesTrabajoTests
         Assert.Single(o.lst_OrdenLinea)
     End Sub
 
+    <Fact>
+    Public Sub LaTareaYElDialogoNuevosQuedanEnLaComunicacionDeLaOrden()
+        Dim o = Guardado(Function(trn) OrdenNueva(trn).Orden)
+        Dim f = Vista(o.nro_orden)
+        Try
+            Invocar(f, "cmsOrdenes_Opening", Nothing, New ComponentModel.CancelEventArgs)
+            Dialogos.Responder(Of modComunicacion.FrmTarea)(Sub(d) Dialogos.Escribir(d, "Llamar para presupuestar"))
+            Dialogos.Durante(Sub() Invocar(f, "btnTareaCliente_Click", Nothing, EventArgs.Empty))
+            Invocar(Vista(o.nro_orden, Nothing, f), "cmsOrdenes_Opening", Nothing, New ComponentModel.CancelEventArgs)
+            Dialogos.Responder(Of modComunicacion.FrmComunicacion)(Sub(d) Dialogos.Escribir(d, "Pidió que lo llamen"))
+            Dialogos.Durante(Sub() Invocar(f, "btnComClienteOrden_Click", Nothing, EventArgs.Empty))
+        Finally
+            f.Close()
+        End Try
+        o = Cargar(o.id)
+        Dim tar = o.lst_OrdenLinea.Last.Comunicacion_Linea.lst_Tarea.Single
+        Assert.Equal("Llamar para presupuestar", tar.descripcion)
+        Assert.Equal(tarea_categoria.getTareaCategoriaId("COMPROMISO CON CLIENTE", "ORDEN DE TRABAJO"), tar.tarea_categoria_id)
+        Assert.Single(EntidadBase.Lista(Of comunicacion_linea)("WHERE t.comunicacion_id = @p0 AND t.observaciones = @p1", Sesion.Conn, o.v_Comunicacion.id, "Pidió que lo llamen"))
+    End Sub
+
+    <Fact>
+    Public Sub DeStockAgregaLaUnidadElegidaALaOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim ps = Unidad(trn, o.v_Deposito)
+                                 Dim frm As New FrmOrden(o, False)
+                                 frm.Show()
+                                 Dialogos.Responder(Of modStock.DlgProducto_Stk)(Sub(d)
+                                                                                     ' The code typed, then Enter.
+                                                                                     Dialogos.Controles(Of TextBox)(d).Single.Text = ps.cod_bar
+                                                                                     Invocar(d, "Buscar")
+                                                                                     Dim g = Dialogos.Controles(Of DataGridView)(d).Single
+                                                                                     g.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, modStock.FilaExistencia).Codigo = ps.cod_bar).Selected = True
+                                                                                     Dialogos.Pulsar(d)
+                                                                                 End Sub)
+                                 Dialogos.Durante(Sub() Invocar(frm, "btnProductoDeStock_Click", Nothing, EventArgs.Empty))
+                                 Assert.Equal(2, Hallar(Of DataGridView)(frm, "dgvProdOrden").Rows.Count)
+                                 CType(Campo(frm, "Cls"), ClsServicios).PersistirOrden(False, Date.MinValue)
+                                 frm.Close()
+                                 Assert.Contains(Cargar(o.id).lst_OrdenProducto_stk, Function(x) x.producto_stk_id = ps.id AndAlso x.tipo = "PRODUCTO_STK")
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElTrabajoElegidoSeAgregaConSusFornituras()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Parametro("LISTA PRECIO DEFECTO", "1", trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim t As New trabajo With {.trabajo = "Pulido " & Guid.NewGuid.ToString("N").Substring(0, 8)}
+                                 t.Insert(Sesion.Conn, trn)
+                                 Dim tp As New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .costo = 30, .utilidad = 100}
+                                 tp.Insert(Sesion.Conn, trn)
+                                 Dim forn As New fornitura With {.descripcion = "Pasta OT", .precio = 4}
+                                 forn.Insert(Sesion.Conn, trn)
+                                 Call New trabajo_fornitura With {.trabajo_precio_id = tp.id, .fornitura_id = forn.id}.Insert(Sesion.Conn, trn)
+                                 Dim frm As New FrmOrden(o, False)
+                                 frm.Show()
+                                 Dialogos.Responder(Of DlgTrabajos)(Sub(d)
+                                                                        d.txtTrabBus.Text = t.trabajo
+                                                                        d.btnBuscar.PerformClick()
+                                                                        d.dgvTrabajoPrecio.Rows(0).Selected = True
+                                                                        d.btnAceptar.PerformClick()
+                                                                    End Sub)
+                                 Dialogos.Durante(Sub() Invocar(frm, "btnBuscarTrab_Click", Nothing, EventArgs.Empty))
+                                 Assert.Equal(2, Hallar(Of DataGridView)(frm, "dgvTrabajosOrden").Rows.Count)
+                                 CType(Campo(frm, "Cls"), ClsServicios).PersistirOrden(False, Date.MinValue)
+                                 frm.Close()
+                                 o = Cargar(o.id)
+                                 Assert.Equal(60D, o.lst_OrdenTrabajo.Single(Function(x) x.trabajo_precio_id = tp.id).precio_pactado)
+                                 Assert.Equal(forn.id, o.lst_OrdenFornitura.Single.fornitura_id)
+                             End Sub)
+    End Sub
+
 End Class
