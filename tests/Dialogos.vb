@@ -20,6 +20,8 @@ Public Module Dialogos
     Public Sub Durante(llamada As Action)
         fallas.Clear()
         respondidos.Clear()
+        ' Messages earlier screens left queued would otherwise end the first modal loop at once.
+        Application.DoEvents()
         AddHandler Application.Idle, AddressOf EnReposo
         Try
             llamada()

@@ -202,4 +202,103 @@ Partial Public Class OrdenesTrabajoTests
                              End Sub)
     End Sub
 
+    ''' <summary>The row of the FrmOrden grid selected, as a click does.</summary>
+    Private Shared Sub Fila(frm As FrmOrden, grilla As String)
+        Dim g = Hallar(Of DataGridView)(frm, grilla)
+        g.CurrentCell = g.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+    End Sub
+
+    ''' <summary>DlgPromocion answered with a typed percentage (or amount).</summary>
+    Private Shared Sub Promocion(valor As Decimal, Optional importe As Boolean = False)
+        Dialogos.Responder(Of modVentas.DlgPromocion)(Sub(d)
+                                                          Dialogos.Controles(Of RadioButton)(d).Single(Function(r) r.Text = "Importe").Checked = importe
+                                                          Dialogos.Controles(Of NumericUpDown)(d).Single.Value = valor
+                                                          Dialogos.Pulsar(d)
+                                                      End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElMaterialAgregadoSeModificaYLlevaSuDescuento()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim mat As New material With {.material = "Plata OT " & Guid.NewGuid.ToString("N").Substring(0, 6), .tipo = "METAL", .aplica_a = "ORDEN TRABAJO", .precio = 100}
+                                 mat.Insert(Sesion.Conn, trn)
+                                 Call New material_utilidad With {.material_id = mat.id, .cantidad_desde = 0, .utilidad = 2}.Insert(Sesion.Conn, trn)
+                                 ClsEnumerados.Instancia.lstMaterial = Nothing
+                                 Dim id = OrdenNueva(trn).Orden.id
+                                 Dim frm As New FrmOrden(Cargar(id), False)
+                                 Try
+                                     frm.Show()
+                                     ' Agregar, then Modificar on its row.
+                                     For Each cant In {"3", "5"}
+                                         Dialogos.Responder(Of DlgOrdenMaterial)(Sub(d)
+                                                                                     Hallar(Of ComboBox)(d, "cbxMateriales").SelectedValue = mat.id
+                                                                                     Hallar(Of ComboBox)(d, "cbxPertenece").Text = "TALLER"
+                                                                                     Hallar(Of TextBox)(d, "txtCantidad").Text = cant
+                                                                                     Dialogos.Pulsar(d)
+                                                                                 End Sub)
+                                         Dialogos.Durante(Sub() Invocar(frm, If(cant = "3", "btnAgregarMateria_Click", "btnModificarMaterial_Click"), Nothing, EventArgs.Empty))
+                                         Fila(frm, "dgvMateriales")
+                                     Next
+                                     Invocar(frm, "cmsMaterial_Opening", Nothing, New ComponentModel.CancelEventArgs)
+                                     Promocion(10)
+                                     Dialogos.Durante(Sub() Invocar(frm, "btnMatDescuento_Click", Nothing, EventArgs.Empty))
+                                     CType(Campo(frm, "Cls"), ClsServicios).PersistirOrden(False, Date.MinValue)
+                                 Finally
+                                     frm.Close()
+                                     ClsEnumerados.Instancia.lstMaterial = Nothing
+                                 End Try
+                                 Dim om = Cargar(id).lst_OrdenMaterial.Single
+                                 Assert.Equal(5D, om.cantidad)
+                                 Assert.Equal(orden_material.CalcularPrecio(mat.v_Precio, 5, 2), om.importe)
+                                 Assert.Equal(om.importe / 10, om.bonificacion)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaFornituraDeStockSeAgregaYLlevaSuDescuento()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim ps = Unidad(trn, o.v_Deposito)
+                                 Dim frm As New FrmOrden(o, False)
+                                 Try
+                                     frm.Show()
+                                     Dialogos.Responder(Of modStock.DlgProducto_Stk)(Sub(d)
+                                                                                         Dialogos.Controles(Of TextBox)(d).Single.Text = ps.cod_bar
+                                                                                         Invocar(d, "Buscar")
+                                                                                         Dialogos.Pulsar(d)
+                                                                                     End Sub)
+                                     Dialogos.Durante(Sub() Invocar(frm, "btnFornituras_Click", Nothing, EventArgs.Empty))
+                                     Fila(frm, "dgvFornituras")
+                                     Invocar(frm, "cmsFornituras_Opening", Nothing, New ComponentModel.CancelEventArgs)
+                                     Promocion(5, True)
+                                     Dialogos.Durante(Sub() Invocar(frm, "btnForDescuento_Click", Nothing, EventArgs.Empty))
+                                     CType(Campo(frm, "Cls"), ClsServicios).PersistirOrden(False, Date.MinValue)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                                 Dim forn = Cargar(o.id).lst_OrdenProducto_stk.Single(Function(x) x.tipo = "FORNITURA")
+                                 Assert.Equal(ps.id, forn.producto_stk_id)
+                                 Assert.Equal(5D, forn.bonificacion)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QuitarElProductoLoSacaDeLaOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim frm As New FrmOrden(o, False)
+                                 Try
+                                     frm.Show()
+                                     Fila(frm, "dgvProdOrden")
+                                     Dialogos.Mensaje(DialogResult.Yes)
+                                     Dialogos.Durante(Sub() Invocar(frm, "btnEliminarProd_Click", Nothing, EventArgs.Empty))
+                                     Assert.Equal(0, Hallar(Of DataGridView)(frm, "dgvProdOrden").Rows.Count)
+                                     CType(Campo(frm, "Cls"), ClsServicios).PersistirOrden(False, Date.MinValue)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                                 Assert.Empty(Cargar(o.id).lst_OrdenProducto_stk)
+                             End Sub)
+    End Sub
+
 End Class
