@@ -301,4 +301,59 @@ Partial Public Class OrdenesTrabajoTests
                              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ElProductoNuevoDelClienteSeAgregaALaOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim r As New rubro With {.descripcion = "Relojes OT " & Guid.NewGuid.ToString("N").Substring(0, 6)}
+                                 r.Insert(Sesion.Conn, trn)
+                                 Dim frm As New FrmOrden(o, False)
+                                 Try
+                                     frm.Show()
+                                     Dialogos.Responder(Of modStock.FrmProducto)(Sub(d)
+                                                                                    Dim cajas = Dialogos.Controles(Of TextBox)(d)
+                                                                                    cajas(1).Text = "Cronógrafo del cliente"
+                                                                                    Dim c = Dialogos.Controles(Of ComboBox)(d).Single
+                                                                                    c.SelectedItem = c.Items.Cast(Of rubro).Single(Function(x) x.id = r.id)
+                                                                                    Dialogos.Pulsar(d)
+                                                                                End Sub)
+                                     Dialogos.Durante(Sub() Invocar(frm, "btnProdCliente_Click", Nothing, EventArgs.Empty))
+                                     Assert.Equal(2, Hallar(Of DataGridView)(frm, "dgvProdOrden").Rows.Count)
+                                     CType(Campo(frm, "Cls"), ClsServicios).PersistirOrden(False, Date.MinValue)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                                 Dim nuevo = Cargar(o.id).lst_OrdenProducto_stk.Single(Function(x) x.Producto_stk.Producto.descripcion = "Cronógrafo del cliente")
+                                 Assert.Equal(r.id, nuevo.Producto_stk.Producto.rubro_id)
+                                 Assert.True(nuevo.Producto_stk.Producto.externo)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElProductoAnteriorQueRetornaTraeLosTrabajosDeSuOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 ' The earlier order, delivered: its item left with the customer.
+                                 Dim previa = Pasar(OrdenNueva(trn).Orden.id, "ENTREGADA")
+                                 Dim ps = previa.lst_OrdenProducto_stk.Single.Producto_stk
+                                 Dim frm As New FrmOrden(previa.Cliente)
+                                 Try
+                                     frm.Show()
+                                     Dialogos.Responder(Of DlgHistorialProdCliente)(Sub(d)
+                                                                                        d.dgvProdOrdenes.Rows.Cast(Of DataGridViewRow).Single(Function(x) CType(x.DataBoundItem, orden_producto_stk).orden_id = previa.id).Selected = True
+                                                                                        Dialogos.Pulsar(d)
+                                                                                    End Sub)
+                                     Dialogos.Mensaje(DialogResult.Yes, "RETORNO")
+                                     Dialogos.Durante(Sub() Invocar(frm, "btnAnteriores_Click", Nothing, EventArgs.Empty))
+                                     Dim cls = CType(Campo(frm, "Cls"), ClsServicios)
+                                     Dim ops = cls.Orden.lst_OrdenProducto_stk.Single
+                                     Assert.Equal(ps.id, ops.producto_stk_id)
+                                     Assert.Equal(CStr(previa.id), ops.getAdicional(orden_producto_stk.vNombreAdicOrdenRelacionada))
+                                     Assert.Equal(previa.lst_OrdenTrabajo.Single.trabajo_precio_id, cls.Orden.lst_OrdenTrabajo.Single.trabajo_precio_id)
+                                     Assert.Contains("RETORNO", Hallar(Of CheckedListBox)(frm, "clbCaracteristicas").CheckedItems.Cast(Of Object).Select(Function(x) CStr(x)))
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
 End Class
