@@ -72,6 +72,13 @@ Public Module Dialogos
         Controles(Of Button)(f).First(Function(b) b.Text.StartsWith(texto)).PerformClick()
     End Sub
 
+    ''' <summary>Selects the item of the dialog's first list whose text is texto and accepts it.</summary>
+    Public Sub Elegir(f As Form, texto As String)
+        Dim l = Controles(Of ListBox)(f).First
+        l.SelectedIndex = l.FindStringExact(texto)
+        Pulsar(f)
+    End Sub
+
     ''' <summary>Types the text into the dialog's first text box and accepts it.</summary>
     Public Sub Escribir(f As Form, texto As String)
         Controles(Of TextBox)(f).First.Text = texto

@@ -788,12 +788,6 @@ Public Class OrdenesProductoTests
         ClsVariablesSesion.Instancia.getTrn.Commit()
     End Function
 
-    Private Shared Sub Elegir(f As Form, texto As String)
-        Dim l = Dialogos.Controles(Of ListBox)(f).First
-        l.SelectedIndex = l.FindStringExact(texto)
-        Dialogos.Pulsar(f)
-    End Sub
-
     <Fact>
     Public Sub UnaAdvertenciaSeAbreYSeCierraConSuMotivo()
         Dim car As New caracteristica With {.descripcion = "Revisar " & Guid.NewGuid.ToString("N").Substring(0, 6), .tipo = "ADVERTENCIA ORDEN"}

@@ -16,12 +16,6 @@ Partial Public Class OrdenesTrabajoTests
         ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
     End Function
 
-    Private Shared Sub Elegir(f As Form, texto As String)
-        Dim l = Dialogos.Controles(Of ListBox)(f).First
-        l.SelectedIndex = l.FindStringExact(texto)
-        Dialogos.Pulsar(f)
-    End Sub
-
     Private Shared Sub Escribir(texto As String)
         Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(d) Dialogos.Escribir(d, texto))
     End Sub
