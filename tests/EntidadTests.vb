@@ -3,22 +3,6 @@ Imports System.Net.Sockets
 
 Public Class EntidadTests
 
-    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction)
-        Using cmd As New MySqlCommand("INSERT INTO parametro (nombre, valor) VALUES (@n, @v) ON DUPLICATE KEY UPDATE valor = @v", Sesion.Conn, trn)
-            cmd.Parameters.AddWithValue("@n", nombre)
-            cmd.Parameters.AddWithValue("@v", valor)
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
-    Private Shared Function PuertoLibre() As Integer
-        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim p = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Return p
-    End Function
-
     Private Shared Function Temporal() As String
         Return Path.Combine(Path.GetTempPath(), "modServicios_test_" & Guid.NewGuid.ToString("N"))
     End Function
@@ -27,8 +11,8 @@ Public Class EntidadTests
     Public Sub EnviarPlantillaDejaElMailDelClienteEnLaCarpeta()
         Dim carpeta = Temporal()
         Sesion.EnTransaccion(Sub(trn)
-                                 Parametro("CARPETA MAIL SALIENTE", carpeta, trn)
-                                 Parametro("SERVIDOR SMTP", "", trn)
+                                 FijarParametro("CARPETA MAIL SALIENTE", carpeta, trn)
+                                 FijarParametro("SERVIDOR SMTP", "", trn)
                                  Dim cat As New salutacion_categoria With {.descripcion = "Presupuestos", .adicionales = "tipo=PRESUPUESTO"}
                                  cat.Insert(Sesion.Conn, trn)
                                  Dim sal As New salutacion With {.asunto = "Su presupuesto", .cuerpo = "Hola {nombre} {apellido}, le enviamos su presupuesto.", .salutacion_categoria_id = cat.id}
@@ -67,7 +51,7 @@ Public Class EntidadTests
         gw.Iniciar()
         Try
             Sesion.EnTransaccion(Sub(trn)
-                                     Parametro("URL SMS ZENTANIX", "http://127.0.0.1:" & puerto & "/", trn)
+                                     FijarParametro("URL SMS ZENTANIX", "http://127.0.0.1:" & puerto & "/", trn)
                                      Dim ok As Object = Newtonsoft.Json.JsonConvert.DeserializeObject(modWebServices.sms_zentanix.EnviarMensaje("3415551234", "Su orden está lista", "3", "100"))
                                      Assert.Equal("202", CStr(ok("error_code")))
                                      Assert.Contains("Su orden está lista", File.ReadAllText(registro))
@@ -87,8 +71,8 @@ Public Class EntidadTests
         ws.Iniciar()
         Try
             Sesion.EnTransaccion(Sub(trn)
-                                     Parametro("USA WEBSERVICE FOTOS", "1", trn)
-                                     Parametro("URL WEBSERVICE FOTOS", "http://127.0.0.1:" & puerto & "/", trn)
+                                     FijarParametro("USA WEBSERVICE FOTOS", "1", trn)
+                                     FijarParametro("URL WEBSERVICE FOTOS", "http://127.0.0.1:" & puerto & "/", trn)
                                      Dim bytes = Text.Encoding.ASCII.GetBytes("%PDF-1.4 comprobante de prueba")
                                      Dim f As New foto With {.foto = bytes, .observacion = "OT 1", .EstadoFila = "N"}
                                      Assert.True(New modImagenes.ClsImagenFoto().PersistirFotos(New List(Of foto) From {f}))

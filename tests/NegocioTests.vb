@@ -99,12 +99,6 @@ Public Class NegocioTests
         Assert.Equal(0, unidad.id)
     End Sub
 
-    Private Shared Function Cargar(id As Integer) As orden
-        Dim o As New orden
-        o.FillByorden(id, Sesion.Conn)
-        Return o
-    End Function
-
     ''' <summary>
     ''' The body CambiarEstadoOrdenes runs for each order, on the caller's transaction (the method
     ''' itself owns its transaction and ends in a message box).
@@ -282,19 +276,11 @@ Public Class NegocioTests
     End Sub
 
 
-    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction)
-        Using cmd As New MySqlCommand("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES (@n, @v, 0) ON DUPLICATE KEY UPDATE valor = @v", Sesion.Conn, trn)
-            cmd.Parameters.AddWithValue("@n", nombre)
-            cmd.Parameters.AddWithValue("@v", valor)
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     <Fact>
     Public Sub PersistirTrabajoCopiaUnPrecioNuevoATodasLasListasActivas()
         Try
             Sesion.EnTransaccion(Sub(trn)
-                                     Parametro("LISTA PRECIO DEFECTO", "1", trn)
+                                     FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
                                      Dim mayorista As New lista_precio With {.nombre = "MAYORISTA NEGOCIO"}
                                      mayorista.Insert(Sesion.Conn, trn)
                                      Dim retirada As New lista_precio With {.nombre = "RETIRADA NEGOCIO", .baja = ClsMain.FechaHora.AddDays(-1)}

@@ -20,21 +20,6 @@ Public Class OrdenesProductoTests
         obj.GetType.GetMethod(nombre, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(obj, args)
     End Sub
 
-    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction, Optional sucursalId As Integer = 0)
-        Using cmd As New MySqlCommand("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES (@n, @v, @s) ON DUPLICATE KEY UPDATE valor = @v", Sesion.Conn, trn)
-            cmd.Parameters.AddWithValue("@n", nombre)
-            cmd.Parameters.AddWithValue("@v", valor)
-            cmd.Parameters.AddWithValue("@s", sucursalId)
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
-    Private Shared Function Cargar(id As Integer) As orden
-        Dim o As New orden
-        o.FillByorden(id, Sesion.Conn)
-        Return o
-    End Function
-
     ''' <summary>A sales deposit of the sucursal (the order deposit comes with the schema).</summary>
     Private Shared Function DepositoVenta(trn As MySqlTransaction) As deposito
         Dim sector As New sector With {.descripcion = "Ventas", .sucursal_id = Suc(), .tipo = "VENTA"}
@@ -99,13 +84,6 @@ Public Class OrdenesProductoTests
         Return frm
     End Function
 
-
-    Private Shared Function PuertoLibre() As Integer
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        PuertoLibre = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-    End Function
 
     ''' <summary>The text of a report as the stand-in renderer writes it into the PDF.</summary>
     Private Shared Function TextoPdf(rpt As Telerik.Reporting.Report) As String
@@ -209,9 +187,9 @@ Public Class OrdenesProductoTests
         gw.Iniciar()
         Try
             Sesion.EnTransaccion(Sub(trn)
-                                     Parametro("URL SMS ZENTANIX", "http://127.0.0.1:" & puerto & "/", trn)
-                                     Parametro("CARPETA MAIL SALIENTE", carpeta, trn)
-                                     Parametro("SERVIDOR SMTP", "", trn)
+                                     FijarParametro("URL SMS ZENTANIX", "http://127.0.0.1:" & puerto & "/", trn)
+                                     FijarParametro("CARPETA MAIL SALIENTE", carpeta, trn)
+                                     FijarParametro("SERVIDOR SMTP", "", trn)
                                      Dim cat As New salutacion_categoria With {.descripcion = "OT supervisada", .adicionales = "tipo=ORDEN DE TRABAJO SUPERVISADA"}
                                      cat.Insert(Sesion.Conn, trn)
                                      Call New salutacion With {.asunto = "Su orden", .cuerpo = "Hola {nombre}, su equipo esta listo.", .salutacion_categoria_id = cat.id}.Insert(Sesion.Conn, trn)
@@ -247,7 +225,7 @@ Public Class OrdenesProductoTests
                                  Dim o = Cargar(NuevaOrden(trn).Orden.id)
                                  Dim frm = Lista(o)
                                  Try
-                                     Parametro("USA WEBSERVICE FOTOS", "0", trn)
+                                     FijarParametro("USA WEBSERVICE FOTOS", "0", trn)
                                      Llamar(frm, "btnImprimirOrden_Click", Privado(Of ToolStripMenuItem)(frm, "_btnImprimirOrden"), EventArgs.Empty)
                                      Dim visor = Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last
                                      Dim texto = TextoPdf(visor.ReportViewer1.Report)
@@ -280,8 +258,8 @@ Public Class OrdenesProductoTests
         Dim cli As New cliente With {.nombre = "Ada", .apellido = "Comprobante", .email = "ada@example.com"}
         cli.Insert(Sesion.Conn, trn)
         Dim o = NuevaOrden(trn, cli:=cli).Orden
-        Parametro("USA WEBSERVICE FOTOS", "1", trn)
-        Parametro("URL WEBSERVICE FOTOS", "http://127.0.0.1:" & puerto & "/", trn)
+        FijarParametro("USA WEBSERVICE FOTOS", "1", trn)
+        FijarParametro("URL WEBSERVICE FOTOS", "http://127.0.0.1:" & puerto & "/", trn)
         trn.Commit()
         ws.Iniciar()
         Dim frm = Lista(Cargar(o.id))
@@ -291,8 +269,8 @@ Public Class OrdenesProductoTests
             Dim pdf = CType(GetType(ClsServicios).GetMethod("SubirPDFOrden", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cop, Nothing), foto)
             Assert.True(pdf.id > 0)
             Sesion.EnTransaccion(Sub(t)
-                                     Parametro("CARPETA MAIL SALIENTE", carpeta, t)
-                                     Parametro("SERVIDOR SMTP", "", t)
+                                     FijarParametro("CARPETA MAIL SALIENTE", carpeta, t)
+                                     FijarParametro("SERVIDOR SMTP", "", t)
                                      Dim cat As New salutacion_categoria With {.descripcion = "OT", .adicionales = "tipo=ORDEN DE TRABAJO"}
                                      cat.Insert(Sesion.Conn, t)
                                      Call New salutacion With {.asunto = "Su orden", .cuerpo = "Hola {nombre}.", .salutacion_categoria_id = cat.id}.Insert(Sesion.Conn, t)
@@ -312,7 +290,7 @@ Public Class OrdenesProductoTests
             frm.Close()
             ws.Detener()
             Sesion.Abrir().IniciarTrn()
-            Parametro("USA WEBSERVICE FOTOS", "0", ClsVariablesSesion.Instancia.getTrn)
+            FijarParametro("USA WEBSERVICE FOTOS", "0", ClsVariablesSesion.Instancia.getTrn)
             ClsVariablesSesion.Instancia.getTrn.Commit()
         End Try
     End Sub
@@ -553,7 +531,7 @@ Public Class OrdenesProductoTests
     <Fact>
     Public Sub UnaFotoAgregadaAlModificarLaOrdenSeVeDesdeLaLista()
         Sesion.EnTransaccion(Sub(trn)
-                                 Parametro("USA WEBSERVICE FOTOS", "0", trn)
+                                 FijarParametro("USA WEBSERVICE FOTOS", "0", trn)
                                  Dim id = NuevaOrden(trn).Orden.id
                                  Dim png As New MemoryStream
                                  Call New Bitmap(4, 4).Save(png, Drawing.Imaging.ImageFormat.Png)
@@ -780,13 +758,6 @@ Public Class OrdenesProductoTests
                                  End Try
                              End Sub)
     End Sub
-
-    ''' <summary>Setup committed, as the calls below save in a transaction of their own.</summary>
-    Private Shared Function Guardado(Of T)(codigo As Func(Of MySqlTransaction, T)) As T
-        Sesion.Abrir().IniciarTrn()
-        Guardado = codigo(ClsVariablesSesion.Instancia.getTrn)
-        ClsVariablesSesion.Instancia.getTrn.Commit()
-    End Function
 
     <Fact>
     Public Sub UnaAdvertenciaSeAbreYSeCierraConSuMotivo()

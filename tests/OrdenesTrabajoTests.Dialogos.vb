@@ -1,12 +1,6 @@
 ''' <summary>The work-order jobs that open modal dialogs, answered as a user would (Dialogos). Those that save in a transaction of their own get their rows committed first.</summary>
 Partial Public Class OrdenesTrabajoTests
 
-    Private Shared Function Guardado(Of T)(codigo As Func(Of MySqlTransaction, T)) As T
-        Sesion.Abrir().IniciarTrn()
-        Guardado = codigo(ClsVariablesSesion.Instancia.getTrn)
-        ClsVariablesSesion.Instancia.getTrn.Commit()
-    End Function
-
     ''' <summary>A new active characteristic of the type, committed, with the cached lists read afresh.</summary>
     Private Shared Function Caracteristica(tipo As String) As caracteristica
         Caracteristica = New caracteristica With {.descripcion = "OT " & Guid.NewGuid.ToString("N").Substring(0, 8).ToUpper, .tipo = tipo, .activa = True}
@@ -169,7 +163,7 @@ Partial Public Class OrdenesTrabajoTests
     <Fact>
     Public Sub ElTrabajoElegidoSeAgregaConSusFornituras()
         Sesion.EnTransaccion(Sub(trn)
-                                 Parametro("LISTA PRECIO DEFECTO", "1", trn)
+                                 FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
                                  Dim o = Cargar(OrdenNueva(trn).Orden.id)
                                  Dim t As New trabajo With {.trabajo = "Pulido " & Guid.NewGuid.ToString("N").Substring(0, 8)}
                                  t.Insert(Sesion.Conn, trn)

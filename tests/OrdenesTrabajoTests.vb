@@ -21,22 +21,6 @@ Public Class OrdenesTrabajoTests
         Return CType(frm.Controls.Find(nombre, True).Single, T)
     End Function
 
-    ''' <summary>Sets a parameter (global: sucursal 0), as an administrator does.</summary>
-    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction, Optional sucursalId As Integer = 0)
-        Using cmd As New MySqlCommand("DELETE FROM parametro WHERE nombre = @n AND sucursal_id = @s", Sesion.Conn, trn)
-            cmd.Parameters.AddWithValue("@n", nombre)
-            cmd.Parameters.AddWithValue("@s", sucursalId)
-            cmd.ExecuteNonQuery()
-        End Using
-        Call New parametro With {.nombre = nombre, .valor = valor, .sucursal_id = sucursalId}.Insert(Sesion.Conn, trn)
-    End Sub
-
-    Private Shared Function Cargar(id As Integer) As orden
-        Dim o As New orden
-        o.FillByorden(id, Sesion.Conn)
-        Return o
-    End Function
-
     ''' <summary>A new order of a new client for the client's own item (with one job where conTrabajo), saved as FrmOrden saves it.</summary>
     Private Shared Function OrdenNueva(trn As MySqlTransaction, Optional conTrabajo As Boolean = True) As ClsServicios
         Dim dep As New deposito With {.nombre = "OT " & Guid.NewGuid.ToString("N").Substring(0, 6), .sucursal_id = Suc()}
@@ -276,7 +260,7 @@ Public Class OrdenesTrabajoTests
         Sesion.EnTransaccion(Sub(trn)
                                  Dim rol As New rol With {.nombre = "MECANICO OT"}
                                  rol.Insert(Sesion.Conn, trn)
-                                 Parametro("ROL MECANICO", CStr(rol.id), trn)
+                                 FijarParametro("ROL MECANICO", CStr(rol.id), trn)
                                  Dim mecanico As New usuario With {.login = "m" & Guid.NewGuid.ToString("N").Substring(0, 8), .nombre = "Mario", .apellido = "Mecanico"}
                                  mecanico.Insert(Sesion.Conn, trn)
                                  Call New usuario_rol With {.usuario_id = mecanico.id, .rol_id = rol.id}.Insert(Sesion.Conn, trn)
@@ -332,7 +316,7 @@ Public Class OrdenesTrabajoTests
         Sesion.EnTransaccion(Sub(trn)
                                  Dim cli As New cliente With {.nombre = "Ines", .apellido = "Nueva"}
                                  cli.Insert(Sesion.Conn, trn)
-                                 Parametro("ORDEN_TRABAJO_DIFERENCIA_FECHA_CLIENTE_TALLER", "2", trn)
+                                 FijarParametro("ORDEN_TRABAJO_DIFERENCIA_FECHA_CLIENTE_TALLER", "2", trn)
                                  ' As the customer view's Nueva Orden opens it.
                                  Dim frm As New FrmOrden(cli)
                                  frm.Show()
@@ -809,8 +793,8 @@ Public Class OrdenesTrabajoTests
         Dim carpeta = IO.Path.Combine(IO.Path.GetTempPath, "mailot" & Guid.NewGuid.ToString("N"))
         IO.Directory.CreateDirectory(carpeta)
         Sesion.EnTransaccion(Sub(trn)
-                                 Parametro("CARPETA MAIL SALIENTE", carpeta, trn)
-                                 Parametro("SERVIDOR SMTP", "", trn)
+                                 FijarParametro("CARPETA MAIL SALIENTE", carpeta, trn)
+                                 FijarParametro("SERVIDOR SMTP", "", trn)
                                  Dim cat As New salutacion_categoria With {.descripcion = "OT lista", .adicionales = "tipo=ORDEN DE TRABAJO"}
                                  cat.Insert(Sesion.Conn, trn)
                                  Call New salutacion With {.asunto = "Su orden", .cuerpo = "Hola {nombre}, la orden {nro_orden} esta lista.", .salutacion_categoria_id = cat.id}.Insert(Sesion.Conn, trn)

@@ -87,19 +87,11 @@ Partial Public Class PresupuestosTests
         Return cls
     End Function
 
-    Private Shared Sub Parametro(nombre As String, valor As String, trn As MySqlTransaction)
-        Using cmd As New MySqlCommand("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES (@n, @v, 0) ON DUPLICATE KEY UPDATE valor = @v", Sesion.Conn, trn)
-            cmd.Parameters.AddWithValue("@n", nombre)
-            cmd.Parameters.AddWithValue("@v", valor)
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
     <Fact>
     Public Sub UnTrabajoNuevoConSuVariacionSeGuardaYSeBusca()
         Sesion.EnTransaccion(Sub(trn)
-                                 Parametro("USA CUENTA EN TRABAJOS", "0", trn)
-                                 Parametro("LISTA PRECIO DEFECTO", "1", trn)
+                                 FijarParametro("USA CUENTA EN TRABAJOS", "0", trn)
+                                 FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
                                  Dim rub As New rubro With {.descripcion = Unico("Climatizacion")}
                                  rub.Insert(Sesion.Conn, trn)
                                  Dim nombre = Unico("AIRE SPLIT")
@@ -125,8 +117,8 @@ Partial Public Class PresupuestosTests
     <Fact>
     Public Sub BuscarTrabajosDevuelveLaVariacionElegida()
         Sesion.EnTransaccion(Sub(trn)
-                                 Parametro("USA CUENTA EN TRABAJOS", "0", trn)
-                                 Parametro("LISTA PRECIO DEFECTO", "1", trn)
+                                 FijarParametro("USA CUENTA EN TRABAJOS", "0", trn)
+                                 FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
                                  Dim rub As New rubro With {.descripcion = Unico("Climatizacion")}
                                  rub.Insert(Sesion.Conn, trn)
                                  Dim nombre = Unico("AIRE VENTANA")
@@ -163,8 +155,8 @@ Partial Public Class PresupuestosTests
     <Fact>
     Public Sub AlEliminarUnTrabajoSuPrecioEnUsoSoloSeDaDeBaja()
         Sesion.EnTransaccion(Sub(trn)
-                                 Parametro("USA CUENTA EN TRABAJOS", "0", trn)
-                                 Parametro("LISTA PRECIO DEFECTO", "1", trn)
+                                 FijarParametro("USA CUENTA EN TRABAJOS", "0", trn)
+                                 FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
                                  Dim rub As New rubro With {.descripcion = Unico("Climatizacion")}
                                  rub.Insert(Sesion.Conn, trn)
                                  Dim frm As New FrmTrabajo(ClsVariablesSesion.Instancia)

@@ -28,4 +28,36 @@ Public Module Sesion
         End Try
     End Sub
 
+    ''' <summary>Sets a parameter (of the sucursal given, else of all) on the transaction.</summary>
+    Public Sub FijarParametro(nombre As String, valor As String, trn As MySqlTransaction, Optional sucursalId As Integer = 0)
+        Using cmd As New MySqlCommand("INSERT INTO parametro (nombre, valor, sucursal_id) VALUES (@n, @v, @s) ON DUPLICATE KEY UPDATE valor = @v", Conn, trn)
+            cmd.Parameters.AddWithValue("@n", nombre)
+            cmd.Parameters.AddWithValue("@v", valor)
+            cmd.Parameters.AddWithValue("@s", sucursalId)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>Runs the code in a transaction of the session and commits it (for calls that open their own).</summary>
+    Public Function Guardado(Of T)(codigo As Func(Of MySqlTransaction, T)) As T
+        Abrir().IniciarTrn()
+        Guardado = codigo(ClsVariablesSesion.Instancia.getTrn)
+        ClsVariablesSesion.Instancia.getTrn.Commit()
+    End Function
+
+    ''' <summary>The order as it is stored.</summary>
+    Public Function Cargar(id As Integer) As orden
+        Dim o As New orden
+        o.FillByorden(id, Conn)
+        Return o
+    End Function
+
+    ''' <summary>A TCP port of this machine that nothing listens on.</summary>
+    Public Function PuertoLibre() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        PuertoLibre = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+    End Function
+
 End Module
