@@ -319,7 +319,6 @@ Partial Public Class ClsServicios
                 .usuario_inicio_id = ClsVariablesSesion.Instancia.Usuario.id
                 .observacion_inicio = tag
                 .orden_id = Orden.id
-                .inicio = FechaHora
                 If persistir Then
                     Dim nuevaComunicacion_linea As New comunicacion_linea
                     ' The communication line is filled only when "USA COMUNICACIONES" is on.
