@@ -119,6 +119,24 @@ Public Class OrdenesProductoTests
     End Sub
 
     <Fact>
+    Public Sub F4BuscaUnTextoEnLaLista()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim primera = NuevaOrden(trn).Orden
+                                 Dim segunda = NuevaOrden(trn, cli:=primera.Cliente).Orden
+                                 Dim frm = Lista(Cargar(primera.id))
+                                 Try
+                                     frm.tbcPestanias_KeyDown(frm.tbcPestanias, New KeyEventArgs(Keys.F4))
+                                     Assert.True(frm.GridFinder1.Visible)
+                                     Dialogos.Controles(Of TextBox)(frm.GridFinder1).First.Text = segunda.nro_orden
+                                     Dialogos.Controles(Of Button)(frm.GridFinder1).First.PerformClick()
+                                     Assert.Equal(segunda.id, frm.dgvOTrabajo.CurrentRow.DataBoundItem.id)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub UnaOrdenNuevaGuardaElProductoDelCliente()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = Cargar(NuevaOrden(trn).Orden.id)
@@ -803,7 +821,7 @@ Public Class OrdenesProductoTests
                              End Sub)
     End Sub
 
-    <Fact(Skip:="Fails about one full run in five (AnularOrden returns False) and leaves the session transaction open for the tests after it; cause not found yet.")>
+    <Fact>
     Public Sub AnularLaOrdenLaSuspendeConSuMotivo()
         Dim car As New caracteristica With {.descripcion = "Cliente desiste " & Guid.NewGuid.ToString("N").Substring(0, 6), .tipo = "ORDEN.ANULADA"}
         Dim id = Guardado(Function(trn)
@@ -812,16 +830,16 @@ Public Class OrdenesProductoTests
                           End Function)
         ClsEnumerados.Instancia.lstCaracteristica = Nothing
         ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
-        Dim frm = Lista(Cargar(id))
+        Dim frm = Menu(Lista(Cargar(id)))
         Try
-            Dim lcls = Privado(Of ClsServicios)(frm, "Cls")
-            Assert.Equal(id, lcls.Orden.id)
+            Assert.True(frm.btnAnular.Enabled)
+            Dialogos.Mensaje(DialogResult.Yes, "anular la orden")
             Dialogos.Responder(Of modEntidad.FrmCaracteristica)(Sub(f) Elegir(f, car.descripcion))
             Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Escribir(f, "No vuelve"))
             Dialogos.Responder(Of modComunicacion.FrmComunicacion)(Sub(f) Dialogos.Pulsar(f))
             Dialogos.Mensaje(texto:="suspendido")
-            ' As Anular calls it once the user confirms and holds the authorisation.
-            Dialogos.Durante(Sub() Assert.True(lcls.AnularOrden(True, "ORDEN.ANULADA", False)))
+            Dialogos.Mensaje(texto:="anulado correctamente")
+            Dialogos.Durante(Sub() Llamar(frm, "btnAnular_Click", frm.btnAnular, EventArgs.Empty))
         Finally
             frm.Close()
         End Try
