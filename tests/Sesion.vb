@@ -1,4 +1,5 @@
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+' One collection, run on one thread: the screens' windows belong to the thread that made them, and a later test on another thread could wait on them for ever (Invoke, modal loops).
+<Assembly: CollectionBehavior(CollectionBehavior.CollectionPerAssembly, MaxParallelThreads:=1)>
 
 ''' <summary>
 ''' Opens the program's session once, as the start does (database from MODSERVICIOS_DB where set),
