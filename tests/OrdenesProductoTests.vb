@@ -779,13 +779,8 @@ Public Class OrdenesProductoTests
 
     <Fact>
     Public Sub UnaAdvertenciaSeAbreYSeCierraConSuMotivo()
-        Dim car As New caracteristica With {.descripcion = "Revisar " & Guid.NewGuid.ToString("N").Substring(0, 6), .tipo = "ADVERTENCIA ORDEN"}
-        Dim id = Guardado(Function(trn)
-                              car.Insert(Sesion.Conn, trn)
-                              Return NuevaOrden(trn).Orden.id
-                          End Function)
-        ClsEnumerados.Instancia.lstCaracteristica = Nothing
-        ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
+        Dim car = NuevaCaracteristica("ADVERTENCIA ORDEN")
+        Dim id = Guardado(Function(trn) NuevaOrden(trn).Orden.id)
         Dim frm = Lista(Cargar(id))
         Try
             Dialogos.Responder(Of modEntidad.FrmCaracteristica)(Sub(f) Elegir(f, car.descripcion))
@@ -823,13 +818,8 @@ Public Class OrdenesProductoTests
 
     <Fact>
     Public Sub AnularLaOrdenLaSuspendeConSuMotivo()
-        Dim car As New caracteristica With {.descripcion = "Cliente desiste " & Guid.NewGuid.ToString("N").Substring(0, 6), .tipo = "ORDEN.ANULADA"}
-        Dim id = Guardado(Function(trn)
-                              car.Insert(Sesion.Conn, trn)
-                              Return NuevaOrden(trn).Orden.id
-                          End Function)
-        ClsEnumerados.Instancia.lstCaracteristica = Nothing
-        ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
+        Dim car = NuevaCaracteristica("ORDEN.ANULADA")
+        Dim id = Guardado(Function(trn) NuevaOrden(trn).Orden.id)
         Dim frm = Menu(Lista(Cargar(id)))
         Try
             Assert.True(frm.btnAnular.Enabled)

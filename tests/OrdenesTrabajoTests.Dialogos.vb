@@ -1,22 +1,13 @@
 ''' <summary>The work-order jobs that open modal dialogs, answered as a user would (Dialogos). Those that save in a transaction of their own get their rows committed first.</summary>
 Partial Public Class OrdenesTrabajoTests
 
-    ''' <summary>A new active characteristic of the type, committed, with the cached lists read afresh.</summary>
-    Private Shared Function Caracteristica(tipo As String) As caracteristica
-        Caracteristica = New caracteristica With {.descripcion = "OT " & Guid.NewGuid.ToString("N").Substring(0, 8).ToUpper, .tipo = tipo, .activa = True}
-        Dim c = Caracteristica
-        Guardado(Function(trn) c.Insert(Sesion.Conn, trn))
-        ClsEnumerados.Instancia.lstCaracteristica = Nothing
-        ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
-    End Function
-
     Private Shared Sub Escribir(texto As String)
         Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(d) Dialogos.Escribir(d, texto))
     End Sub
 
     <Fact>
     Public Sub SuspenderLaOrdenLaMarcaConSuMotivoYDeshacerlaLaLevanta()
-        Dim car = Caracteristica("SUSPENSION ORDEN")
+        Dim car = NuevaCaracteristica("SUSPENSION ORDEN")
         Dim o = Guardado(Function(trn) OrdenNueva(trn).Orden)
         Dim f = Vista(o.nro_orden)
         Try
@@ -56,7 +47,7 @@ Partial Public Class OrdenesTrabajoTests
     Public Sub ElEstadoPendienteLaSituacionLaSugerenciaYElControlSeAbrenYSeCierran()
         Dim menus = {("ESTADO ORDEN PENDIENTE", "btnOrdNuevoPendiente_Click", "btnOrdSuspension", "Finalizar: "), ("SITUACION ORDEN", "btnOrdNuevaSituacion_Click", "btnOrdSituacion", "Finalizar: "),
                      ("SUGERENCIA ORDEN", "btnOrdNuevaSugerencia_Click", "btnOrdSugerencia", "Quitar: "), ("CONTROL DE CALIDAD ORDEN", Nothing, "btnOrdControlCalidad", "Finalizar: ")}
-        Dim cars = menus.Select(Function(m) Caracteristica(m.Item1)).ToList
+        Dim cars = menus.Select(Function(m) NuevaCaracteristica(m.Item1)).ToList
         ' The quality check is opened elsewhere: the order comes with it.
         Dim o = Guardado(Function(trn)
                              Dim x = OrdenNueva(trn).Orden

@@ -46,6 +46,15 @@ Public Module Sesion
         ClsVariablesSesion.Instancia.getTrn.Commit()
     End Function
 
+    ''' <summary>A new active characteristic of the type, committed, with the cached lists read afresh.</summary>
+    Public Function NuevaCaracteristica(tipo As String) As caracteristica
+        NuevaCaracteristica = New caracteristica With {.descripcion = "OT " & Guid.NewGuid.ToString("N").Substring(0, 8).ToUpper, .tipo = tipo, .activa = True}
+        Dim c = NuevaCaracteristica
+        Guardado(Function(trn) c.Insert(Sesion.Conn, trn))
+        ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
+    End Function
+
     ''' <summary>The order as it is stored.</summary>
     Public Function Cargar(id As Integer) As orden
         Dim o As New orden
