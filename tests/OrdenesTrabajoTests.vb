@@ -510,9 +510,24 @@ Public Class OrdenesTrabajoTests
                                  dlg.Show()
                                  Dim clb = Hallar(Of CheckedListBox)(dlg, "clbTrabajos")
                                  Assert.Equal(o.lst_OrdenTrabajo.Single.id, CType(clb.CheckedItems.Cast(Of Object).Single, orden_trabajo).id)
+                                 Assert.Equal("Cambio de pila: " & 100D.ToString("N2"), clb.GetItemText(clb.Items(0)))
                                  Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
                                  Assert.Equal(DialogResult.OK, dlg.DialogResult)
                                  Assert.Single(dlg.lst_OrdenTrabajo)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElEnvioListaCadaTrabajoConSuTextoYSuCosto()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim taller As New proveedor With {.razon_social = "Taller Lista", .fnombre = "Taller Lista"}
+                                 taller.Insert(Sesion.Conn, trn)
+                                 ' As the workshop view's lklEnvios opens it.
+                                 Dim frm As New FrmEnvioOrden(Cargar(OrdenRecibidaDelTaller(trn, taller)), taller, "ENVIADA")
+                                 frm.Show()
+                                 Dim envio = Dialogos.Controles(Of Telerik.WinControls.UI.RadListControl)(frm).First(Function(l) l.Name.StartsWith("rlcTrabajosEnvio"))
+                                 Assert.Equal("Cambio de pila: " & 100D.ToString("N2"), envio.Items.Single.Text)
+                                 frm.Close()
                              End Sub)
     End Sub
 

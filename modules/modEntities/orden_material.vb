@@ -84,6 +84,13 @@ Partial Public Class orden_material
         End Get
     End Property
 
+    ''' <summary>The material and its amount, e.g. "Oro 18k: 120.00".</summary>
+    Public ReadOnly Property v_materialImporte As String
+        Get
+            Return v_material & ": " & importe.ToString("N2")
+        End Get
+    End Property
+
     Public ReadOnly Property vSubTotal As Decimal
         Get
             Return importe - bonificacion

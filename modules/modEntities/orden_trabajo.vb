@@ -180,6 +180,13 @@ Partial Public Class orden_trabajo
         End Get
     End Property
 
+    ''' <summary>The job as a shipment lists it: its text and what the workshop charges, e.g. "Cambio de pila: 100.00".</summary>
+    Public ReadOnly Property v_trabajoObservacionCosto As String
+        Get
+            Return v_trabajoObservacion & ": " & vCosto.ToString("N2")
+        End Get
+    End Property
+
     Public ReadOnly Property vCodDescripcion As String
         Get
             Return vCodTrabajo & " - " & vDescripcionOriginal
