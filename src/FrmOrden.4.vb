@@ -292,6 +292,8 @@ Partial Public Class FrmOrden
             Else
                 .Orden_trabajo.EstadoFila = "D"
             End If
+            ' Emptied first: Mono's grid would go back to the old row, past the end of the shorter list.
+            bgsTrabajos.DataSource = Nothing
             bgsTrabajos.DataSource = .Orden.lst_OrdenTrabajo.Where(Function(t) t.EstadoFila <> "D").ToList
             bgsTrabajos.ResetBindings(False)
         End With

@@ -133,6 +133,40 @@ Public Class InventariosTests
     End Sub
 
     <Fact>
+    Public Sub LasPropiedadesAgregadasRenombradasYQuitadasSeGuardanConElRubro()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Using f = MenuPrincipal.Entradas.Single(Function(x) x.Key = "Rubros").Value.Invoke
+                                     f.Show()
+                                     Dim grilla = Dialogos.Controles(Of DataGridView)(f).Single
+                                     Dim arbol = Dialogos.Controles(Of TreeView)(f).Single
+                                     Dim desc = "RUBRO PROP " & Now.Ticks
+                                     ' A name typed into a row's cell, then left.
+                                     Dim escribir = Sub(fila As Integer, nombre As String)
+                                                        grilla.CurrentCell = grilla.Rows(fila).Cells(0)
+                                                        grilla.BeginEdit(True)
+                                                        grilla.EditingControl.Text = nombre
+                                                        grilla.EndEdit()
+                                                    End Sub
+                                     Dialogos.Controles(Of TextBox)(f).First.Text = desc
+                                     For Each nombre In {"Color", "Talle"}
+                                         Dialogos.Pulsar(f, "Agregar propiedad")
+                                         escribir(grilla.Rows.Count - 1, nombre)
+                                     Next
+                                     Dialogos.Mensaje(texto:="guardado")
+                                     Dialogos.Durante(Sub() Dialogos.Pulsar(f, "Guardar"))
+                                     arbol.SelectedNode = arbol.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = desc)
+                                     escribir(0, "Color base")
+                                     grilla.CurrentCell = grilla.Rows(1).Cells(0)
+                                     Dialogos.Pulsar(f, "Quitar propiedad")
+                                     Dialogos.Mensaje(texto:="guardado")
+                                     Dialogos.Durante(Sub() Dialogos.Pulsar(f, "Guardar"))
+                                     Dim id = CType(arbol.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = desc).Tag, rubro).id
+                                     Assert.Equal({"Color base"}, EntidadBase.Lista(Of propiedad)("WHERE t.rubro_id = @p0", Sesion.Conn, id).Select(Function(p) p.nombre))
+                                 End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub UnRubroConTrabajosSeBorraRecienCuandoSusTrabajosPasanAOtro()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim viejo As New rubro With {.descripcion = "VIEJO"}, nuevo As New rubro With {.descripcion = "NUEVO"}

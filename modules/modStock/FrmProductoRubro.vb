@@ -73,12 +73,13 @@ Public Class FrmProductoRubro
     Protected WithEvents tvRubros As New TreeView With {.Dock = DockStyle.Left, .Width = 280, .HideSelection = False}
     Protected txtDescripcion As New TextBox With {.Left = 110, .Top = 12, .Width = 300}
     Protected cbxPadre As New ComboBox With {.Left = 110, .Top = 42, .Width = 300, .DropDownStyle = ComboBoxStyle.DropDownList, .DisplayMember = "descripcion"}
-    Protected WithEvents dgvPropiedades As New DataGridView With {.Left = 12, .Top = 100, .Width = 420, .Height = 260, .AutoGenerateColumns = False,
+    Protected WithEvents dgvPropiedades As New DataGridView With {.Left = 12, .Top = 100, .Width = 420, .Height = 260, .AutoGenerateColumns = False, .AllowUserToAddRows = False,
         .Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom Or AnchorStyles.Right, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
     Protected WithEvents btnNuevo As New Button With {.Text = "Nuevo", .Left = 12, .Top = 370, .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
     Protected WithEvents btnGuardar As New Button With {.Text = "Guardar", .Left = 97, .Top = 370, .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
     Protected WithEvents btnBorrar As New Button With {.Text = "Eliminar", .Left = 182, .Top = 370, .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
     Protected WithEvents btnBorrarMenu As New ToolStripMenuItem("Eliminar rubro")
+    Protected WithEvents btnAgregarPropiedad As New Button With {.Text = "Agregar propiedad", .Left = 300, .Top = 72, .Width = 130}
     Protected WithEvents btnQuitarPropiedad As New Button With {.Text = "Quitar propiedad", .Left = 300, .Top = 370, .Width = 130, .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left}
 
     Public Sub New()
@@ -88,7 +89,7 @@ Public Class FrmProductoRubro
         Controls.AddRange({pnl, tvRubros})
         pnl.Controls.AddRange({New Label With {.Text = "Descripción", .Left = 12, .Top = 15}, txtDescripcion,
                                New Label With {.Text = "Rubro padre", .Left = 12, .Top = 45}, cbxPadre,
-                               New Label With {.Text = "Propiedades", .Left = 12, .Top = 80}, dgvPropiedades, btnNuevo, btnGuardar, btnBorrar, btnQuitarPropiedad})
+                               New Label With {.Text = "Propiedades", .Left = 12, .Top = 80}, btnAgregarPropiedad, dgvPropiedades, btnNuevo, btnGuardar, btnBorrar, btnQuitarPropiedad})
         dgvPropiedades.Columns.Add(New DataGridViewTextBoxColumn With {.DataPropertyName = "nombre", .HeaderText = "Propiedad"})
         Dim colPertenece As New DataGridViewComboBoxColumn With {.DataPropertyName = "pertenece", .HeaderText = "Pertenece"}
         colPertenece.Items.AddRange("", "PRODUCTO", "PRODUCTO_STK", "ESTADO", "PREGUNTA")
@@ -135,6 +136,14 @@ Public Class FrmProductoRubro
         tvRubros.SelectedNode = Nothing
         MostrarRubro(Nothing)
         txtDescripcion.Focus()
+    End Sub
+
+    ''' <summary>A new row for a property (Mono's grid can't add one from its own new row), its name ready to type.</summary>
+    Private Sub btnAgregarPropiedad_Click(sender As Object, e As EventArgs) Handles btnAgregarPropiedad.Click
+        Dim bs = CType(dgvPropiedades.DataSource, BindingSource)
+        bs.Add(New propiedad)
+        dgvPropiedades.CurrentCell = dgvPropiedades.Rows(bs.Count - 1).Cells(0)
+        dgvPropiedades.BeginEdit(True)
     End Sub
 
     Private Sub btnQuitarPropiedad_Click(sender As Object, e As EventArgs) Handles btnQuitarPropiedad.Click
