@@ -60,6 +60,7 @@ Partial Public Class FrmOrden
             End If
             ' Rebinding to v_lstFornituras refreshes the grid. ResetBindings(False) repaints
             ' values only, since the columns are unchanged.
+            bgsFornituras.DataSource = Nothing ' Emptied first: Mono's grid would go back to the old row.
             bgsFornituras.DataSource = .Orden.v_lstFornituras
             bgsFornituras.ResetBindings(False)
         End With
@@ -282,6 +283,7 @@ Partial Public Class FrmOrden
                 End If
             Next
 
+            bgsFornituras.DataSource = Nothing ' Emptied first: Mono's grid would go back to the old row.
             bgsFornituras.DataSource = Cls.Orden.v_lstFornituras
             bgsFornituras.ResetBindings(False)
 

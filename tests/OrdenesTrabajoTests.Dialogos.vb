@@ -181,10 +181,10 @@ Partial Public Class OrdenesTrabajoTests
                              End Sub)
     End Sub
 
-    ''' <summary>The row of the FrmOrden grid selected, as a click does.</summary>
-    Private Shared Sub Fila(frm As FrmOrden, grilla As String)
+    ''' <summary>The row (the first unless told) of the FrmOrden grid selected, as a click does.</summary>
+    Private Shared Sub Fila(frm As FrmOrden, grilla As String, Optional n As Integer = 0)
         Dim g = Hallar(Of DataGridView)(frm, grilla)
-        g.CurrentCell = g.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+        g.CurrentCell = g.Rows(n).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
     End Sub
 
     ''' <summary>DlgPromocion answered with a typed percentage (or amount).</summary>
@@ -265,18 +265,55 @@ Partial Public Class OrdenesTrabajoTests
     Public Sub QuitarElProductoLoSacaDeLaOrden()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim ps = Unidad(trn, o.v_Deposito)
+                                 o.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto_stk = ps, .producto_stk_id = ps.id, .tipo = "PRODUCTO_STK", .EstadoFila = "N"})
                                  Dim frm As New FrmOrden(o, False)
                                  Try
                                      frm.Show()
-                                     Fila(frm, "dgvProdOrden")
-                                     Dialogos.Mensaje(DialogResult.Yes)
-                                     Dialogos.Durante(Sub() Invocar(frm, "btnEliminarProd_Click", Nothing, EventArgs.Empty))
+                                     ' The last row first (the new one), then the saved one.
+                                     For Each n In {1, 0}
+                                         Fila(frm, "dgvProdOrden", n)
+                                         Dialogos.Mensaje(DialogResult.Yes)
+                                         Dialogos.Durante(Sub() Invocar(frm, "btnEliminarProd_Click", Nothing, EventArgs.Empty))
+                                     Next
                                      Assert.Equal(0, Hallar(Of DataGridView)(frm, "dgvProdOrden").Rows.Count)
                                      CType(Campo(frm, "Cls"), ClsServicios).PersistirOrden(False, Date.MinValue)
                                  Finally
                                      frm.Close()
                                  End Try
                                  Assert.Empty(Cargar(o.id).lst_OrdenProducto_stk)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QuitarElUltimoMaterialYLaUltimaFornituraLosSacaDeLaOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim mat As New material With {.material = "Oro OT " & Guid.NewGuid.ToString("N").Substring(0, 6), .tipo = "METAL", .aplica_a = "ORDEN TRABAJO", .precio = 100}
+                                 mat.Insert(Sesion.Conn, trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 For cant = 1 To 2
+                                     Dim forn As New fornitura With {.descripcion = "Pila OT " & cant, .precio = 5}
+                                     forn.Insert(Sesion.Conn, trn)
+                                     o.lst_OrdenFornitura.Add(New orden_fornitura With {.fornitura_id = forn.id, .EstadoFila = "N"})
+                                     o.lst_OrdenMaterial.Add(New orden_material With {.material_id = mat.id, .cantidad = cant, .pertenece = "TALLER", .EstadoFila = "N"})
+                                 Next
+                                 o.EstadoFila = "U"
+                                 Call New ClsServicios With {.Orden = o}.PersistirOrden(False, Date.MinValue)
+                                 Dim frm As New FrmOrden(Cargar(o.id), False)
+                                 Try
+                                     frm.Show()
+                                     For Each q In {("dgvMateriales", "btnEliminarMaterial_Click"), ("dgvFornituras", "btnQuitarFornitura_Click")}
+                                         Fila(frm, q.Item1, 1)
+                                         Invocar(frm, q.Item2, Nothing, EventArgs.Empty)
+                                         Assert.Equal(1, Hallar(Of DataGridView)(frm, q.Item1).Rows.Count)
+                                     Next
+                                     CType(Campo(frm, "Cls"), ClsServicios).PersistirOrden(False, Date.MinValue)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                                 o = Cargar(o.id)
+                                 Assert.Equal(1D, o.lst_OrdenMaterial.Single.cantidad)
+                                 Assert.Equal("Pila OT 1", o.lst_OrdenFornitura.Single.Fornitura.descripcion)
                              End Sub)
     End Sub
 

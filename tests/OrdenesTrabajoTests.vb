@@ -782,28 +782,32 @@ Public Class OrdenesTrabajoTests
     Public Sub QuitarElTrabajoQuitaSusFornituras()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim otra As New fornitura With {.descripcion = "Malla OT", .precio = 5}
+                                 otra.Insert(Sesion.Conn, trn)
+                                 o = Agregar(o.id, New orden_fornitura With {.fornitura_id = otra.id, .EstadoFila = "N"})
                                  Dim fornitura As New fornitura With {.descripcion = "Pila OT", .precio = 5}
                                  fornitura.Insert(Sesion.Conn, trn)
                                  Call New trabajo_fornitura With {.trabajo_precio_id = o.lst_OrdenTrabajo.Single.trabajo_precio_id, .fornitura_id = fornitura.id}.Insert(Sesion.Conn, trn)
                                  o = Agregar(o.id, New orden_fornitura With {.fornitura_id = fornitura.id, .EstadoFila = "N"})
-                                 ' A second saved work, the last row of the grid: the one removed.
+                                 ' A second saved work, the last row of the grid: the one removed (its fornitura the last row of its grid too).
                                  o.lst_OrdenTrabajo.Add(New orden_trabajo With {.trabajo_precio_id = o.lst_OrdenTrabajo(0).trabajo_precio_id, .EstadoFila = "N"})
                                  o.EstadoFila = "U"
                                  Call New ClsServicios With {.Orden = o}.PersistirOrden(False, Date.MinValue)
                                  o = Cargar(o.id)
                                  Dim frm As New FrmOrden(o, False)
                                  frm.Show()
+                                 Fila(frm, "dgvFornituras", 1)
                                  Dim grilla = Hallar(Of DataGridView)(frm, "dgvTrabajosOrden")
                                  grilla.CurrentCell = grilla.Rows(1).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
                                  Invocar(frm, "tsbEliminarTrabajo_Click", Nothing, EventArgs.Empty)
                                  Assert.Equal(1, grilla.Rows.Count)
-                                 Assert.Equal(0, Hallar(Of DataGridView)(frm, "dgvFornituras").Rows.Count)
+                                 Assert.Equal(1, Hallar(Of DataGridView)(frm, "dgvFornituras").Rows.Count)
                                  ' What Guardar saves once FrmComunicacion is accepted, on this transaction.
                                  Dim cls = CType(Campo(frm, "Cls"), ClsServicios)
                                  cls.PersistirOrden(False, Date.MinValue)
                                  o = Cargar(o.id)
                                  Assert.Single(o.lst_OrdenTrabajo)
-                                 Assert.Empty(o.lst_OrdenFornitura)
+                                 Assert.Equal(otra.id, o.lst_OrdenFornitura.Single.fornitura_id)
                                  frm.Close()
                              End Sub)
     End Sub

@@ -195,6 +195,40 @@ Partial Public Class PresupuestosTests
     End Sub
 
     <Fact>
+    Public Sub QuitarLaUltimaFornituraDeLaVariacionLaBorraAlGuardar()
+        Sesion.EnTransaccion(Sub(trn)
+                                 FijarParametro("USA CUENTA EN TRABAJOS", "0", trn)
+                                 FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
+                                 Dim rub As New rubro With {.descripcion = Unico("Climatizacion")}
+                                 rub.Insert(Sesion.Conn, trn)
+                                 Dim nombre = Unico("AIRE CONSOLA")
+                                 Dim frm As New FrmTrabajo(ClsVariablesSesion.Instancia)
+                                 frm.Show()
+                                 Try
+                                     Dim cls = NuevoTrabajo(frm, rub, nombre)
+                                     Dim tp = cls.Trabajo.lst_TrabajoPrecio.Single
+                                     For Each d In {"A", "B", "C"}
+                                         Dim forn As New fornitura With {.descripcion = "Gas " & d, .precio = 4}
+                                         forn.Insert(Sesion.Conn, trn)
+                                         Call New trabajo_fornitura With {.trabajo_precio_id = tp.id, .fornitura_id = forn.id}.Insert(Sesion.Conn, trn)
+                                     Next
+                                     frm.txtTrabBus.Text = nombre
+                                     Llamar(frm, GetType(FrmTrabajo), "btnBuscar_Click", Nothing, Nothing)
+                                     ' Quitar on the last row, then Quitar de todos on the new last one.
+                                     For Each q In {"btnQuitarFornitura_Click", "btnQuitarFornTodos_Click"}
+                                         frm.dgvFornituras.CurrentCell = frm.dgvFornituras.Rows(frm.dgvFornituras.RowCount - 1).Cells(0)
+                                         Llamar(frm, GetType(FrmTrabajo), q, Nothing, Nothing)
+                                     Next
+                                     Assert.Equal(1, frm.dgvFornituras.RowCount)
+                                     cls.PersistirTrabajo()
+                                     Assert.Equal({"Gas A"}, EntidadBase.Lista(Of trabajo_fornitura)("WHERE t.trabajo_precio_id = @p0", Sesion.Conn, tp.id).Select(Function(tf) tf.Fornitura.descripcion))
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub UnTipoDeTrabajoSeGuardaConSuPadreYNoPuedeSerSuPropioPadre()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim frm As New FrmTrabajoCategoria
