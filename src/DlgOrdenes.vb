@@ -40,7 +40,8 @@ Public Class DlgOrdenes
 
         dgvOrdenes.DataSource = ordenesBinding
         noAnuladas = True
-        cbxEstado.DataSource = ClsEnumerados.Instancia.lst_Orden_Estado
+        ' "TODAS" (what Filtrar matches every state with) comes first; the shared list of states stays as it is.
+        cbxEstado.DataSource = {"TODAS"}.Concat(ClsEnumerados.Instancia.lst_Orden_Estado).ToList
         dtpFechaDesde.Value = Cls.get_FirstDay(Today.AddMonths(-2))
         dtpFechaHasta.Value = Cls.get_LastDay(Date.MinValue)
         ' buscarPorFecha is still empty here; the designer text "Fecha Orden:" matches neither

@@ -67,8 +67,11 @@ Public Class MenuPrincipal
         Return lst
     End Function
 
+    ''' <summary>Shows the screen inside the menu, as the screens expect (their sub-screens take its MdiParent).</summary>
     Private Sub Abrir(f As Form)
-        If f IsNot Nothing Then f.Show()
+        If f Is Nothing Then Return
+        f.MdiParent = Me
+        f.Show()
     End Sub
 
 End Class

@@ -106,15 +106,18 @@ Public Class OrdenesProductoTests
     Public Sub LasPantallasSeAbrenDesdeElMenu()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = NuevaOrden(trn).Orden
-                                 Dim entradas = MenuPrincipal.Entradas.Where(Function(x) {"Órdenes de producto", "Gestión de equipos de clientes"}.Contains(x.Key)).ToList
-                                 Assert.Equal(2, entradas.Count)
-                                 For Each f In entradas.Select(Function(x) x.Value.Invoke)
-                                     f.Show()
+                                 Dim menu As New MenuPrincipal
+                                 menu.Show()
+                                 ' Each inside the main window; the list closed first (its grids let go) does not stop the next.
+                                 For Each entrada In {"Órdenes de producto", "Gestión de equipos de clientes"}
+                                     Dim f = DelMenu(menu, entrada)
                                      Application.DoEvents()
                                      Assert.True(f.Visible)
+                                     Assert.Same(menu, f.MdiParent)
                                      If TypeOf f Is FrmAdmOrdenesProducto Then Assert.Contains(CType(f, FrmAdmOrdenesProducto).dgvOTrabajo.Rows.Cast(Of DataGridViewRow), Function(r) r.DataBoundItem.id = o.id)
                                      f.Close()
                                  Next
+                                 menu.Close()
                              End Sub)
     End Sub
 

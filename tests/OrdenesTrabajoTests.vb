@@ -130,25 +130,34 @@ Public Class OrdenesTrabajoTests
     End Function
 
     <Fact>
-    Public Sub ElMenuAbreLasPantallasDeOrdenesDeTrabajo()
+    Public Sub ElMenuAbreLasPantallasDeOrdenesDeTrabajoDentroDeEl()
         Sesion.Abrir()
         Dim taller As New proveedor With {.razon_social = "Taller Menu", .fnombre = "Taller Menu"}
         Dim cli As New cliente With {.nombre = "Ana", .apellido = "Menu"}
         Sesion.EnTransaccion(Sub(trn)
                                  taller.Insert(Sesion.Conn, trn)
                                  cli.Insert(Sesion.Conn, trn)
-                                 Dim entradas = MenuPrincipal.Entradas.Where(Function(x) {"Órdenes de trabajo", "Buscar órdenes de trabajo", "Envíos de órdenes de trabajo", "Fornituras"}.Contains(x.Key)).ToList
-                                 Assert.Equal(4, entradas.Count)
-                                 Dim forms = entradas.Select(Function(x) x.Value.Invoke).ToList
-                                 ' What DeTaller and DeCliente open once the user picks.
-                                 forms.Add(New FrmAdmOrdenesTrabajo(taller))
-                                 forms.Add(New FrmAdmOrdenesTrabajo(cli))
-                                 For Each f In forms
-                                     f.Show()
-                                     Application.DoEvents()
-                                     Assert.True(f.Visible)
-                                     f.Close()
-                                 Next
+                                 Dim menu As New MenuPrincipal
+                                 menu.Show()
+                                 ' The workshop and the customer views ask for theirs first.
+                                 Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f)
+                                                                                      Dialogos.Controles(Of ComboBox)(f).First.SelectedValue = taller.id
+                                                                                      Dialogos.Pulsar(f)
+                                                                                  End Sub)
+                                 Dialogos.Responder(Of modEntidad.DlgCliente)(Sub(f)
+                                                                                  f.Tag = cli
+                                                                                  f.DialogResult = DialogResult.OK
+                                                                              End Sub)
+                                 Dialogos.Durante(Sub()
+                                                      For Each entrada In {"Órdenes de trabajo", "Órdenes de trabajo de un taller", "Órdenes de trabajo de un cliente", "Buscar órdenes de trabajo", "Envíos de órdenes de trabajo", "Fornituras"}
+                                                          Dim f = DelMenu(menu, entrada)
+                                                          Application.DoEvents()
+                                                          Assert.True(f.Visible)
+                                                          Assert.Same(menu, f.MdiParent)
+                                                          f.Close()
+                                                      Next
+                                                  End Sub)
+                                 menu.Close()
                              End Sub)
     End Sub
 
@@ -448,22 +457,37 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
-    Public Sub BuscarOrdenesLaHallaPorSuNumeroYLaDevuelve()
+    Public Sub BuscarOrdenesDelMenuMuestraTodosLosEstadosEImprimeLaElegida()
         Sesion.EnTransaccion(Sub(trn)
-                                 Dim o = OrdenNueva(trn).Orden
-                                 Dim dlg As New DlgOrdenes
-                                 dlg.Show()
-                                 ' By date of entry (the link's third mode), then typing the number filters in memory.
+                                 Dim ingresada = OrdenNueva(trn).Orden
+                                 Dim o = Pasar(OrdenNueva(trn).Orden.id, "EN LOGISTICA")
+                                 Dim menu As New MenuPrincipal
+                                 menu.Show()
+                                 Dim dlg = DelMenu(menu, "Buscar órdenes de trabajo")
+                                 ' By date of entry (the link's third mode); the state box starts on TODAS.
                                  Invocar(dlg, "lklFecha_LinkClicked", Hallar(Of LinkLabel)(dlg, "lklFecha"), Nothing)
                                  Invocar(dlg, "btnBuscar_Click", Nothing, EventArgs.Empty)
-                                 Hallar(Of TextBox)(dlg, "txtNroOrden").Text = o.nro_orden
                                  Dim grilla = Hallar(Of DataGridView)(dlg, "dgvOrdenes")
-                                 Assert.Equal(o.id, CType(grilla.Rows.Cast(Of DataGridViewRow).Single.DataBoundItem, orden).id)
+                                 Dim ids = Function() grilla.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, orden).id).ToList
+                                 Assert.Equal("TODAS", Hallar(Of ComboBox)(dlg, "cbxEstado").Text)
+                                 Assert.Contains(ingresada.id, ids())
+                                 Assert.Contains(o.id, ids())
+                                 Hallar(Of ComboBox)(dlg, "cbxEstado").SelectedItem = "INGRESADA"
+                                 Assert.DoesNotContain(o.id, ids())
+                                 Hallar(Of ComboBox)(dlg, "cbxEstado").SelectedItem = "TODAS"
+                                 ' Typing the number filters in memory; the row's menu prints inside the main window.
+                                 Hallar(Of TextBox)(dlg, "txtNroOrden").Text = o.nro_orden
+                                 Assert.Equal(o.id, ids().Single)
                                  grilla.Rows(0).Selected = True
-                                 Invocar(dlg, "OrdenDeTrabajoToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                                 Invocar(dlg, "ContextMenuStrip1_Opening", Nothing, New ComponentModel.CancelEventArgs)
+                                 Dim imprimir = CType(Campo(dlg, "ImprimirToolStripMenuItem"), ToolStripMenuItem)
+                                 Assert.True(imprimir.Enabled)
+                                 imprimir.DropDownItems(0).PerformClick()
+                                 Assert.Same(menu, Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last.MdiParent)
                                  Assert.Contains("Orden de trabajo Nº " & o.nro_orden, Impreso())
                                  Invocar(dlg, "btnAceptar_Click", Nothing, EventArgs.Empty)
                                  Assert.Equal(o.id, CType(dlg.Tag, List(Of orden)).Single.id)
+                                 menu.Close()
                              End Sub)
     End Sub
 
@@ -580,8 +604,11 @@ Public Class OrdenesTrabajoTests
     Public Sub ReimprimirLaOrdenMuestraLaCopiaPedida()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = OrdenNueva(trn).Orden
-                                 Dim f = Vista(o.nro_orden)
+                                 Dim menu As New MenuPrincipal
+                                 menu.Show()
+                                 Dim f = Vista(o.nro_orden, f:=DelMenu(menu, "Órdenes de trabajo"))
                                  Invocar(f, "btnImprOrden_Click", Nothing, EventArgs.Empty)
+                                 Assert.Same(menu, Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).Last.MdiParent)
                                  Dim texto = Impreso()
                                  Assert.Contains("Orden de trabajo Nº " & o.nro_orden, texto)
                                  Assert.DoesNotContain("COPIA TALLER", texto)
@@ -590,7 +617,10 @@ Public Class OrdenesTrabajoTests
                                  ' The pickup receipt of the customer view.
                                  Invocar(f, "btnOrdConstanciaRetiro_Cli_Click", Nothing, EventArgs.Empty)
                                  Assert.Contains("CONSTANCIA DE RETIRO", Impreso())
-                                 f.Close()
+                                 ' Modificar shows the order modally, its parent cleared first.
+                                 Dialogos.Responder(Of FrmOrden)(Sub(d) Invocar(d, "btnCancelar_Click", Nothing, EventArgs.Empty))
+                                 Dialogos.Durante(Sub() Invocar(f, "btnModificarOrd_Click", Nothing, EventArgs.Empty))
+                                 menu.Close()
                              End Sub)
     End Sub
 

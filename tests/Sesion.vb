@@ -55,6 +55,12 @@ Public Module Sesion
         ClsEnumerados.Instancia.lstCaracteristicaActivas = Nothing
     End Function
 
+    ''' <summary>The screen a menu entry opens inside the (shown) main menu, clicked as the user clicks it.</summary>
+    Public Function DelMenu(menu As MenuPrincipal, entrada As String) As Form
+        CType(menu.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = entrada).PerformClick()
+        Return menu.ActiveMdiChild
+    End Function
+
     ''' <summary>The order as it is stored.</summary>
     Public Function Cargar(id As Integer) As orden
         Dim o As New orden
