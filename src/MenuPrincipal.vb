@@ -50,6 +50,10 @@ Public Class MenuPrincipal
                                                          Return If(dlg.ShowDialog = DialogResult.OK, New FrmAdmOrdenesProducto(CType(dlg.Tag, cliente)), Nothing)
                                                      End Function)
         agregar("Gestión de equipos de clientes", Function() New FrmGestionEquipoCliente())
+        agregar("Gestión de equipos de un cliente", Function()
+                                                        Dim dlg As New modEntidad.DlgCliente
+                                                        Return If(dlg.ShowDialog = DialogResult.OK, New FrmGestionEquipoCliente(CType(dlg.Tag, cliente)), Nothing)
+                                                    End Function)
 
         ' Presupuestos, trabajos y precios
         agregar("Presupuestos", Function() New FrmAdmPresupuestosProductos())

@@ -5,6 +5,8 @@ Public Module Dialogos
     Private ReadOnly pendientes As New Queue(Of KeyValuePair(Of Type, Action(Of Form)))
     Private ReadOnly fallas As New List(Of String)
     Private ReadOnly respondidos As New List(Of Form)
+    ''' <summary>The dialogs whose answer is running (and may show a dialog of its own).</summary>
+    Private ReadOnly respondiendo As New List(Of Form)
 
     ''' <summary>A MessageBox's window (under Mono a Form of this private type).</summary>
     Public ReadOnly TipoMensaje As Type = GetType(MessageBox).GetNestedType("MessageBoxForm", Reflection.BindingFlags.NonPublic)
@@ -47,18 +49,21 @@ Public Module Dialogos
     ''' <summary>The dialog on top gets the next answer when it is of its type; else it is cancelled and noted.</summary>
     Private Sub EnReposo(sender As Object, e As EventArgs)
         Dim f = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
-        If f Is Nothing OrElse f.DialogResult <> DialogResult.None Then Return
+        If f Is Nothing OrElse f.DialogResult <> DialogResult.None OrElse respondiendo.Contains(f) Then Return
         If respondidos.Contains(f) OrElse pendientes.Count = 0 OrElse Not pendientes.Peek.Key.IsInstanceOfType(f) Then
             fallas.Add("no se esperaba " & f.GetType.Name & " """ & f.Text & """ " & Texto(f))
             f.DialogResult = DialogResult.Cancel
             Return
         End If
         respondidos.Add(f)
+        respondiendo.Add(f)
         Try
             pendientes.Dequeue().Value.Invoke(f)
         Catch ex As Exception
             fallas.Add(f.GetType.Name & ": " & ex.Message)
             f.DialogResult = DialogResult.Cancel
+        Finally
+            respondiendo.Remove(f)
         End Try
     End Sub
 

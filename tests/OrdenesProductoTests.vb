@@ -623,6 +623,70 @@ Public Class OrdenesProductoTests
     End Sub
 
     <Fact>
+    Public Sub LasPropiedadesDelProductoNuevoDelClienteSeGuardanConLaOrden()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cli As New cliente With {.nombre = "Ema", .apellido = "Propiedades"}
+                                 cli.Insert(Sesion.Conn, trn)
+                                 Dim r As New rubro With {.descripcion = "Heladeras " & Guid.NewGuid.ToString("N").Substring(0, 6)}
+                                 r.Insert(Sesion.Conn, trn)
+                                 For Each nombre In {"Color", "Capacidad", "Marca"}
+                                     Call New propiedad With {.nombre = nombre, .pertenece = "PRODUCTO_STK", .rubro_id = r.id}.Insert(Sesion.Conn, trn)
+                                 Next
+                                 Dim id As Integer
+                                 Using frm As New FrmOrdenProducto(cli)
+                                     frm.Show()
+                                     ' Buscar producto › Nuevo › the product, then its properties (Marca left empty).
+                                     Dialogos.Responder(Of FrmProductoCliente)(Sub(d) Dialogos.Pulsar(d, "Nuevo"))
+                                     Dialogos.Responder(Of modStock.FrmProducto)(Sub(d)
+                                                                                    Dialogos.Controles(Of TextBox)(d)(1).Text = "Heladera"
+                                                                                    Dim c = Dialogos.Controles(Of ComboBox)(d).Single
+                                                                                    c.SelectedItem = c.Items.Cast(Of rubro).Single(Function(x) x.id = r.id)
+                                                                                    Dialogos.Pulsar(d)
+                                                                                End Sub)
+                                     Dialogos.Responder(Of modStock.FrmPropiedadesStk)(Sub(d)
+                                                                                          Dim cajas = Dialogos.Controles(Of TextBox)(d)
+                                                                                          cajas(0).Text = "Blanco"
+                                                                                          cajas(1).Text = "300 litros"
+                                                                                          Dialogos.Pulsar(d)
+                                                                                      End Sub)
+                                     Dialogos.Durante(Sub() Llamar(frm, "btnBuscarProdCli_Click", Nothing, EventArgs.Empty))
+                                     ' What Aceptar saves once the user confirms.
+                                     Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
+                                     cls.Orden.nro_orden = frm.lblNroOrden.Text
+                                     cls.Orden.cliente_id = cli.id
+                                     cls.PersistirOrdenProductoBasica()
+                                     id = cls.Orden.id
+                                 End Using
+                                 Assert.Equal({"Color: Blanco", "Capacidad: 300 litros"}, Cargar(id).vPropiedadesProductoStkCliente.Select(Function(x) x.vPropriedadNombre).ToArray)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub VerUnaOrdenDeProductoDelHistorialLaMuestraSoloParaLeer()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = NuevaOrden(trn).Orden
+                                 ' A new work order of the client › Anterior › Ver on the product order's line.
+                                 Dim frm As New FrmOrden(o.Cliente)
+                                 Try
+                                     frm.Show()
+                                     Dialogos.Responder(Of DlgHistorialProdCliente)(Sub(d)
+                                                                                        d.dgvProdOrdenes.CurrentCell = d.dgvProdOrdenes.Rows.Cast(Of DataGridViewRow).Single(Function(x) CType(x.DataBoundItem, orden_producto_stk).orden_id = o.id).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                                                                                        Llamar(d, "btnVerOrden_Click", Nothing, EventArgs.Empty)
+                                                                                        d.DialogResult = DialogResult.Cancel
+                                                                                    End Sub)
+                                     Dialogos.Responder(Of FrmOrden)(Sub(d)
+                                                                         Assert.Equal(o.nro_orden.Substring(o.nro_orden.LastIndexOf("-") + 1), Dialogos.Controles(Of TextBox)(d).Single(Function(t) t.Name = "txtNroOrden").Text)
+                                                                         Assert.False(Dialogos.Controles(Of Button)(d).Single(Function(b) b.Name = "btnGuardar").Enabled)
+                                                                         d.Close()
+                                                                     End Sub)
+                                     Dialogos.Durante(Sub() Llamar(frm, "btnAnteriores_Click", Nothing, EventArgs.Empty))
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LaHistoriaYLasPropiedadesDelProductoSeVenDesdeLaLista()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = Cargar(NuevaOrden(trn).Orden.id)
@@ -704,8 +768,38 @@ Public Class OrdenesProductoTests
                                      frm.dtpHasta.Value = ClsMain.FechaHoy.AddDays(1)
                                      Llamar(frm, "btnBuscar_Click", Nothing, EventArgs.Empty)
                                      Dim filas = CType(frm.dgvOTrabajo.DataSource, IEnumerable).Cast(Of ClsServicios.trabajo_equipo).ToList
-                                     Assert.Contains(filas, Function(x) x.vNro_Orden = cls.Orden.nro_orden AndAlso x.vEstadoOT = "INGRESADA")
+                                     ' The Cliente column names the order's client (the order has no client branch).
+                                     Assert.Contains(filas, Function(x) x.vNro_Orden = cls.Orden.nro_orden AndAlso x.vEstadoOT = "INGRESADA" AndAlso x.vClienteAyN = cls.Orden.Cliente.ApeyNom)
                                  End Using
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaGestionDeEquiposDeUnClienteBuscaEnSusSucursalesMarcadas()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(NuevaOrden(trn).Orden.id)
+                                 Dim suc As New cliente_sucursal With {.cliente_id = o.cliente_id, .nombre = "Planta Norte"}
+                                 suc.Insert(Sesion.Conn, trn)
+                                 o.cliente_sucursal_id = suc.id
+                                 o.Update(Sesion.Conn, trn)
+                                 ' Another order of the client, at none of its branches.
+                                 NuevaOrden(trn, cli:=o.Cliente)
+                                 Dim menu As New MenuPrincipal
+                                 menu.Show()
+                                 Dialogos.Responder(Of modEntidad.DlgCliente)(Sub(d)
+                                                                                  d.Tag = o.Cliente
+                                                                                  d.DialogResult = DialogResult.OK
+                                                                              End Sub)
+                                 Dim frm As FrmGestionEquipoCliente = Nothing
+                                 Dialogos.Durante(Sub()
+                                                      frm = DelMenu(menu, "Gestión de equipos de un cliente")
+                                                      frm.dtpDesde.Value = ClsMain.FechaHoy.AddDays(-1)
+                                                      frm.dtpHasta.Value = ClsMain.FechaHoy.AddDays(1)
+                                                      Llamar(frm, "btnBuscar_Click", Nothing, EventArgs.Empty)
+                                                  End Sub)
+                                 Dim filas = CType(frm.dgvOTrabajo.DataSource, IEnumerable).Cast(Of ClsServicios.trabajo_equipo).ToList
+                                 Assert.Equal({o.nro_orden & " Planta Norte"}, filas.Select(Function(x) x.vNro_Orden & " " & x.vOrdenClienteSucursal).ToArray)
+                                 menu.Close()
                              End Sub)
     End Sub
 

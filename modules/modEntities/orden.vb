@@ -9,7 +9,8 @@ Partial Public Class orden
     Public Property nro_orden As String = ""
     Public Property fecha_hora As Date
     Public Property fecha_compromiso As Date
-    Public Property fecha_trabajo As Date
+    ''' <summary>The workshop date; 1900-01-01 (the unset date) where the order has none, as a product order.</summary>
+    Public Property fecha_trabajo As Date = #1/1/1900#
     Public Property observaciones As String = ""
     Public Property observacion_proveedor As String = ""
     Public Property cliente_id As Integer
@@ -173,7 +174,7 @@ Partial Public Class orden
 
     ''' <summary>
     ''' The orders of a client (0 = any) between dates of entry; conTrabajos keeps only orders with
-    ''' work, conAnuladas keeps annulled ones, lstSucIds/estados (current state) restrict when given,
+    ''' work, conAnuladas keeps annulled ones, lstSucIds (the client's branches)/estados (current state) restrict when given,
     ''' codEquipo matches the equipment's code.
     ''' </summary>
     Public Shared Function FillListByParameters(conn As MySqlConnection, clienteId As Integer, desde As Date, hasta As Date,
@@ -185,7 +186,7 @@ Partial Public Class orden
         If hasta <> Date.MinValue Then sql &= " AND t.fecha_hora < @p2"
         If conTrabajos Then sql &= " AND EXISTS (SELECT 1 FROM orden_trabajo x WHERE x.orden_id = t.id)"
         If Not conAnuladas Then sql &= " AND t.anulado = 0"
-        If lstSucIds IsNot Nothing AndAlso lstSucIds.Count > 0 Then sql &= " AND t.sucursal_id IN (@p3)"
+        If lstSucIds IsNot Nothing AndAlso lstSucIds.Count > 0 Then sql &= " AND t.cliente_sucursal_id IN (@p3)"
         If estados IsNot Nothing AndAlso estados.Count > 0 Then sql &= " AND ul.estado IN (@p4)"
         If Not String.IsNullOrWhiteSpace(codEquipo) Then sql &= " AND t.equipo_id IN (SELECT e.id FROM equipo e WHERE e.codigo = @p5)"
         Return Lista(Of orden)(sql & " ORDER BY t.fecha_hora, t.id", conn, clienteId, desde.Date, FinDe(hasta),
@@ -300,9 +301,10 @@ Partial Public Class orden
     End Property
 
     Private _ClienteSucursal As cliente_sucursal
+    ''' <summary>The client's branch of the order; where it has none, an unnamed one of the order's client.</summary>
     Public Property ClienteSucursal As cliente_sucursal
         Get
-            If _ClienteSucursal Is Nothing Then _ClienteSucursal = Uno(Of cliente_sucursal)(cliente_sucursal_id)
+            If _ClienteSucursal Is Nothing Then _ClienteSucursal = If(cliente_sucursal_id = 0, New cliente_sucursal With {.cliente_id = cliente_id}, Uno(Of cliente_sucursal)(cliente_sucursal_id))
             Return _ClienteSucursal
         End Get
         Set(value As cliente_sucursal)

@@ -154,6 +154,7 @@ Public Class FrmPropiedadesStk
             If p.pertenece.ToUpper = "PRODUCTO" Then
                 Dim pp = ps.Producto.lst_PropiedadProducto.Find(Function(x) x.propiedad_id = p.id)
                 If pp Is Nothing Then
+                    If v = "" Then Continue For
                     pp = New propiedad_producto With {.producto_id = ps.producto_id, .propiedad_id = p.id, .Propiedad = p, .EstadoFila = "N"}
                     ps.Producto.lst_PropiedadProducto.Add(pp)
                 End If
@@ -161,8 +162,11 @@ Public Class FrmPropiedadesStk
             Else
                 Dim pps = ps.v_lst_UltimasPropiedadesProducto_stk.Find(Function(x) x.propiedad_id = p.id)
                 If pps Is Nothing Then
+                    If v = "" Then Continue For
                     pps = New propiedad_producto_stk With {.producto_stk_id = ps.id, .propiedad_id = p.id, .Propiedad = p, .EstadoFila = "N"}
+                    ' The current values (what the work-order save writes) and the unit's rows (what the product-order save writes).
                     ps.v_lst_UltimasPropiedadesProducto_stk.Add(pps)
+                    ps.lst_PropiedadProducto_stk.Add(pps)
                 End If
                 If pps.valor <> v Then pps.fecha_hora = fecha
                 pps.valor = v
