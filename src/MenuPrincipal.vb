@@ -50,6 +50,10 @@ Public Class MenuPrincipal
                                                          Return If(dlg.ShowDialog = DialogResult.OK, New FrmAdmOrdenesProducto(CType(dlg.Tag, cliente)), Nothing)
                                                      End Function)
         agregar("Gestión de equipos de clientes", Function() New FrmGestionEquipoCliente())
+        agregar("Gestión de equipos de un cliente", Function()
+                                                        Dim dlg As New modEntidad.DlgCliente
+                                                        Return If(dlg.ShowDialog = DialogResult.OK, New FrmGestionEquipoCliente(CType(dlg.Tag, cliente)), Nothing)
+                                                    End Function)
 
         ' Presupuestos, trabajos y precios
         agregar("Presupuestos", Function() New FrmAdmPresupuestosProductos())
@@ -67,8 +71,11 @@ Public Class MenuPrincipal
         Return lst
     End Function
 
+    ''' <summary>Shows the screen inside the menu, as the screens expect (their sub-screens take its MdiParent).</summary>
     Private Sub Abrir(f As Form)
-        If f IsNot Nothing Then f.Show()
+        If f Is Nothing Then Return
+        f.MdiParent = Me
+        f.Show()
     End Sub
 
 End Class
