@@ -183,6 +183,16 @@ Partial Public Class ClsServicios
             For Each mylp In lstTrabajoPrecio
                 If mylp IsNot Nothing Then
 
+                    Dim infoAdicc As String = ""
+                    Dim objListaPrecio = modEntities.ClsEnumerados.Instancia.lstListaPrecio.Find(Function(a) a.id = lstPrecioId)
+                    ' An id not found among the price lists leaves the suffix empty.
+                    If objListaPrecio IsNot Nothing Then
+                        infoAdicc = " - Lista de Precios: " & objListaPrecio.nombre
+                    End If
+
+                    Dim log As modEntities.log
+                    log = New modEntities.log("ACTUALIZAR TRABAJOS", "trabajo_precio", "Trabajo: " & mylp.v_trabajo_observacion & " - Costo: " & mylp.Moneda.simbolo & mylp.costo & " -> " & mylp.Moneda.simbolo & mylp.v_costoActualizado & " - Utilidad: " & mylp.utilidad & "% -> " & mylp.v_utilidadActualizada & "%" & infoAdicc)
+
                     ' Only the first matching word counts, so a type containing both "COSTO" and
                     ' "PRECIO" takes the cost branch. A type that matches none still saves and
                     ' logs the row unchanged.
@@ -229,15 +239,6 @@ Partial Public Class ClsServicios
                     ' changed.
                     mylp.InsertUpdate(Me.getConn, Me.gettrn)
 
-                    Dim infoAdicc As String = ""
-                    Dim objListaPrecio = modEntities.ClsEnumerados.Instancia.lstListaPrecio.Find(Function(a) a.id = lstPrecioId)
-                    ' An id not found among the price lists leaves the suffix empty.
-                    If objListaPrecio IsNot Nothing Then
-                        infoAdicc = " - Lista de Precios: " & objListaPrecio.nombre
-                    End If
-
-                    Dim log As modEntities.log
-                    log = New modEntities.log("ACTUALIZAR TRABAJOS", "trabajo_precio", "Trabajo: " & mylp.v_trabajo_observacion & " - Costo: " & mylp.Moneda.simbolo & mylp.costo & " -> " & mylp.Moneda.simbolo & mylp.v_costoActualizado & " - Utilidad: " & mylp.utilidad & "% -> " & mylp.v_utilidadActualizada & "%" & infoAdicc)
                     log.setAdicional("id", mylp.id)
                     log.Insert(Me.getConn, Me.gettrn)
                 End If
@@ -298,7 +299,7 @@ Partial Public Class ClsServicios
                 ' Rows are taken from lstTrabajoPrecio itself, so the objects already shown
                 ' elsewhere see the changes. An id not in that list yields Nothing, which the
                 ' loops below skip.
-                lstTrabPrecio.Add(lstTrabajoPrecio.Find(Function(tp) tp.id = id))
+                lstTrabPrecio.Add(lstTrabajoPrecio.Find(Function(tp) tp.vTrabajoPrecioIdAdic = id))
             Next
         End If
 

@@ -103,11 +103,12 @@ Partial Public Class ClsServicios
                         tr_dupl.trabajo = grupo_nuevo
                     End If
                     tr_dupl.lst_TrabajoPrecio.Clear()
-                    ' Only prices not marked vBaja are copied. All of their supplies are copied
-                    ' too.
-                    For Each trab_pr In trabajo_a_duplicar.lst_TrabajoPrecio.FindAll((Function(x) Not x.vBaja))
+                    ' Only the variations (the default-list rows) not marked vBaja are copied; saving
+                    ' makes their rows in the other lists. All of their supplies are copied too.
+                    For Each trab_pr In trabajo_a_duplicar.lst_TrabajoPrecio.FindAll((Function(x) Not x.vBaja AndAlso x.vIdGrupo = x.id))
                         Dim tr_pr_dupl As trabajo_precio = trab_pr.Clone
                         tr_pr_dupl.id = 0
+                        tr_pr_dupl.vTrabajoPrecioIdAdic = 0
                         tr_pr_dupl.Trabajo = tr_dupl
                         tr_pr_dupl.trabajo_id = 0
                         tr_dupl.lst_TrabajoPrecio.Add(tr_pr_dupl)

@@ -46,16 +46,16 @@ Partial Public Class ClsServicios
 
         End If
 
-        ' When the chosen list is not the default list, every default-list price row whose id is
-        ' not already loaded is added as a copy that belongs to the chosen list, so each job can
-        ' still be priced there.
+        ' When the chosen list is not the default list, every default-list price row whose variation
+        ' (vIdGrupo) has no row loaded is added as a copy that belongs to the chosen list, so each
+        ' job can still be priced there.
         If lprecioId <> listaPrecioId Then
 
             Dim LprecioDefecto = trabajo_precio.FillListByTrabajoIds(lstTrabajo.Select(Function(x) x.id).Distinct.ToList, getConn, IIf(incluirBaja, Nothing, False), listaPrecioId, desc)
 
             For Each LP In LprecioDefecto
 
-                If Not lstTrabajoPrecio.Exists(Function(tp) tp.id = LP.id) Then
+                If Not lstTrabajoPrecio.Exists(Function(tp) tp.vIdGrupo = LP.vIdGrupo) Then
 
                     Dim Nue = LP.Clone
 

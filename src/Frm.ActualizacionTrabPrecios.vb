@@ -470,8 +470,9 @@ Public Class FrmActualizacionTrabajos
 
                     ' The selection is read once, before the loop reloads the jobs for each price
                     ' list, so that every list is matched by the shared additional id rather than
-                    ' by its own row id.
-                    For Each r As DataGridViewRow In dgvTrabajos.SelectedRows
+                    ' by its own row id. A grid without multiple selection gives every row, as
+                    ' Recalcular takes them.
+                    For Each r As DataGridViewRow In If(dgvTrabajos.MultiSelect, dgvTrabajos.SelectedRows.Cast(Of DataGridViewRow), dgvTrabajos.Rows.Cast(Of DataGridViewRow))
                         lstTrabPrecioIdAdic.Add(CInt(r.Cells("colAdicTrabajoPrecioId").Value))
                     Next
 

@@ -112,11 +112,12 @@ Partial Public Class trabajo
     ''' <summary>
     ''' Loads the variations of the jobs at once: each job's lst_TrabajoPrecio gets all of its
     ''' variations (every list, retired included) and each variation its job. Returned are those
-    ''' of price list listaPrecioId (0 = every list) in moneda (Nothing = any), by baja (Nothing =
-    ''' all, False = active only) and, where desc does not match the job's group, whose name, code or
-    ''' brand contains desc.
+    ''' of price list listaPrecioId (0 = the default list, one row a variation; every list where no
+    ''' default is set) in moneda (Nothing = any), by baja (Nothing = all, False = active only) and,
+    ''' where desc does not match the job's group, whose name, code or brand contains desc.
     ''' </summary>
     Public Shared Function CargarRelaciones(lst As List(Of trabajo), baja As Object, moneda As moneda, listaPrecioId As Integer, desc As String) As List(Of trabajo_precio)
+        If listaPrecioId = 0 Then listaPrecioId = parametro.GetIdListaPrecioDefecto
         Dim precios = trabajo_precio.FillListByTrabajoIds(lst.Select(Function(t) t.id).Distinct.ToList, Conexion, Nothing, 0, "")
         Dim texto = If(desc, "").Trim.ToUpper
         Dim resultado As New List(Of trabajo_precio)

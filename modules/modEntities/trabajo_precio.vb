@@ -277,12 +277,24 @@ Partial Public Class trabajo_precio
         End Get
     End Property
 
+    ''' <summary>Writes the row as a new one; once stored it is no longer marked new ("N").</summary>
     Public Overrides Function Insert(conn As MySqlConnection, trn As MySqlTransaction) As Integer
         caracteristica_id = vCaracteristicaId
-        Return MyBase.Insert(conn, trn)
+        Insert = MyBase.Insert(conn, trn)
+        If EstadoFila = "N" Then EstadoFila = ""
     End Function
 
+    ''' <summary>
+    ''' A row marked new ("N") is not stored yet whatever id it carries (a list's copy of a default-list
+    ''' row keeps that row's id until it is saved): it is inserted as a copy of that row's variation,
+    ''' never written over the row of that id.
+    ''' </summary>
     Public Overrides Sub Update(conn As MySqlConnection, trn As MySqlTransaction)
+        If EstadoFila = "N" Then
+            trabajo_precio_base_id = vIdGrupo
+            Insert(conn, trn)
+            Return
+        End If
         caracteristica_id = vCaracteristicaId
         MyBase.Update(conn, trn)
     End Sub
