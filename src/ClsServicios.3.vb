@@ -171,6 +171,7 @@ Partial Public Class ClsServicios
             Dim colPrecio_ As New DataGridViewColumn
 
             dgv_.AutoGenerateColumns = False
+            dgv_.AllowUserToAddRows = False
 
             'id
             colId.Name = "id"

@@ -14,6 +14,7 @@ Partial Public Class FrmOrden
     ''' <summary>The order's photos: add (Agregar, a click on the panel) or remove (Quitar); they are saved with the order.</summary>
     Private Sub AdministrarFotos(sender As Object, e As EventArgs) Handles AgregarToolStripMenuItem.Click, QuitarToolStripMenuItem.Click, FotosPanel.Click
         If soloLectura Then Exit Sub
+        Dim imagenes As New modImagenes.ClsImagenFoto With {.PermiteImagen = True}
         Dim frm As New modImagenes.FrmImagenesOrden(Cls.Orden, sender IsNot QuitarToolStripMenuItem, sender IsNot AgregarToolStripMenuItem, "ORDEN.CARACTERISTICA", False, True)
         frm.ShowDialog(Me)
         CargarFotos()

@@ -85,4 +85,10 @@ Public Module Dialogos
         Pulsar(f)
     End Sub
 
+    ''' <summary>In an Open or Save dialog: types the path (a file, or a folder to go to) and presses Open or Save.</summary>
+    Public Sub Archivo(f As Form, ruta As String)
+        Controles(Of ComboBox)(f).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = ruta
+        CType(f.AcceptButton, Button).PerformClick()
+    End Sub
+
 End Module

@@ -1,4 +1,4 @@
-''' <summary>The catalogue's prices in two price lists: FrmTrabajo's Duplicar and the two price-update screens, which open their own transaction.</summary>
+''' <summary>The catalogue's prices: FrmTrabajo's Duplicar and Exportar, and the two price-update screens, which open their own transaction.</summary>
 Partial Public Class PresupuestosTests
 
     ''' <summary>Runs the code with a second active list, MAYORISTA, committed beside GENERAL (list 1, the default), and a rubro with two jobs priced in both (100 at 20%, 33 at 50%); the list goes afterwards.</summary>
@@ -146,6 +146,34 @@ Partial Public Class PresupuestosTests
                              frm.Close()
                          End Try
                      End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ExportarEscribeLasVariacionesDelTrabajoElegido()
+        Dim archivo = IO.Path.Combine(IO.Path.GetTempPath, "variaciones" & Guid.NewGuid.ToString("N") & ".xml")
+        Sesion.EnTransaccion(Sub(trn)
+                                 FijarParametro("EXPORTAR TRABAJO PRECIO", "1", trn)
+                                 Dim t As New trabajo With {.trabajo = Unico("Pulido")}
+                                 t.Insert(Sesion.Conn, trn)
+                                 For Each v In {("PU-1", "Chico", 100D), ("PU-2", "Grande", 200D)}
+                                     Call New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .nro_trabajo = v.Item1, .observacion = v.Item2, .costo = v.Item3, .utilidad = 50}.Insert(Sesion.Conn, trn)
+                                 Next
+                                 Dim frm As New FrmTrabajo(ClsVariablesSesion.Instancia)
+                                 frm.Show()
+                                 Try
+                                     frm.txtTrabBus.Text = t.trabajo
+                                     Llamar(frm, GetType(FrmTrabajo), "btnBuscar_Click", Nothing, Nothing)
+                                     Assert.Equal(2, frm.dgvTrabajoPrecio.RowCount)
+                                     Dialogos.Responder(Of Form)(Sub(d) Dialogos.Archivo(d, archivo))
+                                     Dialogos.Mensaje(DialogResult.OK, "Se generó el archivo")
+                                     Dialogos.Durante(Sub() Llamar(frm, GetType(FrmTrabajo), "btnExportarExcel_Click", Nothing, Nothing))
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                             End Sub)
+        Dim filas = XDocument.Load(archivo).Descendants.Where(Function(x) x.Name.LocalName = "Row").Skip(1).Select(Function(r) String.Join("|", r.Elements.Skip(1).Select(Function(c) c.Value))).ToList
+        IO.File.Delete(archivo)
+        Assert.Equal({"PU-1|Chico|150.00", "PU-2|Grande|300.00"}, filas)
     End Sub
 
 End Class
