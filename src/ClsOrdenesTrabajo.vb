@@ -1847,6 +1847,8 @@ Public Class ClsOrdenesTrabajo
         ' The client communication is built and confirmed only when communication categories
         ' exist.
         If ClsEnumerados.Instancia.lst_ComunicacionCat.Count > 0 Then
+            ' A new line each time: the one an earlier action left here is saved already.
+            Me.OrdenLinea = Nothing
             Me.OrdenLinea.Comunicacion_Linea.Comunicacion = Me.Orden.lst_OrdenLinea.First.Comunicacion_Linea.Comunicacion
             Me.OrdenLinea.Comunicacion_Linea.comunicacion_id = Me.OrdenLinea.Comunicacion_Linea.Comunicacion.id
 

@@ -248,6 +248,8 @@ Partial Public Class ClsServicios
         ' Requires the order to have at least one line, since the first line's communication is
         ' reused.
         If ClsEnumerados.Instancia.lst_ComunicacionCat.Count > 0 Then
+            ' A new line each time: the one an earlier action left here is saved already.
+            OrdenLinea = Nothing
             OrdenLinea.Comunicacion_Linea.Comunicacion = Orden.lst_OrdenLinea.First.Comunicacion_Linea.Comunicacion
             OrdenLinea.Comunicacion_Linea.comunicacion_id = OrdenLinea.Comunicacion_Linea.Comunicacion.id
             OrdenLinea.Comunicacion_Linea.Comunicacion.Entidad = Orden.Cliente.Entidad

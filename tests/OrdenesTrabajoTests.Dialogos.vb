@@ -35,6 +35,11 @@ Partial Public Class OrdenesTrabajoTests
         Dim oc = o.lst_OrdenCaracteristica.Single(Function(x) x.caracteristica_id = car.id)
         Assert.Equal({"No trajo la garantía", "La trajo"}, {oc.observacion_inicio, oc.observacion_fin})
         Assert.Contains("SE HA SUSPENDIDO EL SERVICIO.", o.observaciones)
+        ' Each action its own communication line, with its motive and text.
+        Dim lineas = EntidadBase.Lista(Of comunicacion_linea)("WHERE t.comunicacion_id = @p0 ORDER BY t.id", Sesion.Conn, o.v_Comunicacion.id)
+        Assert.Equal({"INGRESADA", "SUSPENDIDA", "NO SUSPENDIDA"}, lineas.Select(Function(l) l.MotivoLinea.descripcion))
+        Assert.EndsWith("No trajo la garantía", lineas(1).observaciones)
+        Assert.EndsWith("La trajo", lineas(2).observaciones)
     End Sub
 
     ''' <summary>The order's menu opened on its row (reading it afresh), then the submenu.</summary>
