@@ -480,7 +480,7 @@ Public Class ClsPresupuesto
                     cl.comunicacion_id = .Presupuesto.Comunicacion_linea.comunicacion_id
                     cl.entidad_id = .usuario_inicio_id
                     cl.fechahora = .inicio
-                    cl.motivo_id = motivo.getMotivoId("FINALIZA " & .Caracteristica.tipo, motivo.getMotivoId("PRESUPUESTO", 0, ""), "INTERNA")
+                    cl.motivo_id = motivo.getMotivoId(.Caracteristica.tipo, motivo.getMotivoId("PRESUPUESTO", 0, ""), "INTERNA")
                     cl.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id
                     cl.valoracion = "MUY BUENA"
                     cl.usuario_id = ClsVariablesSesion.Instancia.Usuario.id

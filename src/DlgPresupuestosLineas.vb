@@ -56,6 +56,8 @@ Public Class DlgPresupuestosLineas
         dgvPresupuestos.AutoGenerateColumns = False
         dgvPresupuestoLinea.AutoGenerateColumns = False
         dgvPresupuestoLinea.DataSource = bgsLineas
+        ' The total follows every reset of the lines; Mono raises no DataBindingComplete for one.
+        AddHandler bgsLineas.ListChanged, Sub() dgvPresupuestoLinea_DataBindingComplete(dgvPresupuestoLinea, Nothing)
         ' The binding source holds the list object itself. Any later assignment of
         ' Cls.lstPresupuestoLinea needs the DataSource set again.
         bgsLineas.DataSource = Cls.lstPresupuestoLinea
@@ -186,7 +188,7 @@ Public Class DlgPresupuestosLineas
             End If
 
             ' A List(Of T) raises no change notifications, so the grid only refreshes here. This
-            ' also fires DataBindingComplete, which recomputes the total.
+            ' also raises ListChanged, which recomputes the total.
             bgsLineas.ResetBindings(False)
         End If
 

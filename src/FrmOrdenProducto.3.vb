@@ -255,8 +255,11 @@ Partial Public Class FrmOrdenProducto
                       Select x.PresupuestoLinea).ToList)
         Dim dlg As New DlgPresupuestosLineas(Cls.Orden.Vehiculo, Cls.Orden.Cliente, lst, True)
         If dlg.ShowDialog = DialogResult.OK Then
-            ' dlg.Tag holds the quote lines the user selected.
+            ' dlg.Tag holds the quote lines the user selected. The observation typed for them is added
+            ' to what the box holds, and the box shows the result, which Aceptar saves.
+            Cls.Orden.observaciones = txtObservaciones.Text
             Cls.AgregarLineasAOrden(dlg.Tag, True, Nothing)
+            txtObservaciones.Text = Cls.Orden.observaciones
             ActualizarSource()
         End If
     End Sub

@@ -335,6 +335,46 @@ Public Class OrdenesProductoTests
     End Sub
 
     <Fact>
+    Public Sub LaObservacionDeLasLineasTraidasDeUnPresupuestoSeGuardaConLaOrden()
+        Dim rub As New rubro With {.descripcion = "Jardín"}
+        Dim cli = Guardado(Function(trn)
+                               rub.Insert(Sesion.Conn, trn)
+                               Dim c As New cliente With {.nombre = "Ana", .apellido = "Escalera"}
+                               c.Insert(Sesion.Conn, trn)
+                               Dim t As New trabajo With {.trabajo = "Poda"}
+                               t.Insert(Sesion.Conn, trn)
+                               Dim tp As New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .costo = 100, .utilidad = 20}
+                               tp.Insert(Sesion.Conn, trn)
+                               Dim p As New presupuesto With {.entidad_id = c.id, .nro_presupuesto = 8, .fechahora = ClsMain.FechaHora, .observaciones = "Altura 6 m"}
+                               p.Insert(Sesion.Conn, trn)
+                               For i = 1 To 2
+                                   Call New presupuesto_linea With {.presupuesto_id = p.id, .trabajo_precio_id = tp.id, .descripcion = "Poda", .cantidad = 1, .precio = 120}.Insert(Sesion.Conn, trn)
+                               Next
+                               Return c
+                           End Function)
+        Dim frm As New FrmOrdenProducto(cli)
+        frm.Show()
+        Try
+            ' The client's product, as FrmProductoCliente's Nuevo returns it.
+            Dim propio As New producto_stk With {.Producto = New producto With {.descripcion = "Jardín del cliente", .externo = True, .es_producto_stk = True, .rubro_id = rub.id}, .EstadoFila = "N"}
+            propio.DatosFromProducto()
+            Privado(Of ClsOrdenProducto)(frm, "Cls").Orden.lst_OrdenProducto_stk.Add(New orden_producto_stk With {.Producto_stk = propio, .descripcion = "Jardín del cliente", .tipo = "CLIENTE", .EstadoFila = "N"})
+            Dialogos.Responder(Of DlgPresupuestosLineas)(Sub(d) d.btnAceptar.PerformClick())
+            Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Escribir(f, "Traer escalera"))
+            Dialogos.Durante(Sub() Llamar(frm, "btnTraerPresupuesto_Click", frm.btnTraerPresupuesto, EventArgs.Empty))
+            Dialogos.Mensaje(DialogResult.Yes)
+            Dialogos.Mensaje()
+            Dialogos.Durante(Sub() Llamar(frm, "btnAceptar_Click", frm.btnAceptar, EventArgs.Empty))
+        Finally
+            frm.Close()
+            Application.OpenForms.OfType(Of modReportes.FrmConsultaReports).ToList.ForEach(Sub(x) x.Close())
+        End Try
+        Dim o = Cargar(CType(frm.Tag, orden).id)
+        Assert.Equal(2, o.lst_OrdenTrabajo.Count)
+        Assert.Equal("Traer escalera", o.observaciones)
+    End Sub
+
+    <Fact>
     Public Sub IniciarAsignarMecanicoFinalizarYSupervisarComoLosHaceLaLista()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim o = Cargar(NuevaOrden(trn).Orden.id)

@@ -126,4 +126,32 @@ Partial Public Class PresupuestosTests
                              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub UnaSituacionRegistradaQuedaEnLaComunicacionConSuMotivo()
+        Dim car As New caracteristica With {.descripcion = Unico("ESPERA REPUESTO"), .tipo = "PRESUPUESTO.SITUACION", .activa = True}
+        Dim pres = Guardado(Function(trn)
+                                FijarParametro("USA COMUNICACIONES", "1", trn)
+                                car.Insert(Sesion.Conn, trn)
+                                Return NuevoPresupuesto(NuevoCliente(trn))
+                            End Function)
+        ClsEnumerados.Instancia.lstCaracteristica = Nothing
+        Dim frm = PantallaPresupuestos()
+        Try
+            frm.UbicarPresupuesto(pres)
+            Llamar(frm, GetType(FrmAdmPresupuestosProductos), "btnPresupuestoSituacion_DropDownOpening", Nothing, Nothing)
+            Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(d) Dialogos.Escribir(d, "Sin stock"))
+            Dialogos.Mensaje()
+            Dialogos.Durante(Sub() frm.btnPresupuestoSituacion.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Registrar: " & car.descripcion).PerformClick())
+        Finally
+            frm.Close()
+            ClsEnumerados.Instancia.lstCaracteristica = Nothing
+            Sesion.Abrir().IniciarTrn()
+            FijarParametro("USA COMUNICACIONES", "0", ClsVariablesSesion.Instancia.getTrn)
+            ClsVariablesSesion.Instancia.getTrn.Commit()
+        End Try
+        Dim linea = EntidadBase.Lista(Of comunicacion_linea)("WHERE t.comunicacion_id = @p0 ORDER BY t.id", Sesion.Conn, pres.Comunicacion_linea.comunicacion_id).Last
+        Assert.Equal("PRESUPUESTO.SITUACION", linea.MotivoLinea.descripcion)
+        Assert.EndsWith("Sin stock", linea.observaciones)
+    End Sub
+
 End Class

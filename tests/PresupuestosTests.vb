@@ -56,6 +56,11 @@ Partial Public Class PresupuestosTests
                                  dlg.Show()
                                  Try
                                      Assert.Equal({pres.id}, dlg.dgvPresupuestos.Rows.Cast(Of DataGridViewRow).Select(Function(r) CType(r.DataBoundItem, presupuesto).id))
+                                     ' The total follows the ticks.
+                                     Assert.Equal(String.Format("{0:c}", 3000D), dlg.lblTotal.Text)
+                                     Llamar(dlg, GetType(DlgPresupuestosLineas), "lklLin_LinkClicked", dlg.lklLinNinguna, Nothing)
+                                     Assert.Equal(String.Format("{0:c}", 0D), dlg.lblTotal.Text)
+                                     Llamar(dlg, GetType(DlgPresupuestosLineas), "lklLin_LinkClicked", dlg.lklLinTodas, Nothing)
                                      Llamar(dlg, GetType(DlgPresupuestosLineas), "btnAceptar_Click", Nothing, Nothing)
                                      Assert.Equal(DialogResult.OK, dlg.DialogResult)
                                      Assert.Equal(pres.lstPresupuestoLinea.Single.id, CType(dlg.Tag, List(Of presupuesto_linea)).Single.id)

@@ -246,6 +246,13 @@ Public Class FrmFacturaExistencia
                         Using cmd As New MySqlCommand("SELECT IFNULL(MAX(nro_presupuesto), 0) + 1 FROM presupuesto", conn, trn)
                             p.nro_presupuesto = cmd.ExecuteScalar()
                         End Using
+                        ' A new quote opens its communication with the client, where its situations are told.
+                        Dim cat = ClsEnumerados.Instancia.lst_ComunicacionCat.Find(Function(c) c.descripcion = "PRESUPUESTO" AndAlso c.tipo = "CLIENTE")
+                        Dim com As New comunicacion With {.entidad_id = p.entidad_id, .fecha_hora = p.fechahora, .comunicacion_cat_id = If(cat Is Nothing, 0, cat.id)}
+                        com.Insert(conn, trn)
+                        Dim cl As New comunicacion_linea With {.comunicacion_id = com.id, .entidad_id = p.entidad_id, .fechahora = p.fechahora, .sucursal_id = p.sucursal_id,
+                            .usuario_id = p.usuario_id, .motivo_id = modEntities.motivo.getMotivoId("PRESUPUESTO", 0), .observaciones = "Presupuesto Nro. " & p.nro_presupuesto}
+                        p.comunicacion_linea_id = cl.Insert(conn, trn)
                     End If
                     p.InsertUpdate(conn, trn)
                     For Each pl In quitadas
