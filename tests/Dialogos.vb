@@ -29,8 +29,9 @@ Public Module Dialogos
     Public Sub Durante(llamada As Action)
         fallas.Clear()
         respondidos.Clear()
-        ' Messages earlier screens left queued would otherwise end the first modal loop at once.
-        Application.DoEvents()
+        ' Messages earlier screens left queued would otherwise end the first modal loop at once. More than one
+        ' quit message can wait there, and DoEvents stops at each: so a few rounds.
+        For i = 1 To 5 : Application.DoEvents() : Next
         AddHandler Application.Idle, AddressOf EnReposo
         Try
             llamada()
