@@ -91,6 +91,17 @@ Public Module Dialogos
         Pulsar(f)
     End Sub
 
+    ''' <summary>
+    ''' The folder the file dialogs are answered in, where they also open (Mono's remember the last one used):
+    ''' Mono's dialog hangs listing a folder that holds a named pipe, as the temporary folder may.
+    ''' </summary>
+    Public ReadOnly Property Carpeta As String
+        Get
+            Carpeta = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath, "modServicios", "archivos")).FullName
+            GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue", Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(Nothing, {"FileDialog", "LastFolder", Carpeta})
+        End Get
+    End Property
+
     ''' <summary>In an Open or Save dialog: types the path (a file, or a folder to go to) and presses Open or Save.</summary>
     Public Sub Archivo(f As Form, ruta As String)
         Controles(Of ComboBox)(f).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = ruta

@@ -19,11 +19,12 @@ Partial Public Class OrdenesTrabajoTests
 
     <Fact>
     Public Sub UnaFotoElegidaEnLaOrdenSeGuardaConElla()
+        Dim carpeta = Dialogos.Carpeta
         Dim archivo = "equipo" & Guid.NewGuid.ToString("N") & ".png"
         Using bmp As New Bitmap(8, 8)
-            bmp.Save(IO.Path.Combine(IO.Path.GetTempPath, archivo), Imaging.ImageFormat.Png)
+            bmp.Save(IO.Path.Combine(carpeta, archivo), Imaging.ImageFormat.Png)
         End Using
-        Dim png = IO.File.ReadAllBytes(IO.Path.Combine(IO.Path.GetTempPath, archivo))
+        Dim png = IO.File.ReadAllBytes(IO.Path.Combine(carpeta, archivo))
         ' As at the program's start, before a product-order screen has allowed pictures.
         Dim inicio As New modImagenes.ClsImagenFoto With {.PermiteImagen = False}
         Dim o = Guardado(Function(trn) OrdenNueva(trn).Orden)
@@ -35,14 +36,14 @@ Partial Public Class OrdenesTrabajoTests
                                                                     Dialogos.Pulsar(d, "Agregar")
                                                                     Dialogos.Pulsar(d, "Cerrar")
                                                                 End Sub)
-            Dialogos.Responder(Of Form)(Sub(d) Examinar(d, IO.Path.GetTempPath, archivo))
+            Dialogos.Responder(Of Form)(Sub(d) Examinar(d, carpeta, archivo))
             Dialogos.Durante(Sub() Invocar(frm, "AdministrarFotos", Campo(frm, "AgregarToolStripMenuItem"), EventArgs.Empty))
             Dialogos.Responder(Of modComunicacion.FrmComunicacion)(Sub(d) Dialogos.Pulsar(d))
             Dialogos.Mensaje(DialogResult.OK, "se ha guardado")
             Dialogos.Durante(Sub() Invocar(frm, "btnGuardar_Click", Nothing, EventArgs.Empty))
         Finally
             frm.Close()
-            IO.File.Delete(IO.Path.Combine(IO.Path.GetTempPath, archivo))
+            IO.File.Delete(IO.Path.Combine(carpeta, archivo))
         End Try
         Assert.Equal(png, Cargar(o.id).lst_Foto.Single.foto)
     End Sub

@@ -150,7 +150,7 @@ Partial Public Class PresupuestosTests
 
     <Fact>
     Public Sub ExportarEscribeLasVariacionesDelTrabajoElegido()
-        Dim archivo = IO.Path.Combine(IO.Path.GetTempPath, "variaciones" & Guid.NewGuid.ToString("N") & ".xml")
+        Dim archivo = IO.Path.Combine(Dialogos.Carpeta, "variaciones" & Guid.NewGuid.ToString("N") & ".xml")
         Sesion.EnTransaccion(Sub(trn)
                                  FijarParametro("EXPORTAR TRABAJO PRECIO", "1", trn)
                                  Dim t As New trabajo With {.trabajo = Unico("Pulido")}
