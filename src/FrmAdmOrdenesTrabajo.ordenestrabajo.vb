@@ -13,13 +13,6 @@ Partial Public Class FrmAdmOrdenesTrabajo
         Return New FrmAdmOrdenesTrabajo(CType(frm.Tag, proveedor))
     End Function
 
-    ''' <summary>The customer view of a customer the user picks (Nothing when he cancels).</summary>
-    Public Shared Function DeCliente() As FrmAdmOrdenesTrabajo
-        Dim dlg As New modEntidad.DlgCliente
-        If dlg.ShowDialog <> DialogResult.OK Then Return Nothing
-        Return New FrmAdmOrdenesTrabajo(CType(dlg.Tag, cliente))
-    End Function
-
     ''' <summary>
     ''' Opening the screen selects its orders tab, as the ERP's menu did: the orders of the first
     ''' state are loaded (or, when the screen was opened on an order, that order is found).

@@ -35,25 +35,24 @@ Public Class MenuPrincipal
     Public Shared Function Entradas() As List(Of KeyValuePair(Of String, Func(Of Form)))
         Dim lst As New List(Of KeyValuePair(Of String, Func(Of Form)))
         Dim agregar = Sub(texto As String, crear As Func(Of Form)) lst.Add(New KeyValuePair(Of String, Func(Of Form))(texto, crear))
+        ' A screen of a client the user picks first (none when he cancels).
+        Dim deCliente = Function(crear As Func(Of cliente, Form)) Function() As Form
+                            Dim dlg As New modEntidad.DlgCliente
+                            Return If(dlg.ShowDialog = DialogResult.OK, crear(CType(dlg.Tag, cliente)), Nothing)
+                        End Function
         ' Órdenes de trabajo
         agregar("Órdenes de trabajo", Function() New FrmAdmOrdenesTrabajo())
         agregar("Órdenes de trabajo de un taller", Function() FrmAdmOrdenesTrabajo.DeTaller())
-        agregar("Órdenes de trabajo de un cliente", Function() FrmAdmOrdenesTrabajo.DeCliente())
+        agregar("Órdenes de trabajo de un cliente", deCliente(Function(c) New FrmAdmOrdenesTrabajo(c)))
         agregar("Buscar órdenes de trabajo", Function() New DlgOrdenes())
         agregar("Envíos de órdenes de trabajo", Function() New FrmAdmEnviosOT())
         agregar("Fornituras", Function() New DlgFornituras())
 
         ' Órdenes de producto
         agregar("Órdenes de producto", Function() New FrmAdmOrdenesProducto(True))
-        agregar("Órdenes de producto de un cliente", Function()
-                                                         Dim dlg As New modEntidad.DlgCliente
-                                                         Return If(dlg.ShowDialog = DialogResult.OK, New FrmAdmOrdenesProducto(CType(dlg.Tag, cliente)), Nothing)
-                                                     End Function)
+        agregar("Órdenes de producto de un cliente", deCliente(Function(c) New FrmAdmOrdenesProducto(c)))
         agregar("Gestión de equipos de clientes", Function() New FrmGestionEquipoCliente())
-        agregar("Gestión de equipos de un cliente", Function()
-                                                        Dim dlg As New modEntidad.DlgCliente
-                                                        Return If(dlg.ShowDialog = DialogResult.OK, New FrmGestionEquipoCliente(CType(dlg.Tag, cliente)), Nothing)
-                                                    End Function)
+        agregar("Gestión de equipos de un cliente", deCliente(Function(c) New FrmGestionEquipoCliente(c)))
 
         ' Presupuestos, trabajos y precios
         agregar("Presupuestos", Function() New FrmAdmPresupuestosProductos())
