@@ -70,6 +70,14 @@ Partial Public Class PresupuestosTests
                              End Sub)
     End Sub
 
+    ''' <summary>A new rubro for the jobs a test enters, with no accounts in jobs and list 1 as the default.</summary>
+    Private Shared Function RubroDeTrabajos(trn As MySqlTransaction) As rubro
+        FijarParametro("USA CUENTA EN TRABAJOS", "0", trn)
+        FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
+        RubroDeTrabajos = New rubro With {.descripcion = Unico("Climatizacion")}
+        RubroDeTrabajos.Insert(Sesion.Conn, trn)
+    End Function
+
     ''' <summary>A job with its price saved, as FrmTrabajo saves it after "Agregar Trabajo" and FrmTrabajoPrecio.</summary>
     Private Shared Function NuevoTrabajo(frm As FrmTrabajo, rub As rubro, nombre As String) As ClsServicios
         Llamar(frm, GetType(FrmTrabajo), "btnAgregarTrabajo_Click", Nothing, Nothing)
@@ -95,10 +103,7 @@ Partial Public Class PresupuestosTests
     <Fact>
     Public Sub UnTrabajoNuevoConSuVariacionSeGuardaYSeBusca()
         Sesion.EnTransaccion(Sub(trn)
-                                 FijarParametro("USA CUENTA EN TRABAJOS", "0", trn)
-                                 FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
-                                 Dim rub As New rubro With {.descripcion = Unico("Climatizacion")}
-                                 rub.Insert(Sesion.Conn, trn)
+                                 Dim rub = RubroDeTrabajos(trn)
                                  Dim nombre = Unico("AIRE SPLIT")
                                  Dim frm As New FrmTrabajo(ClsVariablesSesion.Instancia)
                                  frm.Show()
@@ -122,10 +127,7 @@ Partial Public Class PresupuestosTests
     <Fact>
     Public Sub BuscarTrabajosDevuelveLaVariacionElegida()
         Sesion.EnTransaccion(Sub(trn)
-                                 FijarParametro("USA CUENTA EN TRABAJOS", "0", trn)
-                                 FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
-                                 Dim rub As New rubro With {.descripcion = Unico("Climatizacion")}
-                                 rub.Insert(Sesion.Conn, trn)
+                                 Dim rub = RubroDeTrabajos(trn)
                                  Dim nombre = Unico("AIRE VENTANA")
                                  Using frm As New FrmTrabajo(ClsVariablesSesion.Instancia)
                                      frm.Show()
@@ -160,10 +162,7 @@ Partial Public Class PresupuestosTests
     <Fact>
     Public Sub AlEliminarUnTrabajoSuPrecioEnUsoSoloSeDaDeBaja()
         Sesion.EnTransaccion(Sub(trn)
-                                 FijarParametro("USA CUENTA EN TRABAJOS", "0", trn)
-                                 FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
-                                 Dim rub As New rubro With {.descripcion = Unico("Climatizacion")}
-                                 rub.Insert(Sesion.Conn, trn)
+                                 Dim rub = RubroDeTrabajos(trn)
                                  Dim frm As New FrmTrabajo(ClsVariablesSesion.Instancia)
                                  frm.Show()
                                  Try
@@ -202,10 +201,7 @@ Partial Public Class PresupuestosTests
     <Fact>
     Public Sub QuitarLaUltimaFornituraDeLaVariacionLaBorraAlGuardar()
         Sesion.EnTransaccion(Sub(trn)
-                                 FijarParametro("USA CUENTA EN TRABAJOS", "0", trn)
-                                 FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
-                                 Dim rub As New rubro With {.descripcion = Unico("Climatizacion")}
-                                 rub.Insert(Sesion.Conn, trn)
+                                 Dim rub = RubroDeTrabajos(trn)
                                  Dim nombre = Unico("AIRE CONSOLA")
                                  Dim frm As New FrmTrabajo(ClsVariablesSesion.Instancia)
                                  frm.Show()
