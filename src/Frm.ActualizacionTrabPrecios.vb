@@ -44,6 +44,12 @@ Public Class FrmActualizacionTrabajos
         gbxResultados.Enabled = False
 
         txtPorcentaje.Text = 0
+        ' The other lists the update can reach: the default list is always updated.
+        With chklListasPrecio
+            .DataSource = ClsEnumerados.Instancia.lstListaPrecio.Where(Function(l) Not l.vBaja AndAlso l.id <> parametro.GetIdListaPrecioDefecto).ToList
+            .ValueMember = "id"
+            .DisplayMember = "nombre"
+        End With
         If ClsEnumerados.Instancia.lstListaPrecio.Count = 0 Then
             pnlListasPrecios.Visible = False
             lblOtrasListas.Visible = False

@@ -99,6 +99,15 @@ Partial Public Class PresupuestosTests
                              Dialogos.Mensaje(DialogResult.OK)
                              Dialogos.Durante(Sub() frm.btnActualizar_Click(Nothing, Nothing))
                              Assert.All(Precios(rub), Sub(p) Assert.Equal(p.lista_precio_id = mayorista.id, p.es_precio_calculado))
+
+                             ' The box offers the other active lists, not the default one; with MAYORISTA checked, FIJAR reaches its rows too.
+                             Dim otras = frm.chklListasPrecio.Items.Cast(Of lista_precio).ToList
+                             Assert.DoesNotContain(otras, Function(l) l.id = 1)
+                             frm.chklListasPrecio.SetItemChecked(otras.FindIndex(Function(l) l.id = mayorista.id), True)
+                             Dialogos.Mensaje(DialogResult.Yes)
+                             Dialogos.Mensaje(DialogResult.OK)
+                             Dialogos.Durante(Sub() frm.btnActualizar_Click(Nothing, Nothing))
+                             Assert.All(Precios(rub), Sub(p) Assert.False(p.es_precio_calculado))
                          Finally
                              frm.Close()
                          End Try
