@@ -265,12 +265,14 @@ Partial Public Class ClsServicios
     Private Sub EliminarTrabajoPrecio(ByVal tp As trabajo_precio)
         Dim lista_eliminar As New List(Of trabajo_precio)
         lista_eliminar.Add(tp)
-        ' Deleting a price also deletes the row it is linked to through vTrabajoPrecioIdAdic.
+        ' Deleting a price also deletes its copies in every list, the rows of its vIdGrupo; the
+        ' job's own copies are marked too, so that they are not saved over them afterwards.
         If tp.vTrabajoPrecioIdAdic > 0 Then
             Dim l_tits As List(Of trabajo_precio) = trabajo_precio.FillListByTrabajo(tp.trabajo_id, getConn)
-            For Each trpr In l_tits.FindAll(Function(x) x.id = tp.vTrabajoPrecioIdAdic)
+            For Each trpr In l_tits.FindAll(Function(x) x.id <> tp.id AndAlso x.vIdGrupo = tp.vIdGrupo)
                 lista_eliminar.Add(trpr)
             Next
+            Trabajo.lst_TrabajoPrecio.FindAll(Function(x) x.vIdGrupo = tp.vIdGrupo).ForEach(Sub(x) x.EstadoFila = "D")
         End If
         Dim f As DateTime = FechaHora
         For Each trpr In lista_eliminar

@@ -66,6 +66,42 @@ Partial Public Class PresupuestosTests
     End Sub
 
     <Fact>
+    Public Sub EliminarUnPrecioLoQuitaDeCadaListaYDaDeBajaLaCopiaEnUso()
+        ConDosListas(Sub(mayorista, rub)
+                         Dim t = trabajo.FillListByFilter(Sesion.Conn, rub, 0, "Service 100", Nothing).Single
+                         Dim enUso = Precios(rub).Single(Function(p) p.trabajo_id = t.id AndAlso p.lista_precio_id = mayorista.id)
+                         ' A second variation of the job in both lists, and an order using MAYORISTA's copy of the first.
+                         Guardado(Function(trn)
+                                      Dim tp As New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .nro_trabajo = "CG-2", .costo = 50}
+                                      tp.vTrabajoPrecioIdAdic = tp.Insert(Sesion.Conn, trn)
+                                      tp.Update(Sesion.Conn, trn)
+                                      tp.lista_precio_id = mayorista.id
+                                      tp.Insert(Sesion.Conn, trn)
+                                      Dim o As New orden With {.sucursal_id = Sesion.Abrir().Sucursal.id, .nro_orden = Unico("T"), .fecha_hora = ClsMain.FechaHora}
+                                      o.Insert(Sesion.Conn, trn)
+                                      Return New orden_trabajo With {.orden_id = o.id, .trabajo_precio_id = enUso.id}.Insert(Sesion.Conn, trn)
+                                  End Function)
+                         Dim frm As New FrmTrabajo(ClsVariablesSesion.Instancia)
+                         frm.Show()
+                         Try
+                             frm.txtTrabBus.Text = t.trabajo
+                             Llamar(frm, GetType(FrmTrabajo), "btnBuscar_Click", Nothing, Nothing)
+                             Llamar(frm, GetType(FrmTrabajo), "btnModificarTrabajo_Click", Nothing, Nothing)
+                             frm.dgvTrabajoPrecio.CurrentCell = frm.dgvTrabajoPrecio.Rows(0).Cells(frm.dgvTrabajoPrecio.FirstDisplayedScrollingColumnIndex)
+                             Llamar(frm, GetType(FrmTrabajo), "btnEliminarPrecio_Click", Nothing, Nothing)
+                             Dialogos.Mensaje(DialogResult.OK, "guardados")
+                             Dialogos.Durante(Sub() Llamar(frm, GetType(FrmTrabajo), "btnGuardar_Click", Nothing, Nothing))
+                         Finally
+                             frm.Close()
+                         End Try
+                         ' The first variation is gone from GENERAL and retired in MAYORISTA, where an order uses it; CG-2 stays in both.
+                         Dim leidos = trabajo_precio.FillListByTrabajo(t.id, Sesion.Conn)
+                         Assert.Equal({"CG-2", "CG-2", "(baja)"}, leidos.OrderBy(Function(p) p.vBaja).Select(Function(p) If(p.vBaja, "(baja)", p.nro_trabajo)))
+                         Assert.Equal(enUso.id, leidos.Single(Function(p) p.vBaja).id)
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LaActualizacionDeCostosCambiaCadaListaYFijarTodasLasFilas()
         ConDosListas(Sub(mayorista, rub)
                          Dim frm As New FrmActualizacionTrabajos
