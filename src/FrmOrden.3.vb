@@ -119,7 +119,6 @@ Partial Public Class FrmOrden
                     .Orden_producto_stk.EstadoFila = "D"c
                 End If
 
-                bgsProductos.DataSource = Nothing ' Emptied first: Mono's grid would go back to the old row.
                 bgsProductos.DataSource = .Orden.lst_OrdenProducto_stk.FindAll(Function(ps) ps.EstadoFila <> "D" And ps.tipo.ToUpper.Contains("PRODUCTO"))
 
                 bgsProductos.ResetBindings(False)
@@ -343,7 +342,6 @@ Partial Public Class FrmOrden
                 End If
                 .OrdenMaterial.EstadoFila = "D"c
             End If
-            bgsCostoMaterial.DataSource = Nothing ' Emptied first: Mono's grid would go back to the old row.
             bgsCostoMaterial.DataSource = .Orden.lst_OrdenMaterial.Where(
              Function(m) m.EstadoFila <> "D").ToList()
             bgsCostoMaterial.ResetBindings(False)

@@ -60,7 +60,6 @@ Partial Public Class FrmOrden
             End If
             ' Rebinding to v_lstFornituras refreshes the grid. ResetBindings(False) repaints
             ' values only, since the columns are unchanged.
-            bgsFornituras.DataSource = Nothing ' Emptied first: Mono's grid would go back to the old row.
             bgsFornituras.DataSource = .Orden.v_lstFornituras
             bgsFornituras.ResetBindings(False)
         End With
@@ -283,7 +282,6 @@ Partial Public Class FrmOrden
                 End If
             Next
 
-            bgsFornituras.DataSource = Nothing ' Emptied first: Mono's grid would go back to the old row.
             bgsFornituras.DataSource = Cls.Orden.v_lstFornituras
             bgsFornituras.ResetBindings(False)
 
@@ -294,8 +292,6 @@ Partial Public Class FrmOrden
             Else
                 .Orden_trabajo.EstadoFila = "D"
             End If
-            ' Emptied first: Mono's grid would go back to the old row, past the end of the shorter list.
-            bgsTrabajos.DataSource = Nothing
             bgsTrabajos.DataSource = .Orden.lst_OrdenTrabajo.Where(Function(t) t.EstadoFila <> "D").ToList
             bgsTrabajos.ResetBindings(False)
         End With

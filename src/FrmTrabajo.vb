@@ -660,7 +660,6 @@ Public Class FrmTrabajo
     Private Sub btnQuitarFornitura_Click(sender As System.Object, e As System.EventArgs) Handles btnQuitarFornitura.Click
         ' The record stays in the variation's list marked "D", and the view below filters it out.
         Me.FornituraSeleccionada.EstadoFila = "D"
-        Me.bgsFornituras.DataSource = Nothing ' Emptied first: Mono's grid would go back to the old row.
         Me.bgsFornituras.DataSource = Cls.Trabajo_Precio.lst_trabajo_fornitura.Where(Function(tf) tf.EstadoFila <> "D").ToList
         Me.bgsFornituras.ResetBindings(False)
     End Sub
@@ -715,7 +714,6 @@ Public Class FrmTrabajo
             End With
         Next
 
-        bgsFornituras.DataSource = Nothing ' Emptied first: Mono's grid would go back to the old row.
         bgsFornituras.DataSource = Cls.Trabajo_Precio.lst_trabajo_fornitura.Where(Function(tf) tf.EstadoFila <> "D").ToList
         bgsFornituras.ResetBindings(False)
 

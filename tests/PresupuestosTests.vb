@@ -104,11 +104,17 @@ Partial Public Class PresupuestosTests
     Public Sub UnTrabajoNuevoConSuVariacionSeGuardaYSeBusca()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim rub = RubroDeTrabajos(trn)
-                                 Dim nombre = Unico("AIRE SPLIT")
+                                 Dim aire = Unico("AIRE")
+                                 Dim nombre = aire & " SPLIT"
                                  Dim frm As New FrmTrabajo(ClsVariablesSesion.Instancia)
                                  frm.Show()
                                  Try
                                      NuevoTrabajo(frm, rub, nombre)
+                                     NuevoTrabajo(frm, rub, aire & " VENTANA")
+                                     frm.txtTrabBus.Text = aire
+                                     Llamar(frm, GetType(FrmTrabajo), "btnBuscar_Click", Nothing, Nothing)
+                                     ' The last job clicked, then a narrower search.
+                                     frm.dgvTrabajos.CurrentCell = frm.dgvTrabajos.Rows(1).Cells(0)
                                      frm.txtTrabBus.Text = nombre
                                      Llamar(frm, GetType(FrmTrabajo), "btnBuscar_Click", Nothing, Nothing)
                                      Dim t = CType(frm.dgvTrabajos.Rows(0).DataBoundItem, trabajo)

@@ -46,6 +46,8 @@ Public Class ClsEstilo
                 dgv.DefaultCellStyle.SelectionForeColor = Color.White
                 dgv.AlternatingRowsDefaultCellStyle.BackColor = colores("colorAlternado")
                 AddHandler dgv.DataSourceChanged, AddressOf EnlazarCuandoTengaLista
+                AddHandler dgv.DataSourceChanged, AddressOf SeguirLaLista
+                SeguirLaLista(dgv, EventArgs.Empty)
             End If
             Estilar(c)
         Next
@@ -68,6 +70,25 @@ Public Class ClsEstilo
                       dgv.DataSource = bs
                   End Sub
         AddHandler bs.DataSourceChanged, enlazar
+    End Sub
+
+    ''' <summary>
+    ''' Mono's grid, when its BindingSource is given another list, first hears that the list's
+    ''' properties changed (PropertyDescriptorChanged), before the BindingSource's CurrencyManager has
+    ''' brought its position within the new list, and goes back to that old row: past the end of a
+    ''' shorter list it throws. The CurrencyManager raises MetaDataChanged just before the grid hears
+    ''' it; refreshed then, it brings its position within the list first.
+    ''' </summary>
+    Private Shared Sub SeguirLaLista(sender As Object, e As EventArgs)
+        Dim bs = TryCast(CType(sender, DataGridView).DataSource, BindingSource)
+        If bs Is Nothing Then Return
+        RemoveHandler bs.CurrencyManager.MetaDataChanged, AddressOf AcotarPosicion
+        AddHandler bs.CurrencyManager.MetaDataChanged, AddressOf AcotarPosicion
+    End Sub
+
+    Private Shared Sub AcotarPosicion(sender As Object, e As EventArgs)
+        Dim cm = CType(sender, CurrencyManager)
+        If cm.Position >= cm.Count Then cm.Refresh()
     End Sub
 
     ''' <summary>Sets the control's property (by name, any case) to the named colour.</summary>
