@@ -22,6 +22,7 @@ Partial Public Class PresupuestosTests
                      Return 0
                  End Function)
         ClsEnumerados.Instancia.lstListaPrecio = Nothing
+        ClsEnumerados.Instancia.lst_Rubro = Nothing
         Try
             codigo(mayorista, rub)
         Finally
