@@ -37,9 +37,6 @@ Public Class InventariosTests
         Public Function DiferenciasDeposito() As List(Of inventario_diferencia)
             Return CType(dgvDifDep.DataSource, List(Of inventario_diferencia))
         End Function
-        Public Function FormInventario() As Form
-            Return InstanciarFormInventario()
-        End Function
     End Class
 
     ''' <summary>The count screen: a number typed or scanned in txtCodBar and Enter run btnAgregarLinea_Click, as txtCodBar's KeyDown does.</summary>
@@ -191,13 +188,21 @@ Public Class InventariosTests
     End Sub
 
     <Fact>
-    Public Sub ElInventarioDeUnDepositoApareceEnLaListaDeInventariosDeServicio()
+    Public Sub ElInventarioDeUnDepositoApareceEnLaListaYSuConteoSeDesechaAlCerrarse()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim dep = NuevoDeposito(trn, "Taller")
                                  Using c = AbrirConteo(trn, dep), f As New Diferencias
                                      f.Show()
                                      Assert.Contains(f.Listados, Function(x) x.id = c.InvDep.id AndAlso x.estado = "ABIERTO")
-                                     Assert.IsType(Of FrmInventarioDepositoServ)(f.FormInventario)
+                                     ' The count Abrir shows is disposed when it closes, not left to Mono's finalizer (which lays it out off the UI thread).
+                                     f.Elegir(c.InvDep)
+                                     Dim conteo As FrmInventarioDepositoServ = Nothing
+                                     Dialogos.Responder(Of FrmInventarioDepositoServ)(Sub(x)
+                                                                                          conteo = x
+                                                                                          Dialogos.Pulsar(x, "Cerrar")
+                                                                                      End Sub)
+                                     Dialogos.Durante(Sub() Dialogos.Pulsar(f, "Abrir"))
+                                     Assert.True(conteo.IsDisposed)
                                  End Using
                              End Sub)
     End Sub

@@ -88,11 +88,12 @@ Public Class FrmDiferenciasInventarios
     ''' <summary>A new inventory of one deposit chosen from the sucursal's.</summary>
     Protected Overridable Sub btnNuevoInvDepositos_Click(sender As Object, e As EventArgs) Handles btnNuevoInvDepositos.Click
         If Not Autorizado(strAutoINVENTARIO_AGIL) Then Return
-        Dim dlg As New FrmGrupoInventarioServ(True, False) With {.Text = "Depósito a inventariar"}
-        If dlg.ShowDialog() = DialogResult.OK Then
-            Cls.Inventario = Cls.GenerarInventarioDeGrupo(CType(dlg.Tag, List(Of deposito)).Take(1).ToList, True, Nothing, inventarioPertenece)
-            btnBuscar_Click(Nothing, Nothing)
-        End If
+        Using dlg As New FrmGrupoInventarioServ(True, False) With {.Text = "Depósito a inventariar"}
+            If dlg.ShowDialog() = DialogResult.OK Then
+                Cls.Inventario = Cls.GenerarInventarioDeGrupo(CType(dlg.Tag, List(Of deposito)).Take(1).ToList, True, Nothing, inventarioPertenece)
+                btnBuscar_Click(Nothing, Nothing)
+            End If
+        End Using
     End Sub
 
     ''' <summary>A new inventory of a group of deposits.</summary>
@@ -102,11 +103,12 @@ Public Class FrmDiferenciasInventarios
             MessageBox.Show(strRefrescarDep, "Atención")
             Return
         End If
-        Dim dlg As New FrmGrupoInventarioServ(False, True)
-        If dlg.ShowDialog() = DialogResult.OK Then
-            Cls.Inventario = Cls.GenerarInventarioDeGrupo(dlg.Tag, True, Nothing, inventarioPertenece)
-            btnBuscar_Click(Nothing, Nothing)
-        End If
+        Using dlg As New FrmGrupoInventarioServ(False, True)
+            If dlg.ShowDialog() = DialogResult.OK Then
+                Cls.Inventario = Cls.GenerarInventarioDeGrupo(dlg.Tag, True, Nothing, inventarioPertenece)
+                btnBuscar_Click(Nothing, Nothing)
+            End If
+        End Using
     End Sub
 
     Protected Overridable Function InstanciarFormInventario() As Form
@@ -116,7 +118,9 @@ Public Class FrmDiferenciasInventarios
     Private Sub btnAbrir_Click(sender As Object, e As EventArgs) Handles btnAbrir.Click, dgvInventarios.CellDoubleClick
         If dgvInventarios.CurrentRow Is Nothing Then Return
         If Cls.InventarioDeposito.estado = "ABIERTO" AndAlso Not Autorizado(strAutoINVENTARIO_AGIL) Then Return
-        InstanciarFormInventario().ShowDialog()
+        Using f = InstanciarFormInventario()
+            f.ShowDialog()
+        End Using
         btnBuscar_Click(Nothing, Nothing)
     End Sub
 

@@ -115,10 +115,11 @@ Public Class FrmInventarioDeposito
     Protected Overridable Sub btnAgregarLinea_Click(sender As Object, e As EventArgs) Handles btnAgregarLinea.Click
         Dim prod As producto = Nothing
         If sender Is btnAgregarLinea Then
-            Dim dlg As New DlgProductoExistencias(Nothing, False, txtCodBar.Text, True, Nothing, True, False, False, False, False, 0D, Nothing,
-                                                 False, False, Nothing, 0, True, True, "", False)
-            If dlg.ShowDialog() <> DialogResult.OK Then Return
-            prod = CType(dlg.Tag, List(Of npProductoExistencia)).First.Producto
+            Using dlg As New DlgProductoExistencias(Nothing, False, txtCodBar.Text, True, Nothing, True, False, False, False, False, 0D, Nothing,
+                                                   False, False, Nothing, 0, True, True, "", False)
+                If dlg.ShowDialog() <> DialogResult.OK Then Return
+                prod = CType(dlg.Tag, List(Of npProductoExistencia)).First.Producto
+            End Using
         ElseIf Not String.IsNullOrWhiteSpace(txtCodBar.Text) Then
             prod = ClsProductoExistencia.BuscarProductos(txtCodBar.Text).FirstOrDefault(Function(x) x.cod_bar = txtCodBar.Text.Trim)
         End If
@@ -152,9 +153,10 @@ Public Class FrmInventarioDeposito
     ''' <summary>Lists the differences the count shows now (by state, by deposit and by quantity).</summary>
     Private Sub btnDiferenciasDeposito_Click(sender As Object, e As EventArgs) Handles btnDiferenciasDeposito.Click
         Dim lst = Cls.CalcularDiferencias(Cls.InventarioDeposito, strDiferenciaEstado, strDiferenciaDeposito, strDiferenciaEstado.Replace("ESTADO", "CANTIDAD"))
-        Dim f As New DlgLista With {.Text = "Diferencias del depósito"}
-        f.Controls.OfType(Of DataGridView).First.DataSource = lst.Select(Function(d) New With {.Tipo = d.tipo, .Item = d.vProducto, .Deposito = d.vDeposito, .Sistema = d.sistema, .Fisico = d.fisico}).ToList
-        f.ShowDialog()
+        Using f As New DlgLista With {.Text = "Diferencias del depósito"}
+            f.Controls.OfType(Of DataGridView).First.DataSource = lst.Select(Function(d) New With {.Tipo = d.tipo, .Item = d.vProducto, .Deposito = d.vDeposito, .Sistema = d.sistema, .Fisico = d.fisico}).ToList
+            f.ShowDialog()
+        End Using
     End Sub
 
 End Class

@@ -148,20 +148,22 @@ Public Class FrmFacturaExistencia
     End Sub
 
     Private Sub btnCliente_Click(sender As Object, e As EventArgs) Handles btnCliente.Click
-        Dim dlg As New modEntidad.DlgCliente
-        If dlg.ShowDialog() = DialogResult.OK Then
-            Entidad = CType(dlg.Tag, entidad)
-            MostrarCliente()
-        End If
+        Using dlg As New modEntidad.DlgCliente
+            If dlg.ShowDialog() = DialogResult.OK Then
+                Entidad = CType(dlg.Tag, entidad)
+                MostrarCliente()
+            End If
+        End Using
     End Sub
 
     Private Sub btnProducto_Click(sender As Object, e As EventArgs) Handles btnProducto.Click
-        Dim dlg As New DlgProductoExistencias(Nothing, True, "", False, Nothing, True, True, False, True, False, 0D, Nothing, False, False, Nothing, 0, True, False, "", False)
-        If dlg.ShowDialog() <> DialogResult.OK Then Return
-        For Each pe As npProductoExistencia In CType(dlg.Tag, List(Of npProductoExistencia))
-            Lineas.Add(New LineaVenta With {.descripcion = pe.Producto.descripcion, .producto_id = pe.producto_id, .precio = pe.Producto.vPrecioVta,
-                       .cantidad = Math.Max(1D, pe.cantidad)})
-        Next
+        Using dlg As New DlgProductoExistencias(Nothing, True, "", False, Nothing, True, True, False, True, False, 0D, Nothing, False, False, Nothing, 0, True, False, "", False)
+            If dlg.ShowDialog() <> DialogResult.OK Then Return
+            For Each pe As npProductoExistencia In CType(dlg.Tag, List(Of npProductoExistencia))
+                Lineas.Add(New LineaVenta With {.descripcion = pe.Producto.descripcion, .producto_id = pe.producto_id, .precio = pe.Producto.vPrecioVta,
+                           .cantidad = Math.Max(1D, pe.cantidad)})
+            Next
+        End Using
     End Sub
 
     Private Sub btnLinea_Click(sender As Object, e As EventArgs) Handles btnLinea.Click
@@ -184,12 +186,13 @@ Public Class FrmFacturaExistencia
     Private Sub btnPromocion_Click(sender As Object, e As EventArgs) Handles btnPromocion.Click
         If dgvLineas.CurrentRow Is Nothing Then Return
         Dim l = CType(dgvLineas.CurrentRow.DataBoundItem, LineaVenta)
-        Dim dlg As New DlgPromocion("FACTURA CLIENTE", l.descuento, l.cantidad * l.precio, Nothing, True, True, Nothing, Nothing, Entidad, Nothing, True, Nothing, Nothing, False)
-        If dlg.ShowDialog() = DialogResult.OK Then
-            Dim p = CType(dlg.Tag, promocion_linea)
-            l.descuento = If(p.tipo.ToUpper = "PORCENTAJE", l.cantidad * l.precio * p.descuento / 100, p.descuento)
-            Lineas.ResetItem(Lineas.IndexOf(l))
-        End If
+        Using dlg As New DlgPromocion("FACTURA CLIENTE", l.descuento, l.cantidad * l.precio, Nothing, True, True, Nothing, Nothing, Entidad, Nothing, True, Nothing, Nothing, False)
+            If dlg.ShowDialog() = DialogResult.OK Then
+                Dim p = CType(dlg.Tag, promocion_linea)
+                l.descuento = If(p.tipo.ToUpper = "PORCENTAJE", l.cantidad * l.precio * p.descuento / 100, p.descuento)
+                Lineas.ResetItem(Lineas.IndexOf(l))
+            End If
+        End Using
     End Sub
 
     Private Sub dgvLineas_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvLineas.CellEndEdit
