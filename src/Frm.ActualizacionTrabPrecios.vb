@@ -45,8 +45,9 @@ Public Class FrmActualizacionTrabajos
 
         txtPorcentaje.Text = 0
         ' The other lists the update can reach: the default list is always updated.
+        Dim idDefecto = parametro.GetIdListaPrecioDefecto
         With chklListasPrecio
-            .DataSource = ClsEnumerados.Instancia.lstListaPrecio.Where(Function(l) Not l.vBaja AndAlso l.id <> parametro.GetIdListaPrecioDefecto).ToList
+            .DataSource = ClsEnumerados.Instancia.lstListaPrecio.Where(Function(l) Not l.vBaja AndAlso l.id <> idDefecto).ToList
             .ValueMember = "id"
             .DisplayMember = "nombre"
         End With
