@@ -20,7 +20,8 @@ Public Class OrdenesTests
     <Fact>
     Public Sub LosFiltrosDeEstadoMiranLaUltimaLinea()
         Sesion.EnTransaccion(Sub(trn)
-                                 Dim t0 = ClsMain.FechaHora.AddDays(-1)
+                                 ' Noon, so that the lines a minute apart stay on one day whenever the test runs.
+                                 Dim t0 = ClsMain.FechaHoy.AddDays(-1).AddHours(12)
                                  Dim ingresada = NuevaOrden(trn, t0, "INGRESADA")
                                  Dim entregada = NuevaOrden(trn, t0, "INGRESADA", "LISTA PARA ENTREGA", "ENTREGADA")
                                  Dim reingresada = NuevaOrden(trn, t0, "INGRESADA", "ENTREGADA", "REINGRESADA")
