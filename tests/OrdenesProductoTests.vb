@@ -917,6 +917,7 @@ Public Class OrdenesProductoTests
     <Fact>
     Public Sub UnaAdvertenciaSeAbreYSeCierraConSuMotivo()
         Dim car = NuevaCaracteristica("ADVERTENCIA ORDEN")
+        Dim desde = ClsMain.FechaHora
         Dim id = Guardado(Function(trn) NuevaOrden(trn).Orden.id)
         Dim frm = Lista(Cargar(id))
         Try
@@ -933,7 +934,7 @@ Public Class OrdenesProductoTests
         End Try
         Dim oc = Cargar(id).lst_OrdenCaracteristica.Single
         Assert.Equal({"Sin repuesto", "Llegó"}, {oc.observacion_inicio, oc.observacion_fin})
-        Assert.Equal(Date.Today, oc.inicio.Date)
+        Assert.InRange(oc.inicio, desde, ClsMain.FechaHora)
     End Sub
 
     <Fact>

@@ -53,6 +53,7 @@ Partial Public Class OrdenesTrabajoTests
         Dim menus = {("ESTADO ORDEN PENDIENTE", "btnOrdNuevoPendiente_Click", "btnOrdSuspension", "Finalizar: "), ("SITUACION ORDEN", "btnOrdNuevaSituacion_Click", "btnOrdSituacion", "Finalizar: "),
                      ("SUGERENCIA ORDEN", "btnOrdNuevaSugerencia_Click", "btnOrdSugerencia", "Quitar: "), ("CONTROL DE CALIDAD ORDEN", Nothing, "btnOrdControlCalidad", "Finalizar: ")}
         Dim cars = menus.Select(Function(m) NuevaCaracteristica(m.Item1)).ToList
+        Dim desde = ClsMain.FechaHora
         ' The quality check is opened elsewhere: the order comes with it.
         Dim o = Guardado(Function(trn)
                              Dim x = OrdenNueva(trn).Orden
@@ -91,7 +92,7 @@ Partial Public Class OrdenesTrabajoTests
         For Each oc In ocs
             Assert.Equal({If(oc.caracteristica_id = cars(2).id, "Cambia", "Abre"), "Cierra"}, {oc.observacion_inicio, oc.observacion_fin})
             Assert.Equal(Sesion.Abrir().Usuario.id, oc.usuario_fin_id)
-            Assert.Equal(Date.Today, oc.inicio.Date)
+            Assert.InRange(oc.inicio, desde, ClsMain.FechaHora)
         Next
     End Sub
 
