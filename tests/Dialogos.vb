@@ -105,6 +105,27 @@ Public Module Dialogos
     ''' <summary>In an Open or Save dialog: types the path (a file, or a folder to go to) and presses Open or Save.</summary>
     Public Sub Archivo(f As Form, ruta As String)
         Controles(Of ComboBox)(f).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = ruta
+        Aceptar(f)
+    End Sub
+
+    ''' <summary>
+    ''' Presses Open or Save once the dialog has stopped drawing the pictures it lists. Mono's dialog draws them on a thread that holds
+    ''' a lock while it waits for the window, and the button first takes that lock: pressed at once after a listing, as no user is
+    ''' quick enough to, both wait for ever. The drawing is stopped as the dialog stops it, answering the window meanwhile.
+    ''' </summary>
+    Public Sub Aceptar(f As Form)
+        Const Oculto = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim vista = Controles(Of ListView)(f).Single
+        Dim creador = vista.GetType.GetField("thumbCreator", Oculto).GetValue(vista)
+        If creador IsNot Nothing Then
+            Dim cerrojo = creador.GetType.GetField("lockobject", Oculto).GetValue(creador)
+            Do Until Threading.Monitor.TryEnter(cerrojo)
+                Application.DoEvents()
+            Loop
+            creador.GetType.GetField("stopped", Oculto).SetValue(creador, True)
+            Threading.Monitor.Exit(cerrojo)
+            vista.GetType.GetField("thumbCreator", Oculto).SetValue(vista, Nothing)
+        End If
         CType(f.AcceptButton, Button).PerformClick()
     End Sub
 

@@ -14,7 +14,7 @@ Partial Public Class OrdenesTrabajoTests
         End While
         If item Is Nothing Then Throw New Exception("el diálogo no lista " & archivo)
         item.Selected = True
-        CType(d.AcceptButton, Button).PerformClick()
+        Dialogos.Aceptar(d)
     End Sub
 
     <Fact>
