@@ -110,13 +110,14 @@ Public Module Dialogos
 
     ''' <summary>
     ''' Presses Open or Save once the dialog has stopped drawing the pictures it lists. Mono's dialog draws them on a thread that holds
-    ''' a lock while it waits for the window, and the button first takes that lock: pressed at once after a listing, as no user is
-    ''' quick enough to, both wait for ever. The drawing is stopped as the dialog stops it, answering the window meanwhile.
+    ''' a lock while it waits for the window, and the button first takes that lock: pressed at once after a listing, both wait for
+    ''' ever. The drawing is stopped as the dialog stops it, answering the window meanwhile.
     ''' </summary>
     Public Sub Aceptar(f As Form)
         Const Oculto = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim vista = Controles(Of ListView)(f).Single
-        Dim creador = vista.GetType.GetField("thumbCreator", Oculto).GetValue(vista)
+        Dim campo = vista.GetType.GetField("thumbCreator", Oculto)
+        Dim creador = campo.GetValue(vista)
         If creador IsNot Nothing Then
             Dim cerrojo = creador.GetType.GetField("lockobject", Oculto).GetValue(creador)
             Do Until Threading.Monitor.TryEnter(cerrojo)
@@ -124,7 +125,7 @@ Public Module Dialogos
             Loop
             creador.GetType.GetField("stopped", Oculto).SetValue(creador, True)
             Threading.Monitor.Exit(cerrojo)
-            vista.GetType.GetField("thumbCreator", Oculto).SetValue(vista, Nothing)
+            campo.SetValue(vista, Nothing)
         End If
         CType(f.AcceptButton, Button).PerformClick()
     End Sub
