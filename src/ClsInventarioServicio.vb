@@ -17,13 +17,14 @@ Public Class ClsInventarioServicio
         Dim listaOrden As List(Of orden) = (From x In listaFiltrada Select x.Orden).ToList()
 
         If abrirBuscador Then
-            Dim dlg As New DlgOrdenes(listaOrden, Nothing, False, False, nro)
+            Using dlg As New DlgOrdenes(listaOrden, Nothing, False, False, nro)
 
-            If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                listaOrdenCobrada = dlg.Tag
-            Else
-                Return ListaAComprar
-            End If
+                If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    listaOrdenCobrada = dlg.Tag
+                Else
+                    Return ListaAComprar
+                End If
+            End Using
         Else
             'Si viene con nro
             Dim idpos As Integer = nro.IndexOf("-")
