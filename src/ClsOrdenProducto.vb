@@ -321,6 +321,7 @@ Public Class ClsOrdenProducto
         Next
 
         Dim lstPC As New List(Of producto_cantidad)
+        Dim equipoEstadoInsertado As Boolean = False
 
         'Solo los producto_stk, no deberia haber producto_cantidad
         For Each ops As orden_producto_stk In Orden.lst_OrdenProducto_stk
@@ -471,13 +472,14 @@ Public Class ClsOrdenProducto
 
                         ' If the state operation of this budget already points to the order's
                         ' current equipment state, it is only attached to the order. Otherwise the
-                        ' order's own equipment state record is inserted.
-                        If equipoEstOpDB.equipo_estado_id = Orden.vEquipoEstado.id Then
+                        ' order's own equipment state record is inserted, once per save.
+                        If Orden.vEquipoEstado.id > 0 AndAlso equipoEstOpDB.equipo_estado_id = Orden.vEquipoEstado.id Then
                             equipoEstOpDB.orden_id = Orden.id
                             equipoEstOpDB.Update(getConn, gettrn)
-                        Else
+                        ElseIf Not equipoEstadoInsertado Then
                             Orden.EquipoEstadoOrden.orden_id = Orden.id
                             Orden.EquipoEstadoOrden.Insert(getConn, gettrn)
+                            equipoEstadoInsertado = True
                         End If
 
                     End If
@@ -548,14 +550,15 @@ Public Class ClsOrdenProducto
                     Dim equipoEstOpDB As New equipo_estado_operacion
                     equipoEstOpDB.FillByPresupuesto(PresupuestoId, getConn)
 
-                    ' Unlike the product loop, an equipment state id of 0 always leads to
-                    ' inserting the order's own record.
+                    ' As in the product loop, an equipment state id of 0 leads to inserting the
+                    ' order's own record, unless it was already inserted in this save.
                     If Orden.vEquipoEstado.id > 0 AndAlso equipoEstOpDB.equipo_estado_id = Orden.vEquipoEstado.id Then
                         equipoEstOpDB.orden_id = Orden.id
                         equipoEstOpDB.Update(getConn, gettrn)
-                    Else
+                    ElseIf Not equipoEstadoInsertado Then
                         Orden.EquipoEstadoOrden.orden_id = Orden.id
                         Orden.EquipoEstadoOrden.Insert(getConn, gettrn)
+                        equipoEstadoInsertado = True
                     End If
 
                 End If
