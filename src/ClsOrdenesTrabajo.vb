@@ -1146,7 +1146,10 @@ Public Class ClsOrdenesTrabajo
                 .motivo_id = ObjComunic.getMotivoId("ORDEN " & nuevoEstado.ToUpper, "ORDEN DE TRABAJO")
                 ' Without a configured motive the method returns without writing anything. It also
                 ' skips the reset of lst_OrdenLinea at the end.
-                If .motivo_id = 0 Then Exit Sub
+                If .motivo_id = 0 Then
+                    If guardar Then Me.gettrn.Rollback()
+                    Exit Sub
+                End If
 
                 .usuario_id = ClsVariablesSesion.Instancia.Usuario.id
                 .valoracion = ClsEnumerados.Instancia.lst_Valoracion_Com_Linea.Last
