@@ -114,7 +114,7 @@ Partial Public Class ClsServicios
                         End Try
                     End With
                 Else
-                    Dim tareas = Orden.lst_OrdenLinea.First.Comunicacion_Linea.lst_Tarea.Where(Function(t) t.tarea_categoria_id = tarea_categoria.getTareaCategoriaId("COMPROMISO CON CLIENTE", "ORDEN DE TRABAJO")).ToList
+                    Dim tareas = OrdenLinea.Comunicacion_Linea.lst_Tarea.Where(Function(t) t.tarea_categoria_id = tarea_categoria.getTareaCategoriaId("COMPROMISO CON CLIENTE", "ORDEN DE TRABAJO")).ToList
                     If tareas.Count > 0 Then
                         Dim tar_ As tarea = tareas.First
                         If Not Orden.fecha_compromiso = tar_.fecha_hora_tarea Then
@@ -287,6 +287,7 @@ Partial Public Class ClsServicios
                     End With
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    i += 1
                 End Try
             End While
         End If
