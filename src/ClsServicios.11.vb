@@ -47,6 +47,8 @@ Partial Public Class ClsServicios
 
         Dim oFoto As New ClsImagenFoto
 
+        Dim fotoIdAnterior = Me.Orden.getAdicional("foto_id")
+
         IniciarTrn()
 
         Try
@@ -74,11 +76,13 @@ Partial Public Class ClsServicios
             gettrn.Commit()
         Catch ex As Exception
             gettrn.Rollback()
+            Me.Orden.setAdicional("foto_id", fotoIdAnterior)
             MessageBox.Show(My.Resources.Resources.ERROR_GUARDAR & vbCrLf & vbCrLf &
                             ex.Message, "Atención", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Return Nothing
         End Try
 
-        ' Returned whether or not the transaction committed.
+        ' Returned only when the transaction committed.
         Return fotOT
     End Function
     Protected Function ObtenerPDFOrden() As foto
