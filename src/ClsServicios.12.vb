@@ -52,9 +52,9 @@ Partial Public Class ClsServicios
         If IsNothing(lineaACopiar) Then
             'Si entra acá significa que el estado anterior es el de una etapa posterior.
             'Por ejemplo, el estado anterior de SIN TRABAJOS es en RECEPCION
-            lineaACopiar = Orden.lst_OrdenLinea.OrderByDescending(Function(x) x.fechahora).ToList.Find(Function(x) x.estado = ClsEnumerados.getEstadoVehiculoSiguiente(x.estado))
+            lineaACopiar = Orden.lst_OrdenLinea.OrderByDescending(Function(x) x.fechahora).ToList.Find(Function(x) x.estado = ClsEnumerados.getEstadoVehiculoSiguiente(estadoOrdenLinea))
         End If
-        If lineaACopiar.id > 0 Then
+        If lineaACopiar IsNot Nothing AndAlso lineaACopiar.id > 0 Then
             estadoOrdenLinea = lineaACopiar.estado
 
             ' The new line is a copy of an earlier one. id 0 makes Insert create a row, and the
