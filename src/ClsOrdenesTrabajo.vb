@@ -590,8 +590,9 @@ Public Class ClsOrdenesTrabajo
                             End If
                         End If
                     End If
-                    ' From here on the in-memory order holds the swap, even if the save below is
-                    ' skipped or fails.
+                    ' From here on the in-memory order holds the swap, even if the save below
+                    ' fails.
+                    Dim estadoPrevio As String = Me.OrdenFornitura.EstadoFila
                     Me.OrdenFornitura.EstadoFila = "D"
                     Me.Orden.lst_OrdenProducto_stk.Add(Me.OrdenFornituraStk)
 
@@ -614,9 +615,13 @@ Public Class ClsOrdenesTrabajo
                             .observaciones &= Me.crearDescripcionDialogo()
 
                             .motivo_id = motivo.getMotivoId("ASIGNACION DE FORNITURA", motivo.getMotivoId("ORDEN DE TRABAJO", 0, ""), "INTERNA")
-                            ' Without a configured motive nothing is saved, though the swap above
-                            ' stays in memory.
-                            If .motivo_id = 0 Then Exit Sub
+                            ' Without a configured motive nothing is saved, and the swap above is
+                            ' undone in memory.
+                            If .motivo_id = 0 Then
+                                Me.OrdenFornitura.EstadoFila = estadoPrevio
+                                Me.Orden.lst_OrdenProducto_stk.Remove(Me.OrdenFornituraStk)
+                                Exit Sub
+                            End If
                         End With
                     End If
                     If persistir Then

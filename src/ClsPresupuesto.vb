@@ -545,11 +545,11 @@ Public Class ClsPresupuesto
                     .Motivo.pertenece = pc.Caracteristica.tipo
                     ' The motive id is the list count before any add, plus one. The first new
                     ' description gets 1 and the next gets 2. A description already in the list is
-                    ' not added again, but its line still gets the current count plus one as its
-                    ' id.
+                    ' not added again, and its line takes that motive's id.
                     .Motivo.id = modEntities.ClsEnumerados.Instancia.Motivos.Count + 1
                     If Not modEntities.ClsEnumerados.Instancia.Motivos.Exists(Function(x) x.descripcion = cl.Motivo.descripcion) Then _
                         modEntities.ClsEnumerados.Instancia.Motivos.Add(cl.Motivo)
+                    .Motivo.id = modEntities.ClsEnumerados.Instancia.Motivos.Find(Function(x) x.descripcion = cl.Motivo.descripcion).id
                     If Not modEntities.ClsEnumerados.Instancia.lstMotivoPertenece.Exists(Function(x) x = cl.Motivo.pertenece) Then _
                        modEntities.ClsEnumerados.Instancia.lstMotivoPertenece.Add(cl.Motivo.pertenece)
                     .observaciones = pc.observacion_inicio
@@ -570,6 +570,7 @@ Public Class ClsPresupuesto
                         .Motivo.id = modEntities.ClsEnumerados.Instancia.Motivos.Count + 1
                         If Not modEntities.ClsEnumerados.Instancia.Motivos.Exists(Function(x) x.descripcion = cl.Motivo.descripcion) Then _
                         modEntities.ClsEnumerados.Instancia.Motivos.Add(cl.Motivo)
+                        .Motivo.id = modEntities.ClsEnumerados.Instancia.Motivos.Find(Function(x) x.descripcion = cl.Motivo.descripcion).id
                         If Not modEntities.ClsEnumerados.Instancia.lstMotivoPertenece.Exists(Function(x) x = cl.Motivo.pertenece) Then _
                        modEntities.ClsEnumerados.Instancia.lstMotivoPertenece.Add(cl.Motivo.pertenece)
                         .observaciones = pc.observacion_fin

@@ -45,7 +45,7 @@ Partial Public Class ClsServicios
         ' every call, so afterwards they hold only the motives and groups of this order's history.
         ClsEnumerados.Instancia.Motivos.Clear()
         ClsEnumerados.Instancia.lstMotivoPertenece.Clear()
-        For Each linea In Orden.lst_OrdenLinea
+        For Each linea In ord.lst_OrdenLinea
 
 
             Dim comm_l As New comunicacion_linea
@@ -58,6 +58,8 @@ Partial Public Class ClsServicios
             comm_l.Motivo.id = ClsEnumerados.Instancia.Motivos.Count + 1
             If Not ClsEnumerados.Instancia.Motivos.Exists(Function(x) x.descripcion = comm_l.Motivo.descripcion AndAlso x.pertenece = comm_l.Motivo.pertenece) Then
                 ClsEnumerados.Instancia.Motivos.Add(comm_l.Motivo)
+            Else
+                comm_l.Motivo.id = ClsEnumerados.Instancia.Motivos.Find(Function(x) x.descripcion = comm_l.Motivo.descripcion AndAlso x.pertenece = comm_l.Motivo.pertenece).id
             End If
             If Not ClsEnumerados.Instancia.lstMotivoPertenece.Exists(Function(x) x = comm_l.Motivo.pertenece) Then ClsEnumerados.Instancia.lstMotivoPertenece.Add(comm_l.Motivo.pertenece)
             comm_l.observaciones = "La orden se colocó en estado " & linea.estado & "."
@@ -67,7 +69,7 @@ Partial Public Class ClsServicios
         Next
 
 
-        For Each caract In Orden.lst_OrdenCaracteristica
+        For Each caract In ord.lst_OrdenCaracteristica
             Dim comm_l As New comunicacion_linea
             comm_l.fechahora = caract.inicio
             comm_l.Usuario = caract.UsuarioInicio
@@ -76,6 +78,8 @@ Partial Public Class ClsServicios
             comm_l.Motivo.id = ClsEnumerados.Instancia.Motivos.Count + 1
             If Not ClsEnumerados.Instancia.Motivos.Exists(Function(x) x.descripcion = comm_l.Motivo.descripcion AndAlso x.pertenece = comm_l.Motivo.pertenece) Then
                 ClsEnumerados.Instancia.Motivos.Add(comm_l.Motivo)
+            Else
+                comm_l.Motivo.id = ClsEnumerados.Instancia.Motivos.Find(Function(x) x.descripcion = comm_l.Motivo.descripcion AndAlso x.pertenece = comm_l.Motivo.pertenece).id
             End If
             If Not ClsEnumerados.Instancia.lstMotivoPertenece.Exists(Function(x) x = comm_l.Motivo.pertenece) Then ClsEnumerados.Instancia.lstMotivoPertenece.Add(comm_l.Motivo.pertenece)
             comm_l.observaciones = caract.observacion_inicio
@@ -95,6 +99,8 @@ Partial Public Class ClsServicios
                 comm_l.Motivo.id = ClsEnumerados.Instancia.Motivos.Count + 1
                 If Not ClsEnumerados.Instancia.Motivos.Exists(Function(x) x.descripcion = comm_l.Motivo.descripcion AndAlso x.pertenece = comm_l.Motivo.pertenece) Then
                     ClsEnumerados.Instancia.Motivos.Add(comm_l.Motivo)
+                Else
+                    comm_l.Motivo.id = ClsEnumerados.Instancia.Motivos.Find(Function(x) x.descripcion = comm_l.Motivo.descripcion AndAlso x.pertenece = comm_l.Motivo.pertenece).id
                 End If
                 If Not ClsEnumerados.Instancia.lstMotivoPertenece.Exists(Function(x) x = comm_l.Motivo.pertenece) Then ClsEnumerados.Instancia.lstMotivoPertenece.Add(comm_l.Motivo.pertenece)
                 comm_l.observaciones = caract.observacion_fin
@@ -226,6 +232,7 @@ Partial Public Class ClsServicios
                 End If
                 ' PersistirFornituraReal deletes the line marked "D" and inserts the lines marked
                 ' "N", so both marks must be set before saving.
+                Dim estadoPrevio As String = orden_fornitura.EstadoFila
                 orden_fornitura.EstadoFila = "D"
                 Orden.lst_OrdenProducto_stk.Add(Orden_Fornitura_stk)
 
@@ -252,7 +259,11 @@ Partial Public Class ClsServicios
                         .motivo_id = motivo.getMotivoId("ASIGNACION DE FORNITURA", motivo.getMotivoId("ORDEN DE TRABAJO", 0, ""), "INTERNA")
 
                         ' Without the motive the method leaves before any database write.
-                        If .motivo_id = 0 Then Exit Sub
+                        If .motivo_id = 0 Then
+                            orden_fornitura.EstadoFila = estadoPrevio
+                            Orden.lst_OrdenProducto_stk.Remove(Orden_Fornitura_stk)
+                            Exit Sub
+                        End If
 
                     End With
                 End If
