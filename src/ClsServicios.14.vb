@@ -292,6 +292,7 @@ Partial Public Class ClsServicios
                 ' With no motive configured for "ORDEN <estado>", the change stops here without
                 ' raising. Nothing further is persisted.
                 If .motivo_id = 0 Then
+                    If guardar Then gettrn.Rollback()
                     Exit Sub
                 End If
 
