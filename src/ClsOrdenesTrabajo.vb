@@ -1409,7 +1409,8 @@ Public Class ClsOrdenesTrabajo
                             Call prodStk.FillByproducto_stk(.producto_stk_id, Me.getConn)
                             prodStk.DatosFromProducto()
 
-                            For Each propStkLast As propiedad_producto_stk In prodStk.v_lst_UltimasPropiedadesProducto_stk
+                            Dim lstPropStkBD As New List(Of propiedad_producto_stk)(prodStk.v_lst_UltimasPropiedadesProducto_stk)
+                            For Each propStkLast As propiedad_producto_stk In lstPropStkBD
                                 Call propStkLast.Delete(Me.getConn, Me.gettrn)
                             Next
 
@@ -1426,8 +1427,8 @@ Public Class ClsOrdenesTrabajo
                                 End If
                                 PPStk.producto_stk_id = .Producto_stk.id
 
-                                Dim PropStKOrig As New propiedad_producto_stk
-                                Call PropStKOrig.FillBypropiedad_producto_stk(PPStk.producto_stk_id, PPStk.propiedad_id, PPStk.fecha_hora, Me.getConn)
+                                ' The stored row is looked up among those read before the delete.
+                                Dim PropStKOrig As propiedad_producto_stk = If(lstPropStkBD.Find(Function(x) x.propiedad_id = PPStk.propiedad_id AndAlso x.fecha_hora = PPStk.fecha_hora), New propiedad_producto_stk)
 
                                 ' A property keeps its date unless it has none, or its value
                                 ' differs from the stored row with the same date. Changed values

@@ -186,6 +186,8 @@ Partial Public Class ClsServicios
                             ProductoStkBD.DatosFromProducto()
                             Dim lst_UltimasPropiedadesProducto_stkActuales As New List(Of propiedad_producto_stk)
                             lst_UltimasPropiedadesProducto_stkActuales.AddRange(.Producto_stk.v_lst_UltimasPropiedadesProducto_stk())
+                            Dim lst_UltimasPropiedadesProducto_stkBD As New List(Of propiedad_producto_stk)
+                            lst_UltimasPropiedadesProducto_stkBD.AddRange(ProductoStkBD.v_lst_UltimasPropiedadesProducto_stk())
                             For Each subUltimasPropiedadesProducto_stkBD As propiedad_producto_stk In ProductoStkBD.v_lst_UltimasPropiedadesProducto_stk
                                 subUltimasPropiedadesProducto_stkBD.Delete(Me.getConn, Me.gettrn)
                             Next
@@ -204,7 +206,10 @@ Partial Public Class ClsServicios
                                 Dim origUltimasPropiedadesProducto_stk As New propiedad_producto_stk
                                 ' The stored row is looked up by stock item, property and
                                 ' timestamp.
-                                origUltimasPropiedadesProducto_stk.FillBypropiedad_producto_stk(subUltimasPropiedadesProducto_stk.producto_stk_id, subUltimasPropiedadesProducto_stk.propiedad_id, subUltimasPropiedadesProducto_stk.fecha_hora, Me.getConn)
+                                Dim encontradaPropiedadProducto_stkBD As propiedad_producto_stk = lst_UltimasPropiedadesProducto_stkBD.Find(Function(x) x.propiedad_id = subUltimasPropiedadesProducto_stk.propiedad_id AndAlso x.fecha_hora = subUltimasPropiedadesProducto_stk.fecha_hora)
+                                If encontradaPropiedadProducto_stkBD IsNot Nothing Then
+                                    origUltimasPropiedadesProducto_stk = encontradaPropiedadProducto_stkBD
+                                End If
                                 ' A row keeps its timestamp unless it has none yet or the stored
                                 ' row holds a different value; then it is stamped with the current
                                 ' time. Example: a property re-saved with the same value keeps its
@@ -309,9 +314,10 @@ Partial Public Class ClsServicios
         Dim frmIngresoMotivo As Form = New FrmIngresar(texto & ": " & caracteristica.descripcion, "Nuevo Motivo", "", "V"c, Decimal.Zero, True, True)
         ClsEstilo.AplicarEstilo(frmIngresoMotivo, ClsVariablesSesion.Instancia)
         resultado = frmIngresoMotivo.ShowDialog()
+        tag = frmIngresoMotivo.Tag
+        frmIngresoMotivo.Dispose()
 
         If resultado = DialogResult.OK Then
-            tag = frmIngresoMotivo.Tag
 
             OrdenCaracteristica = New orden_caracteristica
             With OrdenCaracteristica
@@ -387,8 +393,9 @@ Partial Public Class ClsServicios
         Dim frmIngresoMotivo As Form = New FrmIngresar(texto & ": " & caracteristica.descripcion, "Nuevo Motivo", "", "V"c, Decimal.Zero, True, True)
         ClsEstilo.AplicarEstilo(frmIngresoMotivo, ClsVariablesSesion.Instancia)
         resultado = frmIngresoMotivo.ShowDialog()
+        tag = frmIngresoMotivo.Tag
+        frmIngresoMotivo.Dispose()
         If resultado = DialogResult.OK Then
-            tag = frmIngresoMotivo.Tag
 
             With presupuesto_caracteristica
                 ' The start time is set before the communication line is built, so both carry the
