@@ -1540,6 +1540,7 @@ Public Class ClsOrdenesTrabajo
         Dim frmIng As Form = New FrmIngresar(texto & ": " & caracteristica.descripcion, IIf(esModif, "Modificar Motivo", "Nuevo Motivo"), detalle, "V"c, 0D, True, True)
         ClsEstilo.AplicarEstilo(frmIng, ClsVariablesSesion.Instancia)
 
+        Using frmIng
         If frmIng.ShowDialog = DialogResult.OK Then
             ' With no OrdCar, the getter creates a new characteristic at the next access.
             Me.OrdenCaracteristica = OrdCar
@@ -1598,6 +1599,7 @@ Public Class ClsOrdenesTrabajo
         Else
             SetearCaracteristicaOrden = False
         End If
+        End Using
     End Function
 
     ''' <summary>
@@ -1664,6 +1666,7 @@ Public Class ClsOrdenesTrabajo
         Dim frmIng As Form = New FrmIngresar(texto, ordenCaracteristica.Caracteristica.descripcion, "", "V"c, 0D, True, True)
         ClsEstilo.AplicarEstilo(frmIng, ClsVariablesSesion.Instancia)
 
+        Using frmIng
         If frmIng.ShowDialog = DialogResult.OK Then
             With ordenCaracteristica
                 .fin = ClsMain.FechaHora
@@ -1713,6 +1716,7 @@ Public Class ClsOrdenesTrabajo
         Else
             FinalizarCaracteristicaOrden = False
         End If
+        End Using
 
     End Function
 
@@ -1837,6 +1841,7 @@ Public Class ClsOrdenesTrabajo
             Dim frm As Form
             frm = ClsPermisos.loadForm(New FrmCaracteristica(ClsVariablesSesion.Instancia, True, tipoCaracteristica, True), True)
 
+            Using frm
             If frm.ShowDialog = DialogResult.OK Then
                 Dim carSusp As caracteristica = CType(frm.Tag, List(Of caracteristica)).First
                 If Not SetearCaracteristicaOrden(carSusp, "Motivo de Suspensión", False, False, Nothing) Then Exit Function
@@ -1844,6 +1849,7 @@ Public Class ClsOrdenesTrabajo
             Else
                 Exit Function
             End If
+            End Using
         Else
             'PROCESO para habilitar
             Me.OrdenCaracteristica = Me.Orden.lst_OrdenCaracteristica.Find(Function(x) x.Caracteristica.tipo = tipoCaracteristica And x.usuario_fin_id = 0)
@@ -1876,12 +1882,14 @@ Public Class ClsOrdenesTrabajo
 
             Dim frm As New FrmComunicacion(Me.OrdenLinea.Comunicacion_Linea, "CLIENTE", False, False)
             frm = ClsPermisos.loadForm(frm, True)
+            Using frm
             If frm.ShowDialog = DialogResult.OK Then
                 ObjComunic.Comunicacion_linea = CType(frm.Tag, comunicacion_linea)
                 Me.OrdenLinea.Comunicacion_Linea = ObjComunic.Comunicacion_linea
             Else
                 Return False
             End If
+            End Using
         End If
 
         Me.Orden.anulado = anular

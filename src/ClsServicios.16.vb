@@ -48,6 +48,7 @@ Partial Public Class ClsServicios
     Public Function FinalizarCaracteristicaOrden(ByVal ordenCaracteristica As orden_caracteristica, Optional ByVal texto As String = "Indique el motivo de la suspensión", Optional persistir As Boolean = True) As Boolean
         Dim frm As Form
         frm = New FrmIngresar(texto, ordenCaracteristica.Caracteristica.descripcion, "", "V"c, 0, True, True)
+        Using frm
         ClsEstilo.AplicarEstilo(frm, ClsVariablesSesion.Instancia)
         If frm.ShowDialog = DialogResult.OK Then
             With ordenCaracteristica
@@ -95,6 +96,7 @@ Partial Public Class ClsServicios
 
             End With
         End If
+        End Using
         ' Reached when the dialog is cancelled or the save failed and was rolled back.
         Return False
     End Function
@@ -226,6 +228,7 @@ Partial Public Class ClsServicios
         End If
         If anular Then
             frm = ClsPermisos.loadForm(New FrmCaracteristica(ClsVariablesSesion.Instancia, True, tipoCaracteristica, True), True)
+            Using frm
             If frm.ShowDialog = DialogResult.OK Then
                 Dim ent As caracteristica = CType(frm.Tag, List(Of caracteristica)).First
                 If Not SetearCaracteristicaOrden(ent, "Motivo de Suspensión", False) Then
@@ -235,6 +238,7 @@ Partial Public Class ClsServicios
             Else
                 Return False
             End If
+            End Using
         Else
             OrdenCaracteristica = Orden.lst_OrdenCaracteristica.Find(Function(x) x.caracteristica_id = caracteristica.getCaracteristicaId("Motivo de Suspensión", tipoCaracteristica))
             If Not FinalizarCaracteristicaOrden(OrdenCaracteristica, "Indique el motivo para cancelar la suspensión", False) Then
@@ -263,6 +267,7 @@ Partial Public Class ClsServicios
             End If
 
             frm = CType(ClsPermisos.loadForm(New FrmComunicacion(OrdenLinea.Comunicacion_Linea, "CLIENTE", False, False), True), FrmComunicacion)
+            Using frm
             If frm.ShowDialog = DialogResult.OK Then
                 Comunicacion_Sus.Comunicacion_linea = CType(frm.Tag, comunicacion_linea)
                 OrdenLinea.Comunicacion_Linea = Comunicacion_Sus.Comunicacion_linea
@@ -270,6 +275,7 @@ Partial Public Class ClsServicios
                 ' Cancelling the communication dialog aborts before anything is written.
                 Return False
             End If
+            End Using
         End If
 
         Orden.anulado = anular
