@@ -139,7 +139,7 @@ Partial Public Class ClsServicios
         Dim rubros As List(Of modEntities.trabajo_categoria) = (From r In modEntities.ClsEnumerados.Instancia.lstTrabajoCategoria Where If(String.IsNullOrEmpty(buscar), True, r.nombre Like "*" + buscar + "*") And If(incluirBaja, True, r.baja = incluirBaja) Select r).ToList
         Dim nn As New TreeNode()
         For Each h As modEntities.trabajo_categoria In (From hijo In rubros Where hijo.trabajo_categoria_id = If(TypeOf (nodoPadre.Tag) Is modEntities.trabajo_categoria, CType(nodoPadre.Tag, modEntities.trabajo_categoria).id, "n/a")).ToList
-            nn = nodoPadre.Nodes.Add(h.nombre) : nn.Tag = h : crearHijos(nn)
+            nn = nodoPadre.Nodes.Add(h.nombre) : nn.Tag = h : crearHijos(nn, buscar, incluirBaja)
         Next
     End Sub
 
