@@ -219,11 +219,14 @@ Partial Public Class ClsServicios
             ' BindingContext, so the hidden copy is put on the source grid's parent before
             ' exporting.
             GrillaTrabajosPrecio.Parent.Controls.Add(dgv_)
+            Try
+                dgv_.Visible = False
 
-            dgv_.Visible = False
-
-            FuncUtiles.DataGridView2Excel(dgv_)
-            GrillaTrabajosPrecio.Parent.Controls.Remove(dgv_)
+                FuncUtiles.DataGridView2Excel(dgv_)
+            Finally
+                GrillaTrabajosPrecio.Parent.Controls.Remove(dgv_)
+                dgv_.Dispose()
+            End Try
         End If
     End Sub
     ''' <summary>
