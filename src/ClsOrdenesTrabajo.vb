@@ -719,9 +719,8 @@ Public Class ClsOrdenesTrabajo
                     ' The same movement object is inserted twice, with its state, deposit and user
                     ' reset between the two inserts.
                     .Insert(Me.getConn, Me.gettrn)
-                    ' With a positive counter the egreso is shifted by it. The ingreso below first
-                    ' raises the counter by one: with a counter of 2 the ingreso is shifted by 3,
-                    ' and every later write in the run also sees 3.
+                    ' With a positive counter the egreso is shifted by it, and the ingreso below
+                    ' one second more: with a counter of 2, 2 then 3 seconds.
                     If Me.incrementoSegundos > 0 Then
                         .fechahora = .fechahora.AddSeconds(Me.incrementoSegundos)
                         .Update(Me.getConn, Me.gettrn)
@@ -735,8 +734,7 @@ Public Class ClsOrdenesTrabajo
                     .propio = propio
                     .Insert(Me.getConn, Me.gettrn)
                     If Me.incrementoSegundos > 0 Then
-                        Me.incrementoSegundos += 1
-                        .fechahora = .fechahora.AddSeconds(Me.incrementoSegundos)
+                        .fechahora = .fechahora.AddSeconds(1)
                         .Update(Me.getConn, Me.gettrn)
                     Else
                         .IncrementarSegundos(Me.getConn, Me.gettrn)

@@ -70,10 +70,9 @@ Partial Public Class ClsServicios
                 .Insert(getConn, gettrn)
 
                 If incrementoSegundos > 0 Then
-                    ' The bump is done before shifting, so the ingreso is offset one second more
-                    ' than the egreso, e.g. 2 then 3 seconds.
-                    incrementoSegundos += 1
-                    .fechahora = .fechahora.AddSeconds(incrementoSegundos)
+                    ' The ingreso is offset one second more than the egreso, e.g. 2 then 3
+                    ' seconds.
+                    .fechahora = .fechahora.AddSeconds(1)
                     .Update(getConn, gettrn)
                 Else
                     .IncrementarSegundos(getConn, gettrn)
@@ -124,21 +123,21 @@ Partial Public Class ClsServicios
 
         For Each extra In OrdenLinea.lst_orden_extraordinaria.FindAll(Function(x) x.EstadoFila = "D")
             If extra.orden_trabajo_id > 0 Then
-                dialogo &= "Se ha desasignado el trabajo " & extra.Orden_trabajo.v_trabajoObservacion
+                dialogo &= "Se ha desasignado el trabajo " & extra.Orden_trabajo.v_trabajoObservacion & vbCrLf
             End If
 
             If extra.orden_material_id > 0 Then
-                dialogo &= "Se ha desasignado el material " & extra.Orden_material.v_material & " " & extra.Orden_material.cantidad
+                dialogo &= "Se ha desasignado el material " & extra.Orden_material.v_material & " " & extra.Orden_material.cantidad & vbCrLf
             End If
         Next
 
         For Each extra In OrdenLinea.lst_orden_extraordinaria.FindAll(Function(x) x.EstadoFila = "N")
             If extra.orden_trabajo_id > 0 Then
-                dialogo &= "Se ha asignado el trabajo " & extra.Orden_trabajo.v_trabajoObservacion
+                dialogo &= "Se ha asignado el trabajo " & extra.Orden_trabajo.v_trabajoObservacion & vbCrLf
             End If
 
             If extra.orden_material_id > 0 Then
-                dialogo &= "Se ha asignado el material " & extra.Orden_material.v_material & " " & extra.Orden_material.cantidad
+                dialogo &= "Se ha asignado el material " & extra.Orden_material.v_material & " " & extra.Orden_material.cantidad & vbCrLf
             End If
         Next
 
