@@ -54,8 +54,8 @@ Partial Public Class ClsServicios
                         End If
                     End If
                 End If
-                If pps.producto_stk_id <> pps2.producto_stk_id Then
-                    If pps.propiedad_id <> pps2.propiedad_id Then
+                If pps.producto_stk_id <> pps2.producto_stk_id OrElse pps.propiedad_id <> pps2.propiedad_id Then
+                    If Not lstPPSOrd.Exists(Function(x) x.producto_stk_id = pps.producto_stk_id AndAlso x.propiedad_id = pps.propiedad_id) Then
                         existe = True
                     End If
                 End If
@@ -63,8 +63,8 @@ Partial Public Class ClsServicios
         Next
         For Each pps As propiedad_producto_stk In lstPPSOrd
             For Each pps2 As propiedad_producto_stk In lstPPSOrdOrig
-                If pps.producto_stk_id <> pps2.producto_stk_id Then
-                    If pps.propiedad_id <> pps2.propiedad_id Then
+                If pps.producto_stk_id <> pps2.producto_stk_id OrElse pps.propiedad_id <> pps2.propiedad_id Then
+                    If Not lstPPSOrdOrig.Exists(Function(x) x.producto_stk_id = pps.producto_stk_id AndAlso x.propiedad_id = pps.propiedad_id) Then
                         existe = True
                     End If
                 End If
@@ -274,7 +274,7 @@ Partial Public Class ClsServicios
                 If Not NombreMovEgreso = "" AndAlso Not NombreMovIngreso = "" Then
                     modStock.ClsProductoCantidad.ActualizarStock("INGRESO", NombreMovIngreso, False, lstPC, Nothing, Nothing, Nothing, True, 1, OrdenLinea)
                 Else
-                    modStock.ClsProductoCantidad.ActualizarStock("INGRESO", "EGRESO ORDEN", False, lstPC, Nothing, Nothing, Nothing, True, 1, OrdenLinea)
+                    modStock.ClsProductoCantidad.ActualizarStock("INGRESO", "INGRESO", False, lstPC, Nothing, Nothing, Nothing, True, 1, OrdenLinea)
                 End If
             End If
 
@@ -294,7 +294,7 @@ Partial Public Class ClsServicios
 
     Public Sub CargarTrabajosCliente(desde As DateTime, hasta As DateTime, clienteId As Integer, Optional anulados As Boolean? = Nothing, Optional lstSucIds As List(Of Integer) = Nothing, Optional codEquipo As String = "")
         lst_Orden = modEntities.orden.FillListByParameters(ClsVariablesSesion.Instancia.getConn,
-                                                               Cliente.id,
+                                                               clienteId,
                                                                desde,
                                                                hasta,
                                                                True,
@@ -326,7 +326,7 @@ Partial Public Class ClsServicios
     Public Sub CargarOrdenesStockPendiente(sucursal_id As Integer, fechaDesde As Date?)
 
         'Deben ser las ultimas cargadas las más recientes
-        lst_Orden_producto_stk = orden_producto_stk.FillListByStockPendiente(ClsVariablesSesion.Instancia.getConn, sucursal_id, Nothing)
+        lst_Orden_producto_stk = orden_producto_stk.FillListByStockPendiente(ClsVariablesSesion.Instancia.getConn, sucursal_id, fechaDesde)
         ' With no pending lines, lst_Orden keeps whatever it held before.
         If lst_Orden_producto_stk.Any Then
             ' Keeps one order per orden_id, taken from its first pending line, and sorts them by
