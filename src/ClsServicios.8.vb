@@ -255,10 +255,10 @@ Partial Public Class ClsServicios
         OrdenLinea = Nothing
         With OrdenLinea
             Dim nuevoEstado = "EN CURSO"
-            Dim l As New log("ORDEN TRABAJO INICIADA", "orden_linea", .id, "Orden de Trabajo Nro " & Orden.nro_orden & ". Nuevo estado: " & nuevoEstado)
-            l.Insert(getConn, gettrn)
             .sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id
             PersistirLineaOrden(nuevoEstado)
+            Dim l As New log("ORDEN TRABAJO INICIADA", "orden_linea", .id, "Orden de Trabajo Nro " & Orden.nro_orden & ". Nuevo estado: " & nuevoEstado)
+            l.Insert(getConn, gettrn)
         End With
 
     End Sub
@@ -482,9 +482,9 @@ Partial Public Class ClsServicios
         If erroresEnvio.Length <> 0 Then
             MessageBox.Show(My.Resources.ATENCION & vbNewLine & IIf(erroresEnvio.Length <> 0, erroresEnvio, ""), "Atención", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
-        ' The count is of successful sends, not orders. For example, one order texted to two
-        ' phones gives lstOC.Count 2 against lstO.Count 1, so no success text is returned.
-        If lstO.Count > 0 And lstO.Count = lstOC.Count Then
+        ' The count is of successful sends, not orders. Success text is returned when at least
+        ' one message was sent and no send failed.
+        If lstOC.Count > 0 And erroresEnvio.Length = 0 Then
             resultado = vbNewLine & "Se envió el Mensaje Correctamente " & lstOC.Count & " mensaje/s"
         Else
             resultado = ""

@@ -61,9 +61,8 @@ Partial Public Class ClsServicios
         If msg_NoEnviado.Length Then
             MessageBox.Show(My.Resources.Resources.ATENCION & vbCrLf & IIf(msg_NoEnviado.Length, msg_NoEnviado, ""), "Atención", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
-        ' The success text needs exactly one sent SMS per order. A customer with two default
-        ' phones, or with none, stops it from showing even when every send worked.
-        If lstO.Count > 0 And lstO.Count = lstOCaract.Count Then
+        ' The success text is returned when at least one SMS was sent and no send failed.
+        If lstOCaract.Count > 0 And msg_NoEnviado.Length = 0 Then
             Return vbCrLf & "Se envió el Mensaje Correctamente " & lstOCaract.Count & " mensaje/s"
         Else
             Return ""
