@@ -229,7 +229,7 @@ Partial Public Class ClsServicios
 
 
                             OPS.precio_pactado = PL.precio
-                            If cantProd = PL.cantidad Then
+                            If cantProd + PL.cantidad - 1 = PL.cantidad Then
                                 OPS.bonificacion = bonifPresu
                             Else
                                 OPS.bonificacion = Math.Round(PL.descuento / PL.cantidad, 2)
@@ -286,6 +286,7 @@ Partial Public Class ClsServicios
             Else
                 Me.Orden.observaciones &= obs
             End If
+            frm.Dispose()
         End If
     End Sub
     Sub ServicioAgil(ByVal Ord As orden, ByVal usuario As usuario)
@@ -337,6 +338,7 @@ Partial Public Class ClsServicios
             ClsEstilo.AplicarEstilo(frm, ClsVariablesSesion.Instancia)
 
             Dim res = frm.ShowDialog
+            frm.Dispose()
             If res = DialogResult.OK Then
                 ' A count above the number of matching jobs leaves the promotion unapplied.
                 ' Otherwise only the first jobs up to that count get it.
@@ -344,6 +346,7 @@ Partial Public Class ClsServicios
                     lstOrdTrabajo = lstOrdTrabajo.Take(frm.Tag).ToList
 
                 Else
+                    Me.gettrn.Rollback()
                     Exit Sub
                 End If
 
@@ -367,6 +370,8 @@ Partial Public Class ClsServicios
                 ' Changes are committed only when the form is confirmed.
                 Me.gettrn.Commit()
 
+            Else
+                Me.gettrn.Rollback()
             End If
         Catch ex As Exception
             ' The transaction is rolled back and only the message is passed on.
