@@ -599,11 +599,14 @@ Partial Public Class ClsServicios
 
 #Region ""
     ''' <summary>
-    ''' The getter always returns the shared ClsEnumerados list itself, not a copy. Adding or
+    ''' Until a list is assigned, the getter returns the shared ClsEnumerados list itself, not a copy. Adding or
     ''' removing items through it changes the list for every other user.
     ''' </summary>
     Public Property Rubros() As List(Of rubro)
         Get
+            If _Rubros IsNot Nothing Then
+                Return _Rubros
+            End If
             Return ClsEnumerados.Instancia.lst_Rubro
         End Get
         Set(ByVal value As List(Of rubro))
