@@ -30,7 +30,7 @@ Public Class DlgOrdenMaterial
             If .material_id > 0 Then
                 ' Recovers the markup factor from the saved amount, e.g. importe 440, price 100,
                 ' cantidad 2 gives 2.2.
-                Dim temp = .importe / (.Material.v_Precio * .cantidad)
+                Dim temp = If(.Material.v_Precio * .cantidad = 0, 0D, .importe / (.Material.v_Precio * .cantidad))
                 cbxMateriales.SelectedValue = .material_id
                 txtCantidad.Text = .cantidad
                 cbxPertenece.Text = .pertenece
@@ -101,7 +101,7 @@ Public Class DlgOrdenMaterial
     End Sub
 
     Private Sub cbxMateriales_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cbxMateriales.Validating, cbxPertenece.Validating
-        If cbxMateriales.SelectedItem Is Nothing Then
+        If cbxMateriales.SelectedItem Is Nothing OrElse (sender Is cbxPertenece AndAlso cbxPertenece.Text.Trim = "") Then
             ErrorProvider1.SetError(sender, "Indique el dato")
             e.Cancel = True
             Exit Sub
