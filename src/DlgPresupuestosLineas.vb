@@ -86,10 +86,11 @@ Public Class DlgPresupuestosLineas
             lblTitulo.Text = "Agregar Prespuesto de Cliente: "
         End If
 
-        ' Equipo is tested after Vehiculo, so an equipo label wins. The client's name is shown
-        ' only when neither id is above zero.
+        ' Equipo is tested after Vehiculo, so an equipo label and title win. The client's name is
+        ' shown only when neither id is above zero.
         If Cls.Equipo.id > 0 Then
             lblVehiculo.Text = Cls.Equipo.vCodigoMarcaModelo
+            lblTitulo.Text = "Agregar Presupuestos del Equipo:"
         ElseIf Not Cls.Vehiculo.id > 0 Then
             'está agregando un presupuesto para el Cliente
             lblVehiculo.Text = Cls.Cliente.ApeyNom
