@@ -86,6 +86,7 @@ Public Class FrmActualizacionTrabajos
             cbxTipo.Items.Add("Incrementar PRECIO")
             cbxTipo.Items.Add("Disminuir PRECIO")
             cbxTipo.Items.Add("Definir PRECIO")
+            cbxTipo.SelectedIndex = 0
         End If
     End Sub
 
@@ -277,7 +278,7 @@ Public Class FrmActualizacionTrabajos
     End Sub
 
     Private Sub rbtCercano_CheckedChanged(sender As Object, e As EventArgs) Handles rbtCercano.CheckedChanged, rbtArriba.CheckedChanged, rbtAbajo.CheckedChanged, rbtNoRedondear.CheckedChanged
-        If Val(txtPorcentaje.Text) = -1 Then Recalcular()
+        If CType(sender, RadioButton).Checked AndAlso puedeCalcular Then Recalcular()
     End Sub
 
     Protected Friend Overridable Sub cbxTipo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cbxTipo.SelectedIndexChanged
