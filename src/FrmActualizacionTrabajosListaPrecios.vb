@@ -91,7 +91,7 @@ Public Class FrmActualizacionTrabajosListaPrecios
     End Sub
 
     Protected Friend Overrides Sub btnBuscar_Click(sender As Object, e As EventArgs)
-        cls.CargarTrabajosPrecios(cbxRubros.SelectedItem, cbxCategoria.SelectedItem, If(cbxListaPrecios.Visible,
+        cls.CargarTrabajosPrecios(cbxRubros.SelectedItem, cbxCategoria.SelectedItem, If(cbxListaPrecios.Visible AndAlso cbxListaPrecios.SelectedItem IsNot Nothing,
                                                                                         CType(cbxListaPrecios.SelectedItem, lista_precio).id,
                                                                                         0))
         If cls.lstTrabajoPrecio.Count > 0 Then
@@ -106,7 +106,7 @@ Public Class FrmActualizacionTrabajosListaPrecios
             bgsTrabajoPrecio.ResetBindings(False)
             ' Editing is blocked for a list that depends on another list. Without the combo,
             ' editing is always allowed once jobs are found.
-            If cbxListaPrecios.Visible Then
+            If cbxListaPrecios.Visible AndAlso cbxListaPrecios.SelectedItem IsNot Nothing Then
                 If cbxListaPrecios.SelectedItem.lista_precio_depende_id <> 0 Then
                     gbxResultados.Enabled = False
                 Else
@@ -130,7 +130,7 @@ Public Class FrmActualizacionTrabajosListaPrecios
         End If
         ' The list id is stored only when a search runs, so later actions use the list that was
         ' searched, not a later change in the combo.
-        If cbxListaPrecios.Visible Then
+        If cbxListaPrecios.Visible AndAlso cbxListaPrecios.SelectedItem IsNot Nothing Then
             listaPrecioId = CType(cbxListaPrecios.SelectedItem, lista_precio).id
         End If
     End Sub
