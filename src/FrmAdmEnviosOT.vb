@@ -233,7 +233,7 @@ Public Class FrmAdmEnviosOT
             colOrden = dgvEnvios.Columns(e.ColumnIndex)
         End If
 
-        If colOrden IsNot Nothing Then
+        If colOrden IsNot Nothing AndAlso Not String.IsNullOrEmpty(colOrden.DataPropertyName) Then
             If ordenAscendente = True Then
                 ' Sorts whatever list is bound now, so the combo filters are kept, by reading each
                 ' item's property named by the column's DataPropertyName through reflection.
