@@ -231,7 +231,10 @@ Partial Public Class FrmAdmOrdenesProducto
                 Dim save As Boolean = False
                 Cls.IniciarTrn()
                 Try
-                    Cls.IniciarOrden()
+                    For Each o As orden In lstO
+                        Cls.Orden = o
+                        Cls.IniciarOrden()
+                    Next
                     Cls.gettrn.Commit()
                     save = True
                 Catch ex As Exception
