@@ -100,7 +100,9 @@ Partial Public Class FrmAdmOrdenesProducto
                     Cls.IniciarTrn()
                     Try
                         If (sender Is btnOrdServicioAgil) Then
-                            Cls.ServicioAgil(lstOrden.First, usuarioSupervisiosn)
+                            For Each ordenAgil As orden In lstOrden
+                                Cls.ServicioAgil(ordenAgil, usuarioSupervisiosn)
+                            Next
                         Else
                             Cls.SupervisarOrden(lstOrden, usuarioSupervisiosn, False)
                         End If
@@ -136,6 +138,9 @@ Partial Public Class FrmAdmOrdenesProducto
 
     Private Sub btnVerPropiedades_Click(sender As Object, e As EventArgs) Handles btnVerPropiedades.Click
 
+        For Each ctl As Control In pnlDatosProducto.Controls.Cast(Of Control)().ToList()
+            If ctl IsNot btnCerrarPropiedadesProducto Then ctl.Dispose()
+        Next
         ' Clear also removes the close button, which is added back after the table.
         pnlDatosProducto.Controls.Clear()
 
@@ -307,6 +312,7 @@ Partial Public Class FrmAdmOrdenesProducto
             ' The tooltip is built with &= below, so it is reset first to stop text piling up over
             ' repeated bindings.
             dgvr.Cells(colLinImagenes.Index).ToolTipText = ""
+            dgvr.Cells(colLinDescuento.Index).ToolTipText = ""
             With CType(dgvr.DataBoundItem.OrdenProducto, orden_producto_stk)
                 If .id > 0 AndAlso .producto_stk_id = 0 AndAlso .deposito_id = 0 AndAlso Not .vAnulado Then
                     imgList.Add(My.Resources.orden_falta_asignar_prod_stock)

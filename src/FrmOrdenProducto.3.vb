@@ -15,6 +15,9 @@ Partial Public Class FrmOrdenProducto
 
             ' Clearing the panel also removes btnPropiedadesProducto, which is why it is added
             ' back below.
+            For Each ctl As Control In pnlDatosProducto.Controls.Cast(Of Control)().ToList()
+                If ctl IsNot btnPropiedadesProducto Then ctl.Dispose()
+            Next
             pnlDatosProducto.Controls.Clear()
             Dim anchoTable As Integer = pnlDatosProducto.Width - 25
             ' Number of property columns that fit. For example, a 425 px panel gives 400 px, and
