@@ -98,6 +98,7 @@ Partial Public Class FrmAdmOrdenesProducto
         ImgTomada.PermiteImagen = True
         Dim FrmImg As New FrmImagenesOrden(Cls.Orden, True, True, "ORDEN.CARACTERISTICA", True, True)
         FrmImg.ShowDialog()
+        FrmImg.Dispose()
     End Sub
 
     Private Sub HabilitarOpcionesLinea()
@@ -166,7 +167,10 @@ Partial Public Class FrmAdmOrdenesProducto
             Dim Largest As String = List.Select(Function(car) car.descripcion).OrderByDescending(Function(descripcion) descripcion.Length).First
             ' A 1x1 bitmap supplies a Graphics object just to measure the longest text. The 20
             ' extra pixels leave margin beyond the measured width.
-            Dim size As SizeF = Graphics.FromImage(New Bitmap(1, 1)).MeasureString(Largest, .Font)
+            Dim size As SizeF
+            Using BmpMedida As New Bitmap(1, 1), GrMedida As Graphics = Graphics.FromImage(BmpMedida)
+                size = GrMedida.MeasureString(Largest, .Font)
+            End Using
             .DropDownWidth = size.Width + 20
         End With
     End Sub
