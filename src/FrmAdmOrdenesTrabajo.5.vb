@@ -84,7 +84,10 @@ Partial Public Class FrmAdmOrdenesTrabajo
             .DataSource = ltc
 
             Dim descripcionMasLarga As String = ltc.Select(Function(car) car.descripcion).OrderByDescending(Function(descripcion) descripcion.Length).First()
-            Dim anchoNecesario As SizeF = Graphics.FromImage(New Bitmap(1, 1)).MeasureString(descripcionMasLarga, .Font)
+            Dim anchoNecesario As SizeF
+            Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+                anchoNecesario = g.MeasureString(descripcionMasLarga, .Font)
+            End Using
             .DropDownWidth = anchoNecesario.Width + 20
         End With
     End Sub
