@@ -810,11 +810,11 @@ Public Class ClsOrdenesTrabajo
         Me.OrdenesDeProveedor(lstO)
     End Sub
 
-    Public Sub OrdenesDeProveedor(lstOrden As List(Of orden))
+    Public Function OrdenesDeProveedor(lstOrden As List(Of orden)) As Boolean
         Dim S As New ClsServicios
         S.lst_Orden = lstOrden
-        S.CambiarEstadoOrdenes("RECIBIDA", Me.Proveedor, Nothing)
-    End Sub
+        Return S.CambiarEstadoOrdenes("RECIBIDA", Me.Proveedor, Nothing)
+    End Function
 
     Public Sub OrdenASucursal()
         Dim S As New ClsServicios

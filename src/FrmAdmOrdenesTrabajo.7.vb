@@ -186,10 +186,9 @@ Partial Public Class FrmAdmOrdenesTrabajo
         If usuario_autorizado.EstaAutorizado("RECIBIR ORDEN DE TALLER", "Autoriza a realizar la recepción de una orden que fue enviada a un taller.", 0) OrElse autor.ShowDialog() = DialogResult.OK Then
             Dim frm As Form = ClsPermisos.loadForm(New modServicios.FrmTratarOrden("RECIBIDA", Cls.Proveedor), True)
             If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' Unlike sending, the receipt is printed whenever the dialog returns a selection.
-                ' The result of OrdenesDeProveedor is not consulted.
-                If frm.Tag IsNot Nothing Then
-                    Cls.OrdenesDeProveedor(frm.Tag)
+                ' As with sending, the receipt is printed only when the dialog returns a selection
+                ' and OrdenesDeProveedor reports success.
+                If frm.Tag IsNot Nothing AndAlso Cls.OrdenesDeProveedor(frm.Tag) Then
                     BuscarOrdenes(Nothing, Nothing)
 
                     Dim frmReportes As New modReportes.FrmConsultaReports
