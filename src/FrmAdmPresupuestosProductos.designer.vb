@@ -22,6 +22,7 @@ Partial Class FrmAdmPresupuestosProductos
     'No lo modifique con el editor de código.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -54,7 +55,7 @@ Partial Class FrmAdmPresupuestosProductos
         Me.colSucursal = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.DataGridViewTextBoxColumn25 = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colSituaciones = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.cmsPresupuesto = New System.Windows.Forms.ContextMenuStrip()
+        Me.cmsPresupuesto = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
         Me.btnModificar = New System.Windows.Forms.ToolStripMenuItem()
         Me.btnDuplicar = New System.Windows.Forms.ToolStripMenuItem()
@@ -94,8 +95,8 @@ Partial Class FrmAdmPresupuestosProductos
         Me.btnAgregarPresup = New System.Windows.Forms.ToolStripDropDownButton()
         Me.btnPresupNuevo = New System.Windows.Forms.ToolStripMenuItem()
         Me.btnPresupuestoSinImporte = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolTip1 = New System.Windows.Forms.ToolTip()
-        Me.ttp = New System.Windows.Forms.ToolTip()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ttp = New System.Windows.Forms.ToolTip(Me.components)
         Me.colLinPendiente = New System.Windows.Forms.DataGridViewImageColumn()
         Me.colCantidad = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colCodigo = New System.Windows.Forms.DataGridViewTextBoxColumn()
