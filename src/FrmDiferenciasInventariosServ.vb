@@ -61,15 +61,16 @@ Partial Public Class FrmDiferenciasInventariosServ
     ''' ''' ''' VARIAS/OVERRIDES ''' ''' '''
 #Region "VARIAS/OVERRIDES"
     Protected Overrides Sub btnNuevoInvDepositos_Click(sender As Object, e As EventArgs)
-        Dim nf As New FrmInventarioServ
+        Using nf As New FrmInventarioServ
 
         ' The list is refreshed only when the new inventory was confirmed.
         If nf.ShowDialog = DialogResult.OK Then btnBuscar_Click(Nothing, Nothing)
+        End Using
     End Sub
 
 
     Protected Overrides Sub btnNuevoInvGrupo_Click(sender As Object, e As EventArgs)
-        Dim nf As New FrmGrupoInventarioServ(False, True)
+        Using nf As New FrmGrupoInventarioServ(False, True)
 
         If nf.ShowDialog = DialogResult.OK Then
             ' nf.Tag holds the chosen group; the generated inventory replaces Cls.Inventario
@@ -77,6 +78,7 @@ Partial Public Class FrmDiferenciasInventariosServ
             Cls.Inventario = Cls.GenerarInventarioDeGrupo(nf.Tag, True, Nothing, "SERVICIO")
             btnBuscar_Click(Nothing, Nothing)
         End If
+        End Using
     End Sub
 
     Protected Overrides Function InstanciarFormInventario() As Form
