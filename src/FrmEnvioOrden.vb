@@ -307,7 +307,7 @@ Public Class FrmEnvioOrden
                            linBla IsNot Nothing Then
                             ' The shipment row's state is saved here so the matching reception row
                             ' below ends up with the same state, new, kept or deleted.
-                            Dim char_bla As Char = Me.cls.OrdenExtraordinaria.EstadoFila
+                            Dim char_bla As String = Me.cls.OrdenExtraordinaria.EstadoFila
                             Me.cls.OrdenExtraordinaria = linBla.lst_orden_extraordinaria.Find(Function(x)
                                                                                                   Return x.orden_trabajo_id = CType(itm.Tag, modEntities.orden_trabajo).id
                                                                                               End Function)
@@ -319,8 +319,8 @@ Public Class FrmEnvioOrden
                                 Me.cls.OrdenExtraordinaria.orden_trabajo_id = CType(itm.Tag, modEntities.orden_trabajo).id
                                 linBla.lst_orden_extraordinaria.Add(Me.cls.OrdenExtraordinaria)
                             End If
-                            ' The reception row copies the shipment row's state.
-                            Me.cls.OrdenExtraordinaria.EstadoFila = char_bla
+                            ' The reception row copies the shipment row's state; an unsaved one copying an unchanged row is new.
+                            Me.cls.OrdenExtraordinaria.EstadoFila = If(Me.cls.OrdenExtraordinaria.id = 0 AndAlso char_bla = "", "N", char_bla)
                         End If
                     Next
                 End If
@@ -355,7 +355,7 @@ Public Class FrmEnvioOrden
                         ' PARA QUE SIEMPRE ENCUENTRE EL REGISTRO DEL MATERIAL
                         If itm.Tag IsNot "RECIBIDO" AndAlso
                            linBla IsNot Nothing Then
-                            Dim char_bla As Char = Me.cls.OrdenExtraordinaria.EstadoFila
+                            Dim char_bla As String = Me.cls.OrdenExtraordinaria.EstadoFila
                             Me.cls.OrdenExtraordinaria = linBla.lst_orden_extraordinaria.Find(Function(x)
                                                                                                   Return x.orden_material_id = CType(itm.Tag, modEntities.orden_material).id
                                                                                               End Function)
@@ -365,7 +365,7 @@ Public Class FrmEnvioOrden
                                 Me.cls.OrdenExtraordinaria.orden_material_id = CType(itm.Tag, modEntities.orden_material).id
                                 linBla.lst_orden_extraordinaria.Add(Me.cls.OrdenExtraordinaria)
                             End If
-                            Me.cls.OrdenExtraordinaria.EstadoFila = char_bla
+                            Me.cls.OrdenExtraordinaria.EstadoFila = If(Me.cls.OrdenExtraordinaria.id = 0 AndAlso char_bla = "", "N", char_bla)
                         End If
                     Next
                 End If
