@@ -110,7 +110,7 @@ Public Class FrmInventarioDepositoServ
     Protected Overrides Sub BorrarOtrosControles(ByVal p As modEntities.inventario_deposito_producto)
         ' This key must match the button names built in DibujarOtrosControles, or RemoveByKey
         ' finds nothing and the buttons stay on the panel.
-        Dim intIDProducto As Integer = IIf(p.producto_id > 0, p.producto_id, p.orden_id)
+        Dim intIDProducto As Integer = p.orden_id
 
         pnlProductos.Controls.RemoveByKey("btnVerOT" & intIDProducto.ToString.Trim & "_" & p.vOrden.ToString.Trim)
         pnlProductos.Controls.RemoveByKey("btnDialogos" & intIDProducto.ToString.Trim & "_" & p.vOrden.ToString.Trim)
@@ -151,6 +151,7 @@ Public Class FrmInventarioDepositoServ
             If p.orden_id > 0 Then
                 Dim FrmOT As New FrmOrden(p.Orden, True)
                 FrmOT.ShowDialog()
+                FrmOT.Dispose()
             End If
         End If
     End Sub
