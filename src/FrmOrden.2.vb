@@ -286,7 +286,10 @@ Partial Public Class FrmOrden
 
                     Dim caracteristica = ClsEnumerados.Instancia.lstCaracteristicaActivas.Find(Function(x) x.tipo = "CARACTERISTICA ORDEN" And x.getAdicional(modEntities.caracteristica.vIdentificadorAdic) = "retorno")
 
-                    Me.clbCaracteristicas.SetItemChecked(Me.clbCaracteristicas.Items.IndexOf(caracteristica.descripcion), True)
+                    If caracteristica IsNot Nothing Then
+                        Dim posRetorno = Me.clbCaracteristicas.Items.IndexOf(caracteristica.descripcion)
+                        If posRetorno > -1 Then Me.clbCaracteristicas.SetItemChecked(posRetorno, True)
+                    End If
 
                     ' Jobs from the earlier order get id 0, state "N" and this order as parent, so
                     ' they are inserted as new rows here. Each job's fornituras are added as new
