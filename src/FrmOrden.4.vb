@@ -269,9 +269,9 @@ Partial Public Class FrmOrden
             End If
 
             For Each tf In .Orden_trabajo.Trabajo_precio.lst_trabajo_fornitura
-                ' Find returns the first part row with the same fornitura_id. Parts no longer in
+                ' Find returns the first part row with the same fornitura_id not flagged "D". Parts no longer in
                 ' the order are skipped.
-                Dim f = (.Orden.lst_OrdenFornitura.Find(Function(of1) tf.fornitura_id = of1.fornitura_id))
+                Dim f = (.Orden.lst_OrdenFornitura.Find(Function(of1) tf.fornitura_id = of1.fornitura_id AndAlso of1.EstadoFila <> "D"))
 
                 If f IsNot Nothing Then
                     If f.orden_id = 0 Then
