@@ -18,7 +18,6 @@ Partial Public Class FrmOrden
             ' Tag is Object here, so Trabajo is resolved late-bound; the dialog returns its pick
             ' through Tag.
             If dlgTrabajo.Tag.Trabajo IsNot Nothing Then
-                Cls.Orden_trabajo.EstadoFila = "D"
 
                 Dim orden_trabajo As New modEntities.orden_trabajo
 
@@ -36,6 +35,8 @@ Partial Public Class FrmOrden
                             Exit Sub
                         End If
                     End If
+
+                    Cls.Orden_trabajo.EstadoFila = "D"
 
                     .costo_pactado = .Trabajo_precio.costo
                     .precio_pactado = .Trabajo_precio.precio
