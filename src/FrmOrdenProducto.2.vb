@@ -344,6 +344,7 @@ Partial Public Class FrmOrdenProducto
             PedirPropiedades()
 
         End If
+        p.Dispose()
         clbCaracteristicas.Select()
     End Sub
 
