@@ -16,7 +16,7 @@ Partial Public Class FrmOrdenProducto
 
         If dgvLineas.CurrentRow IsNot Nothing Then
             ' The mark is upper-cased before the match, so the text is found in any letter case.
-            Dim descripcionModificable As Boolean = Cls.Orden_trabajo.Trabajo_precio.marca.ToUpper.Contains("DESCRIPCION MODIFICABLE")
+            Dim descripcionModificable As Boolean = esTrabajoDescModif AndAlso Cls.Orden_trabajo.Trabajo_precio.marca.ToUpper.Contains("DESCRIPCION MODIFICABLE")
             If esTrabajoDescModif Then
                 If descripcionModificable Then
                     Dim descripcionAnt As String = Cls.Orden_trabajo.observacion,
@@ -311,10 +311,10 @@ Partial Public Class FrmOrdenProducto
                         ' key matches the navigation value.
                         .PromocionLinea = dlg.Tag
                         .promocion_linea_id = .PromocionLinea.id
-                        ' Percentage promotions are taken from the unit price. For example, a
-                        ' price of 200 at 15 gives a bonification of 30.
+                        ' Percentage promotions are taken from the unit price times the units this
+                        ' line kept. For example, a price of 200 on 2 units at 15 gives 60.
                         If .PromocionLinea.tipo.ToUpper = "PORCENTAJE" Then
-                            .bonificacion = (.precio_pactado * .PromocionLinea.descuento) / 100
+                            .bonificacion = (.precio_pactado * .cantidad * .PromocionLinea.descuento) / 100
                         Else
                             ' Fixed promotions are multiplied by the units this line kept after
                             ' the split. For example, 5 off on 3 units gives 15.
