@@ -79,7 +79,7 @@ Partial Public Class FrmOrdenProducto
                         tipoNumerico As String = GetTipoNumericoOTLinea(),
                         cantidad As Decimal = dgvLineas.CurrentRow.Cells(colCantidad.Index).Value,
                         dataRow As npProductoExistencia,
-                        cantidadDescModificada As Integer = 0
+                        cantidadDescModificada As Decimal = 0
 
                     ' Stock items are passed with their stock record. Other products are passed
                     ' with a clone of ProductoCantidad whose quantity is overwritten, so the
@@ -213,7 +213,7 @@ Partial Public Class FrmOrdenProducto
                 tipoNumerico As String = GetTipoNumericoOTLinea(),
                 cantidad As Decimal = dgvLineas.CurrentRow.Cells(colCantidad.Index).Value,
                 dataRow As npProductoExistencia,
-                cantidadPrecioModif As Integer = 0
+                cantidadPrecioModif As Decimal = 0
 
             If Cls.Orden_producto_stk.vProducto.es_producto_stk Then
                 dataRow = New npProductoExistencia(Cls.Orden_producto_stk.Producto_stk, cantidad)
@@ -279,7 +279,7 @@ Partial Public Class FrmOrdenProducto
                 Dim tipoNumerico As String = GetTipoNumericoOTLinea(),
                     cantidad As Decimal = dgvLineas.CurrentRow.Cells(colCantidad.Index).Value,
                     dataRow As npProductoExistencia,
-                    cantidadPromoDescModif As Integer = 0
+                    cantidadPromoDescModif As Decimal = 0
 
                 If Cls.Orden_producto_stk.vProducto.es_producto_stk Then
                     dataRow = New npProductoExistencia(Cls.Orden_producto_stk.Producto_stk, cantidad)
@@ -427,7 +427,7 @@ Partial Public Class FrmOrdenProducto
                 Dim tipoNumerico As String = GetTipoNumericoOTLinea(),
                     cantidad As Decimal = dgvLineas.CurrentRow.Cells(colCantidad.Index).Value,
                     dataRow As npProductoExistencia,
-                    cantidadPromoDescModif As Integer = 0
+                    cantidadPromoDescModif As Decimal = 0
 
                 If Cls.Orden_producto_stk.vProducto.es_producto_stk Then
                     dataRow = New npProductoExistencia(Cls.Orden_producto_stk.Producto_stk, cantidad)

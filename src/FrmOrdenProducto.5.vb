@@ -62,7 +62,7 @@ Partial Public Class FrmOrdenProducto
                 nPC.cantidad = cantidad
                 pExistencia = New npProductoExistencia(nPC)
             End If
-            Dim cantquitar As Integer = 0
+            Dim cantquitar As Decimal = 0
             If cantidad <> 1 Then
                 cantquitar = ClsProductoExistencia.SolicitarCantidades(pExistencia, tipo, True, cantidad, "Indique la cantidad a quitar:")
             Else
@@ -163,7 +163,7 @@ Partial Public Class FrmOrdenProducto
                 nPC.cantidad = cantidad
                 pExistencia = New npProductoExistencia(nPC)
             End If
-            Dim cantanular As Integer = 0
+            Dim cantanular As Decimal = 0
             If cantidad <> 1 Then
                 cantanular = ClsProductoExistencia.SolicitarCantidades(pExistencia, tipo, True, cantidad, "Indique la cantidad a anular:")
             Else
