@@ -37,6 +37,7 @@ Partial Class FrmOrdenProducto
             ActualizarSource()
             dgvLineas.Refresh()
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub btnImportarFoto_Click(sender As Object, e As EventArgs) Handles btnImportarFoto.Click
@@ -46,6 +47,7 @@ Partial Class FrmOrdenProducto
         Dim FrmImgOrden As New FrmImagenesOrden(Cls.Orden, True, True, "ORDEN.CARACTERISTICA", False, False)
         FrmImgOrden.FrmImagenesLoad()
         FrmImgOrden.ShowDialog()
+        FrmImgOrden.Dispose()
 
         ' The image dialog can change lst_Foto, so the count is read again after it closes.
         lblCantImagenesAdjuntadas.Text = "Cantidad de imágenes  # " + Cls.Orden.lst_Foto.Count.ToString
