@@ -93,6 +93,7 @@ Public Class FrmProductoCliente
             DialogResult = DialogResult.OK
             Me.Close()
         End If
+        frm.Dispose()
 
     End Sub
 
