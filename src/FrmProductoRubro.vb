@@ -46,6 +46,7 @@ Public Class FrmProductoRubro
             If MessageBox.Show("Existen trabajos asociados al rubro. Para eliminarlo deberá asignarles un rubro diferente. ¿Desea visualizar los trabajos?", "Atención", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button1) = DialogResult.Yes Then
                 Dim FrmT As New FrmTrabajo(Cls.Rubro)
                 FrmT.ShowDialog()
+                FrmT.Dispose()
                 If Not Cls.Rubro.ExistenTrabajos Then
                     ' Re-entering the click repeats the permission, job and confirmation checks
                     ' before anything is deleted.
