@@ -73,6 +73,7 @@ Public Class FrmTrabajo
 
         ' Add any initialization after the InitializeComponent() call.
 
+        ClsVariablesSesion.Instancia = ClsVarSes
         Cls.TrabajoAux = Trabajo
         ' The rubro is taken from the service being edited.
         Cls.Rubro = Cls.TrabajoAux.Rubro
@@ -509,7 +510,7 @@ Public Class FrmTrabajo
     End Sub
 
     Private Sub cmsTrabajos_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cmsTrabajos.Opening
-        For Each Control As Object In dgvTrabajos.Controls
+        For Each Control As Object In cmsTrabajos.Items
             Control.Enabled = False
         Next
 
@@ -861,7 +862,7 @@ Public Class FrmTrabajo
 
                 If Me.dgvTrabajos.Visible Then
                     If Me.chkFiltrarModelos.Checked Then
-                        Me.bgsTrabajos.DataSource = (From tp In lstTrabajoPreciosFil Where lstIdsTP.Contains(tp.id) Select tp).ToList
+                        Me.bgsTrabajos.DataSource = (From t In Cls.lstTrabajo Where t.lst_TrabajoPrecio.Exists(Function(tp) lstIdsTP.Contains(tp.id)) Select t).ToList
                         Me.bgsTrabajos.ResetBindings(False)
                     Else
                         Me.bgsTrabajos.DataSource = Cls.lstTrabajo
