@@ -101,9 +101,9 @@ Public Class FrmTrabajosUsuario
         If Not AsignacionValida() Then Exit Sub
 
         For Each item In Me.clbTrabajos.CheckedItems
-            ' Rows are matched by trabajo_precio_id only. Rows of that job already shown under
-            ' another user, or voided ones, are reassigned too.
-            For Each ot In Me.Cls.Orden.lst_OrdenTrabajo.FindAll(Function(x) x.trabajo_precio_id = item.trabajo_precio_id)
+            ' Rows are matched by trabajo_precio_id and usuario_id of the checked item, skipping
+            ' voided ones, so only the rows grouped under that item are reassigned.
+            For Each ot In Me.Cls.Orden.lst_OrdenTrabajo.FindAll(Function(x) x.trabajo_precio_id = item.trabajo_precio_id AndAlso x.usuario_id = item.usuario_id AndAlso x.anulado = dbCOLUMNS.getDefaultValue(x.anulado.GetType()))
                 ot.usuario_id = Me.cbxUsuario.SelectedValue
                 ot.Usuario = Me.cbxUsuario.SelectedItem
                 ot.EstadoFila = "U"
