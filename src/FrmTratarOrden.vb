@@ -231,6 +231,7 @@ Public Class FrmTratarOrden
         btnAgregarOrden.Enabled = bgsOrdenes.Count > 0
         btnAgregar.Enabled = bgsOrdenes.Count > 0
         btnQuitarOrden.Enabled = bgsOrdenesAtratar.Count > 0
+        btnQuitar.Enabled = bgsOrdenesAtratar.Count > 0
         csmOrdenAtratar.Enabled = bgsOrdenesAtratar.Count > 0
         btnAceptar.Enabled = bgsOrdenesAtratar.Count > 0
     End Sub
@@ -383,6 +384,7 @@ Public Class FrmTratarOrden
             ' After the order is edited, its shipments are opened for review as well.
             btnModificarEnvios_Click(Nothing, Nothing)
         End If
+        frm.Dispose()
         bgsOrdenesAtratar.ResetBindings(False)
     End Sub
 
@@ -394,6 +396,7 @@ Public Class FrmTratarOrden
             bgsOrdenesAtratar(bgsOrdenesAtratar.Position) = frm.Tag
             bgsOrdenesAtratar.ResetBindings(False)
         End If
+        frm.Dispose()
     End Sub
 
 
@@ -453,7 +456,7 @@ Public Class FrmTratarOrden
 
         ' Only the workshop labour cost counts. For example, 1200.456 + 300.1 = 1500.556 rounds to
         ' 1500.56 before the label shows it through codJulioCesar.
-        Dim costo As Decimal = Math.Round(lstOrdenes.Sum(Function(x) x.vUltimoCostoTrabTaller), 2)
+        Dim costo As Decimal = Math.Round(lstOrdenes.Sum(Function(x) If(nuevoEst = "RECIBIDA", x.vUltimoCostoTrabTallerRecepcion, x.vUltimoCostoTrabTaller)), 2)
         lblCostoTotal.Text = FuncUtiles.codJulioCesar(costo)
 
         If cls.Proveedor.id > 0 Then

@@ -917,9 +917,16 @@ Partial Public Class orden
         End Get
     End Property
 
+    ''' <summary>The cost of the jobs of the last receipt from the workshop.</summary>
+    Public ReadOnly Property vUltimoCostoTrabTallerRecepcion As Decimal
+        Get
+            Return TrabajosDe(UltimaLineaTaller("RECIBIDA")).Sum(Function(x) x.vCosto)
+        End Get
+    End Property
+
     Public ReadOnly Property vUltimoCostoTrabTallerRecepcionJC As String
         Get
-            Return CodigoJC(TrabajosDe(UltimaLineaTaller("RECIBIDA")).Sum(Function(x) x.vCosto))
+            Return CodigoJC(vUltimoCostoTrabTallerRecepcion)
         End Get
     End Property
 
