@@ -102,6 +102,7 @@ Public Class DlgTrabajos
             ' The search runs again so the list shows the saved changes.
             btnBuscar_Click(Nothing, Nothing)
         End If
+        NuevoTrab.Dispose()
     End Sub
 
     Private Sub btnModificarDlg_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnModificarDlg.Click
@@ -110,6 +111,7 @@ Public Class DlgTrabajos
         If m_Trabajo.ShowDialog = DialogResult.OK Then
             btnBuscar_Click(Nothing, Nothing)
         End If
+        m_Trabajo.Dispose()
     End Sub
 
     Private Sub cmsTrabajosDlg_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cmsTrabajosDlg.Opening
