@@ -8,6 +8,8 @@ Partial Public Class FrmAdmOrdenesProducto
     Inherits System.Windows.Forms.Form
 
     Private usaEquipo As Boolean = False
+    Private fuenteAnulado As Font
+    Private fuenteRegular As Font
 
 
 
@@ -72,6 +74,8 @@ Partial Public Class FrmAdmOrdenesProducto
         If desde = Date.MinValue Then
             desde = Cls.FirstDay(ClsMain.FechaHoy.AddMonths(-1))
             hasta = Cls.LastDay(ClsMain.FechaHoy.AddDays(1))
+            Me.dtpDesde.Value = desde
+            Me.dtpHasta.Value = hasta
         Else
             Me.dtpDesde.Value = desde
             Me.dtpHasta.Value = hasta
@@ -221,6 +225,11 @@ Partial Public Class FrmAdmOrdenesProducto
     End Sub
 #End Region
 
+    Private Sub FrmAdmOrdenesProducto_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If fuenteAnulado IsNot Nothing Then fuenteAnulado.Dispose()
+        If fuenteRegular IsNot Nothing Then fuenteRegular.Dispose()
+    End Sub
+
     Private Sub tsmi1ToolStripMenuItem_Click(sender As Object, e As EventArgs)
         With CType(sender, ToolStripMenuItem)
             .Checked = Not .Checked
@@ -232,6 +241,8 @@ Partial Public Class FrmAdmOrdenesProducto
         ' The price list column appears only if at least one loaded order has a price list id
         ' above 0.
         Me.colListaPrecio.Visible = Cls.lst_Orden.Exists(Function(x) x.vListaPrecio.id > 0)
+        If fuenteAnulado Is Nothing Then fuenteAnulado = New Font(fuente.FontFamily, fuente.Size, FontStyle.Strikeout)
+        If fuenteRegular Is Nothing Then fuenteRegular = New Font(fuente.FontFamily, fuente.Size, FontStyle.Regular)
 
         For Each f As DataGridViewRow In dgvOTrabajo.Rows
             Dim ord As orden = CType(f.DataBoundItem, orden)
@@ -241,11 +252,11 @@ Partial Public Class FrmAdmOrdenesProducto
             f.Cells(colOrdImagenes.Index).ToolTipText = ""
 
             If ord.anulado Then
-                ' A new font is made from the captured base font, so annulled rows are struck out
+                ' A font made from the captured base font is used, so annulled rows are struck out
                 ' without changing the grid default.
-                f.DefaultCellStyle.Font = New Font(fuente.FontFamily, fuente.Size, FontStyle.Strikeout)
+                f.DefaultCellStyle.Font = fuenteAnulado
             Else
-                f.DefaultCellStyle.Font = New Font(fuente.FontFamily, fuente.Size, FontStyle.Regular)
+                f.DefaultCellStyle.Font = fuenteRegular
             End If
 
             Dim car = ClsEnumerados.Instancia.lstCaracteristica.Find(Function(x) x.id = ord.caracteristica_estado)
