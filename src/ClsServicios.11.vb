@@ -104,6 +104,7 @@ Partial Public Class ClsServicios
         lst.Add(fot)
         Dim frm As New FrmImagen(lst, fot, True, True)
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
     Private Function TratarOrdenExtraordinaria(Optional guardar As Boolean = False, Optional omitir As Boolean = False, Optional PrevioAlEnvio As Boolean = False) As Boolean
         ' With a single send line and omitir False, no dialog is shown and the result is True.
@@ -116,6 +117,7 @@ Partial Public Class ClsServicios
             End If
             Dim FrmEnvio As Form = ClsPermisos.loadForm(New FrmEnvioOrden(Me.Orden, prov, "ENVIADA"), True)
 
+            Using FrmEnvio
             If FrmEnvio.ShowDialog() = DialogResult.OK Then
                 If guardar Then
                     Dim m As New ClsComunicacion
@@ -156,6 +158,7 @@ Partial Public Class ClsServicios
                     Return True
                 End If
             End If
+            End Using
         Else
             Return True
         End If

@@ -78,7 +78,9 @@ Public Class DlgHistorialProdCliente
     End Sub
 
     Private Sub btnVerOrden_Click(sender As System.Object, e As System.EventArgs) Handles btnVerOrden.Click
-        modPermisos.ClsPermisos.loadForm(New FrmOrden(CType(dgvProdOrdenes.CurrentRow.DataBoundItem, orden_producto_stk).Orden, True), True).ShowDialog()
+        Using frm = modPermisos.ClsPermisos.loadForm(New FrmOrden(CType(dgvProdOrdenes.CurrentRow.DataBoundItem, orden_producto_stk).Orden, True), True)
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub DlgHistorialProdCliente_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress

@@ -322,6 +322,7 @@ Partial Public Class FrmAdmOrdenesTrabajo
             seCanceloModificacionOrden = False
             BuscarOrdenes(Nothing, Nothing)
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub btnAnularOrden_Click(sender As Object, e As EventArgs) Handles btnAnularOrden.Click, btnSuspender_Cli.Click, btnAnular_Prov.Click

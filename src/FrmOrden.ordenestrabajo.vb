@@ -17,6 +17,7 @@ Partial Public Class FrmOrden
         Dim imagenes As New modImagenes.ClsImagenFoto With {.PermiteImagen = True}
         Dim frm As New modImagenes.FrmImagenesOrden(Cls.Orden, sender IsNot QuitarToolStripMenuItem, sender IsNot AgregarToolStripMenuItem, "ORDEN.CARACTERISTICA", False, True)
         frm.ShowDialog(Me)
+        frm.Dispose()
         CargarFotos()
     End Sub
 
