@@ -411,6 +411,25 @@ Public Class OrdenesProductoTests
     End Sub
 
     <Fact>
+    Public Sub IniciarDosOrdenesElegidasEnLaListaPoneAmbasEnCurso()
+        Dim ids = Guardado(Function(trn)
+                               Dim primera = NuevaOrden(trn).Orden
+                               Return {primera.id, NuevaOrden(trn, cli:=primera.Cliente).Orden.id}
+                           End Function)
+        Dim frm = Lista(Cargar(ids(0)))
+        Try
+            Assert.Equal(2, frm.dgvOTrabajo.RowCount)
+            frm.dgvOTrabajo.SelectAll()
+            Dialogos.Responder(Of modFunciones.FrmConfirmar)(Sub(f) Dialogos.Pulsar(f, "Sí"))
+            Dialogos.Mensaje(texto:="guardaron correctamente")
+            Dialogos.Durante(Sub() Llamar(frm, "btnIniciarServicio_Click", frm.btnIniciarServicio, EventArgs.Empty))
+        Finally
+            frm.Close()
+        End Try
+        Assert.All(ids, Sub(i) Assert.Equal("EN CURSO", Cargar(i).v_Estado))
+    End Sub
+
+    <Fact>
     Public Sub DeshacerElEstadoVuelveAIngresada()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim cls = NuevaOrden(trn)
@@ -554,6 +573,28 @@ Public Class OrdenesProductoTests
                                  Assert.Equal(0, frm.dgvLineas.RowCount)
                                  Llamar(frm, "btnCancelar_Click", Nothing, EventArgs.Empty)
                                  Assert.True(frm.IsDisposed)
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElDescuentoPorcentualDeUnaLineaSeCalculaSobreTodasSusUnidades()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim prod As New producto With {.descripcion = "Filtro", .precio_vta = 200}
+                                 prod.Insert(Sesion.Conn, trn)
+                                 Using frm As New FrmOrdenProducto(New cliente With {.nombre = "Ema"})
+                                     frm.Show()
+                                     Dim cls = Privado(Of ClsOrdenProducto)(frm, "Cls")
+                                     cls.AgregarLinea(Nothing, prod, Nothing, 1, Nothing, New npProductoExistencia With {.cantidad = 2})
+                                     Llamar(frm, "ActualizarSource")
+                                     ' A manual 15% on both units of 200.
+                                     Dialogos.Responder(Of modVentas.DlgPromocion)(Sub(f)
+                                                                                       Dialogos.Controles(Of NumericUpDown)(f).Single.Value = 15
+                                                                                       Dialogos.Pulsar(f)
+                                                                                   End Sub)
+                                     Dialogos.Responder(Of modStock.FrmCantidad)(Sub(f) Dialogos.Pulsar(f))
+                                     Dialogos.Durante(Sub() Llamar(frm, "btnDescuento_Click", frm.btnDescuento, EventArgs.Empty))
+                                     Assert.Equal(60D, cls.Orden.lst_OrdenProducto_stk.Single.bonificacion)
+                                 End Using
                              End Sub)
     End Sub
 
@@ -989,8 +1030,14 @@ Public Class OrdenesProductoTests
         Dim frm = MenuLinea(Lista(Cargar(id)))
         Try
             Llamar(frm, "btnGarantias_DropDownOpening", Nothing, EventArgs.Empty)
-            Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Pulsar(f))
+            ' Cancelled first: nothing applied, and the transaction it opened is closed for the next try.
+            Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Pulsar(f, "Cancelar"))
             Dialogos.Mensaje()
+            Dialogos.Durante(Sub() frm.btnGarantias.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Tag.id = pl.id).PerformClick())
+            Assert.Equal(0, Cargar(id).lst_OrdenTrabajo.Single.promocion_linea_cliente_id)
+            Llamar(MenuLinea(frm), "btnGarantias_DropDownOpening", Nothing, EventArgs.Empty)
+            Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Pulsar(f))
+            Dialogos.Mensaje(texto:="guardaron correctamente")
             Dialogos.Durante(Sub() frm.btnGarantias.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Tag.id = pl.id).PerformClick())
         Finally
             frm.Close()

@@ -152,6 +152,39 @@ Partial Public Class PresupuestosTests
     End Sub
 
     <Fact>
+    Public Sub SinCostosLaActualizacionIncrementaElPrecioYNoFijaLaUtilidadTecleada()
+        Guardado(Function(trn)
+                     FijarParametro("USA COSTOS TRABAJOS", "0", trn)
+                     Return 0
+                 End Function)
+        Try
+            ConDosListas(Sub(mayorista, rub)
+                             Dim frm As New FrmActualizacionTrabajos
+                             frm.Show()
+                             Try
+                                 frm.cbxRubros.SelectedValue = rub.id
+                                 frm.btnBuscar_Click(Nothing, Nothing)
+                                 ' The type the form proposes (Incrementar PRECIO), 10% without rounding.
+                                 frm.txtPorcentaje.Text = "10"
+                                 frm.rbtNoRedondear.Checked = True
+                                 Dialogos.Mensaje(DialogResult.Yes)
+                                 Dialogos.Mensaje(DialogResult.OK, "Actualizado Correctamente")
+                                 Dialogos.Durante(Sub() frm.btnActualizar_Click(Nothing, Nothing))
+                             Finally
+                                 frm.Close()
+                             End Try
+                             ' Each default-list price rose by 10% (120 and 49.5); its calculated margin follows the price, not the 10 typed.
+                             Assert.Equal({100D, 32D, 132D, 33D, 65D, 54.45D}, Precios(rub).Where(Function(p) p.lista_precio_id = 1).OrderByDescending(Function(p) p.costo).SelectMany(Function(p) {p.costo, p.utilidad, p.precio}))
+                         End Sub)
+        Finally
+            Guardado(Function(trn)
+                         FijarParametro("USA COSTOS TRABAJOS", "1", trn)
+                         Return 0
+                     End Function)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub LaActualizacionDeUnaListaCambiaSoloSusFilasYCreaLasQueLeFaltan()
         ConDosListas(Sub(mayorista, rub)
                          ' A third job priced before MAYORISTA existed: GENERAL alone.
