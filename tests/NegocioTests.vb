@@ -236,6 +236,24 @@ Public Class NegocioTests
     End Sub
 
     <Fact>
+    Public Sub VolverEstadoAnteriorSinLineaDelEstadoPrevioCopiaLaDelSiguiente()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim cls = OrdenProductoNueva(trn)
+                                 Dim id = cls.Orden.id
+                                 ' Entered and supervised, never finished: no FINALIZADA line to go back to.
+                                 Dim ingreso = Cargar(id).vUltimaLinea
+                                 ingreso.fechahora = ClsMain.FechaHora.AddMinutes(-2)
+                                 ingreso.Update(Sesion.Conn, trn)
+                                 Call New orden_linea With {.orden_id = id, .estado = "SUPERVISADA", .fechahora = ClsMain.FechaHora.AddMinutes(-1), .sucursal_id = Suc()}.Insert(Sesion.Conn, trn)
+                                 cls.Orden = Cargar(id)
+                                 cls.VolverEstadoAnterior()
+                                 Dim o = Cargar(id)
+                                 Assert.Equal(3, o.lst_OrdenLinea.Count)
+                                 Assert.Equal("SUPERVISADA", o.vUltimaLinea.estado)
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub VolverEstadoAnteriorRechazaUnaOrdenFacturadaYUnaDeOtraSucursal()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim cls = OrdenProductoNueva(trn)

@@ -187,6 +187,40 @@ Partial Public Class OrdenesTrabajoTests
                              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ReemplazarElTrabajoSinAceptarLaDiferenciaDePrecioLoConserva()
+        Sesion.EnTransaccion(Sub(trn)
+                                 FijarParametro("LISTA PRECIO DEFECTO", "1", trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim viejo = o.lst_OrdenTrabajo.Single.Trabajo_precio
+                                 viejo.marca = "PUEDE REEMPLAZARSE"
+                                 viejo.Update(Sesion.Conn, trn)
+                                 Dim t As New trabajo With {.trabajo = "Pila barata " & Guid.NewGuid.ToString("N").Substring(0, 8)}
+                                 t.Insert(Sesion.Conn, trn)
+                                 Call New trabajo_precio With {.trabajo_id = t.id, .lista_precio_id = 1, .costo = 30, .utilidad = 100}.Insert(Sesion.Conn, trn)
+                                 Dim frm As New FrmOrden(Cargar(o.id), False)
+                                 Try
+                                     frm.Show()
+                                     Fila(frm, "dgvTrabajosOrden")
+                                     Invocar(frm, "cmsTrabajos_Opening", Nothing, New ComponentModel.CancelEventArgs)
+                                     Assert.True(CType(Campo(frm, "btnTrabReemplazar"), ToolStripMenuItem).Available)
+                                     ' Reemplazar: the cheaper job picked, then No to the price difference.
+                                     Dialogos.Responder(Of DlgTrabajos)(Sub(d)
+                                                                            d.txtTrabBus.Text = t.trabajo
+                                                                            d.btnBuscar.PerformClick()
+                                                                            d.dgvTrabajoPrecio.Rows(0).Selected = True
+                                                                            d.btnAceptar.PerformClick()
+                                                                        End Sub)
+                                     Dialogos.Mensaje(DialogResult.No, "menor")
+                                     Dialogos.Durante(Sub() Invocar(frm, "btnTrabReemplazar_Click", Nothing, EventArgs.Empty))
+                                     CType(Campo(frm, "Cls"), ClsServicios).PersistirOrden(False, Date.MinValue)
+                                 Finally
+                                     frm.Close()
+                                 End Try
+                                 Assert.Equal({viejo.id}, Cargar(o.id).lst_OrdenTrabajo.Select(Function(x) x.trabajo_precio_id))
+                             End Sub)
+    End Sub
+
     ''' <summary>The row (the first unless told) of the FrmOrden grid selected, as a click does.</summary>
     Private Shared Sub Fila(frm As FrmOrden, grilla As String, Optional n As Integer = 0)
         Dim g = Hallar(Of DataGridView)(frm, grilla)

@@ -273,21 +273,28 @@ Public Class OrdenesTrabajoTests
                                  Dim mecanico As New usuario With {.login = "m" & Guid.NewGuid.ToString("N").Substring(0, 8), .nombre = "Mario", .apellido = "Mecanico"}
                                  mecanico.Insert(Sesion.Conn, trn)
                                  Call New usuario_rol With {.usuario_id = mecanico.id, .rol_id = rol.id}.Insert(Sesion.Conn, trn)
+                                 Dim otro As New usuario With {.login = "a" & Guid.NewGuid.ToString("N").Substring(0, 8), .nombre = "Ana", .apellido = "Asignada"}
+                                 otro.Insert(Sesion.Conn, trn)
                                  With ClsEnumerados.Instancia
                                      .Roles = Nothing : .lst_UsuariosSucursal = Nothing
                                  End With
                                  Try
                                      Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                     ' Two more works of the same price: one already Ana's, one voided.
+                                     Dim deAna As New orden_trabajo With {.trabajo_precio_id = o.lst_OrdenTrabajo.Single.trabajo_precio_id, .usuario_id = otro.id}
+                                     Dim anulado As New orden_trabajo With {.trabajo_precio_id = deAna.trabajo_precio_id, .anulado = ClsMain.FechaHoy}
+                                     o.lst_OrdenTrabajo.AddRange({deAna, anulado})
                                      Dim frm As New FrmTrabajosUsuario(o)
                                      frm.Show()
                                      Dim cbx = Hallar(Of ComboBox)(frm, "cbxUsuario")
                                      Assert.Equal({mecanico.id}, CType(cbx.DataSource, List(Of usuario)).Select(Function(u) u.id))
-                                     ' The order's work, not voided, is offered and ticked as unassigned.
+                                     ' The order's works, not voided, are offered: the unassigned one ticked.
                                      Dim clb = Hallar(Of CheckedListBox)(frm, "clbTrabajos")
-                                     Assert.Equal(1, clb.Items.Count)
+                                     Assert.Equal(2, clb.Items.Count)
                                      Assert.Equal(1, clb.CheckedItems.Count)
                                      Invocar(frm, "btnAsignar_Click", Nothing, EventArgs.Empty)
-                                     Assert.Equal(mecanico.id, o.lst_OrdenTrabajo.Single.usuario_id)
+                                     Assert.Equal(mecanico.id, o.lst_OrdenTrabajo(0).usuario_id)
+                                     Assert.Equal({otro.id, 0}, {deAna.usuario_id, anulado.usuario_id})
                                      Assert.Equal(0, clb.CheckedItems.Count)
                                      frm.Close()
                                  Finally
@@ -762,6 +769,24 @@ Public Class OrdenesTrabajoTests
     End Sub
 
     <Fact>
+    Public Sub ElServicioAgilConTallerReubicaElProductoEnElOrdenDeSusPasos()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim taller = EntidadBase.Lista(Of proveedor)("WHERE t.fnombre = 'Taller'", Sesion.Conn).Single
+                                 Dim s As New ClsOrdenesTrabajo With {.Orden = Cargar(OrdenNueva(trn).Orden.id)}
+                                 ' The list's Servicio Ágil with a workshop: enviada, recibida and lista para entrega (its deposit accepted), each step an egreso and an ingreso.
+                                 Dialogos.Responder(Of modFunciones.FrmIngresar)(Sub(f) Dialogos.Pulsar(f))
+                                 Dialogos.Durante(Sub() s.ServicioAgil(taller))
+                                 Assert.Equal("LISTA PARA ENTREGA", Cargar(s.Orden.id).v_Estado)
+                                 Dim enTiempo = Cargar(s.Orden.id).lst_OrdenProducto_stk.Single.Producto_stk.lst_Movimiento
+                                 Dim movs = enTiempo.OrderBy(Function(m) m.id).Skip(1).ToList
+                                 Assert.Equal(6, movs.Count)
+                                 ' Each ingreso one second after its egreso, and in time the movements follow the order they were written in.
+                                 Assert.Equal({1.0, 1.0, 1.0}, {0, 2, 4}.Select(Function(i) (movs(i + 1).fechahora - movs(i).fechahora).TotalSeconds))
+                                 Assert.Equal(movs.Select(Function(m) m.id), enTiempo.Skip(1).Select(Function(m) m.id))
+                             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ElProductoPrestadoSaleConLaOrdenYSeReingresaASuDeposito()
         Sesion.EnTransaccion(Sub(trn)
                                  Dim dep As New deposito With {.nombre = "Prestamos OT", .sucursal_id = Suc()}
@@ -839,6 +864,33 @@ Public Class OrdenesTrabajoTests
                                  Assert.Single(o.lst_OrdenTrabajo)
                                  Assert.Equal(otra.id, o.lst_OrdenFornitura.Single.fornitura_id)
                                  frm.Close()
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QuitarDosTrabajosIgualesQuitaLaFornituraDeCadaUno()
+        Sesion.EnTransaccion(Sub(trn)
+                                 Dim o = Cargar(OrdenNueva(trn).Orden.id)
+                                 Dim fornitura As New fornitura With {.descripcion = "Pila OT", .precio = 5}
+                                 fornitura.Insert(Sesion.Conn, trn)
+                                 Call New trabajo_fornitura With {.trabajo_precio_id = o.lst_OrdenTrabajo.Single.trabajo_precio_id, .fornitura_id = fornitura.id}.Insert(Sesion.Conn, trn)
+                                 ' A second saved work of the same price; each with its saved row of the fornitura.
+                                 o.lst_OrdenTrabajo.Add(New orden_trabajo With {.trabajo_precio_id = o.lst_OrdenTrabajo(0).trabajo_precio_id, .EstadoFila = "N"})
+                                 For i = 1 To 2
+                                     o.lst_OrdenFornitura.Add(New orden_fornitura With {.fornitura_id = fornitura.id, .EstadoFila = "N"})
+                                 Next
+                                 o.EstadoFila = "U"
+                                 Call New ClsServicios With {.Orden = o}.PersistirOrden(False, Date.MinValue)
+                                 Dim frm As New FrmOrden(Cargar(o.id), False)
+                                 frm.Show()
+                                 For Each n In {1, 0}
+                                     Fila(frm, "dgvTrabajosOrden", n)
+                                     Invocar(frm, "tsbEliminarTrabajo_Click", Nothing, EventArgs.Empty)
+                                 Next
+                                 Assert.Equal(0, Hallar(Of DataGridView)(frm, "dgvFornituras").Rows.Count)
+                                 CType(Campo(frm, "Cls"), ClsServicios).PersistirOrden(False, Date.MinValue)
+                                 frm.Close()
+                                 Assert.Empty(Cargar(o.id).lst_OrdenFornitura)
                              End Sub)
     End Sub
 
