@@ -429,14 +429,14 @@ Public Class ClsOrdenesTrabajo
                 ElseIf CStr(o_t.EstadoFila) = "D" Then
                     cambios &= "Se eliminó el trabajo " & o_t.vCodDescripcion & "." & vbNewLine
                 Else
-                    Dim ja As New orden_trabajo
-                    Call ja.FillByOrden_trabajo(o_t.id, Me.getConn)
+                    Dim ordenTrabajoBase As New orden_trabajo
+                    Call ordenTrabajoBase.FillByOrden_trabajo(o_t.id, Me.getConn)
 
-                    If ja.precio_pactado <> o_t.precio_pactado Then cambios &= o_t.vCodDescripcion.Trim & " - Precio: " & ja.precio_pactado & " --> " & o_t.precio_pactado & "." & vbNewLine
-                    If ja.vPromocionCliImp <> o_t.vPromocionCliImp Then cambios &= o_t.vCodDescripcion.Trim & " - Bonif cliente: " & ja.vPromocionCliImp & " --> " & o_t.vPromocionCliImp & "." & vbNewLine
-                    If ja.costo_pactado <> o_t.costo_pactado Then cambios &= o_t.vCodDescripcion.Trim & " - Costo: " & ja.costo_pactado & " --> " & o_t.costo_pactado & "." & vbNewLine
-                    If ja.vPromocionProvImp <> o_t.vPromocionProvImp Then cambios &= o_t.vCodDescripcion.Trim & " - Bonif taller: " & ja.vPromocionProvImp & " --> " & o_t.vPromocionProvImp & "." & vbNewLine
-                    If ja.observacion <> o_t.observacion Then cambios &= o_t.vCodDescripcion.Trim & " - Observación: " & ja.observacion & " --> " & o_t.observacion & "." & vbNewLine
+                    If ordenTrabajoBase.precio_pactado <> o_t.precio_pactado Then cambios &= o_t.vCodDescripcion.Trim & " - Precio: " & ordenTrabajoBase.precio_pactado & " --> " & o_t.precio_pactado & "." & vbNewLine
+                    If ordenTrabajoBase.vPromocionCliImp <> o_t.vPromocionCliImp Then cambios &= o_t.vCodDescripcion.Trim & " - Bonif cliente: " & ordenTrabajoBase.vPromocionCliImp & " --> " & o_t.vPromocionCliImp & "." & vbNewLine
+                    If ordenTrabajoBase.costo_pactado <> o_t.costo_pactado Then cambios &= o_t.vCodDescripcion.Trim & " - Costo: " & ordenTrabajoBase.costo_pactado & " --> " & o_t.costo_pactado & "." & vbNewLine
+                    If ordenTrabajoBase.vPromocionProvImp <> o_t.vPromocionProvImp Then cambios &= o_t.vCodDescripcion.Trim & " - Bonif taller: " & ordenTrabajoBase.vPromocionProvImp & " --> " & o_t.vPromocionProvImp & "." & vbNewLine
+                    If ordenTrabajoBase.observacion <> o_t.observacion Then cambios &= o_t.vCodDescripcion.Trim & " - Observación: " & ordenTrabajoBase.observacion & " --> " & o_t.observacion & "." & vbNewLine
 
                 End If
             Next
@@ -448,12 +448,12 @@ Public Class ClsOrdenesTrabajo
                 ElseIf CStr(o_m.EstadoFila) = "D" Then
                     cambios &= "Se eliminó el material " & o_m.v_material & "." & vbNewLine
                 Else
-                    Dim ja As New orden_material
-                    Call ja.FillByorden_material(o_m.id, Me.getConn)
+                    Dim ordenMaterialBase As New orden_material
+                    Call ordenMaterialBase.FillByorden_material(o_m.id, Me.getConn)
 
-                    If ja.v_MaterialPerteneceImporte <> o_m.v_MaterialPerteneceImporte Then cambios &= ja.v_MaterialPerteneceImporte & " --> " & o_m.v_MaterialPerteneceImporte & "." & vbNewLine
-                    If ja.v_MaterialPerteneceCosto <> o_m.v_MaterialPerteneceCosto Then cambios &= ja.v_MaterialPerteneceCosto & " --> " & o_m.v_MaterialPerteneceCosto & "." & vbNewLine
-                    If ja.vPromocionImp <> o_m.vPromocionImp Then cambios &= o_m.v_material & ": " & ja.vPromocionImp & " --> " & o_m.vPromocionImp & "." & vbNewLine
+                    If ordenMaterialBase.v_MaterialPerteneceImporte <> o_m.v_MaterialPerteneceImporte Then cambios &= ordenMaterialBase.v_MaterialPerteneceImporte & " --> " & o_m.v_MaterialPerteneceImporte & "." & vbNewLine
+                    If ordenMaterialBase.v_MaterialPerteneceCosto <> o_m.v_MaterialPerteneceCosto Then cambios &= ordenMaterialBase.v_MaterialPerteneceCosto & " --> " & o_m.v_MaterialPerteneceCosto & "." & vbNewLine
+                    If ordenMaterialBase.vPromocionImp <> o_m.vPromocionImp Then cambios &= o_m.v_material & ": " & ordenMaterialBase.vPromocionImp & " --> " & o_m.vPromocionImp & "." & vbNewLine
 
                 End If
             Next

@@ -196,10 +196,10 @@ Partial Public Class ClsServicios
         ' correction.
         Dim prodStkIds = Orden.lst_OrdenProducto_stk.Where(Function(x) x.producto_stk_id > 0 AndAlso CStr(x.EstadoFila) <> "D").GroupBy(Function(x) x.producto_stk_id).ToList
 
-        For Each statusGroup In prodStkIds
+        For Each lineasUnidad In prodStkIds
             Dim ps As New modEntities.producto_stk
             ' Loaded by id so the last movement is read from the database.
-            ps.FillByproducto_stk(statusGroup.Key, getConn)
+            ps.FillByproducto_stk(lineasUnidad.Key, getConn)
             Dim ultimoMovimiento As movimiento = ps.vUltimoMovimiento
 
             Dim tieneStock As Boolean = (ultimoMovimiento.id > 0 AndAlso ultimoMovimiento.Movimiento_estado.efecto = "INGRESO")
@@ -208,8 +208,8 @@ Partial Public Class ClsServicios
                             ultimoMovimiento.deposito_id = DepositoOrden.id _
                         AndAlso (ultimoMovimiento.orden_linea_id = 0 OrElse ordenLineaIds.Contains(ultimoMovimiento.orden_linea_id)))
 
-            Dim lstOPS = (From x In statusGroup Where Not x.vAnulado Order By x.id).ToList
-            Dim lstOPSAnuladas = (From x In statusGroup Where x.vAnulado).ToList
+            Dim lstOPS = (From x In lineasUnidad Where Not x.vAnulado Order By x.id).ToList
+            Dim lstOPSAnuladas = (From x In lineasUnidad Where x.vAnulado).ToList
 
             If stkEnDeposito Then
 

@@ -18,31 +18,31 @@ Public Class RadDragEventArgs
     ''' Read-only and set only in the constructors, so handlers cannot swap the items they
     ''' receive.
     ''' </summary>
-    Private ReadOnly item_Renamed As RadListDataItem
-    Private ReadOnly draggedItem_Renamed As RadListDataItem
+    Private ReadOnly _item As RadListDataItem
+    Private ReadOnly _draggedItem As RadListDataItem
 
     ''' <summary>
     ''' Item stays Nothing with this overload, so handlers must check Item before use when only
     ''' the dragged entry is supplied.
     ''' </summary>
     Public Sub New(ByVal draggedItem As RadListDataItem)
-        draggedItem_Renamed = draggedItem
+        _draggedItem = draggedItem
     End Sub
 
     Public Sub New(ByVal item As RadListDataItem, ByVal draggedItem As RadListDataItem)
-        item_Renamed = item
-        draggedItem_Renamed = draggedItem
+        _item = item
+        _draggedItem = draggedItem
     End Sub
 
     Public ReadOnly Property Item As RadListDataItem
         Get
-            Return item_Renamed
+            Return _item
         End Get
     End Property
 
     Public ReadOnly Property DraggedItem As RadListDataItem
         Get
-            Return draggedItem_Renamed
+            Return _draggedItem
         End Get
     End Property
 End Class
@@ -53,23 +53,23 @@ End Class
 Public Class DragCancelEventArgs
     Inherits CancelEventArgs
 
-    Private ReadOnly item_Renamed As RadListDataItem
-    Private ReadOnly replacedItem_Renamed As RadListDataItem
+    Private ReadOnly _item As RadListDataItem
+    Private ReadOnly _replacedItem As RadListDataItem
 
     Public Sub New(ByVal item As RadListDataItem, ByVal replacedItem As RadListDataItem)
-        item_Renamed = item
-        replacedItem_Renamed = replacedItem
+        _item = item
+        _replacedItem = replacedItem
     End Sub
 
     Public ReadOnly Property ReplacedItem As RadListDataItem
         Get
-            Return replacedItem_Renamed
+            Return _replacedItem
         End Get
     End Property
 
     Public ReadOnly Property Item As RadListDataItem
         Get
-            Return item_Renamed
+            Return _item
         End Get
     End Property
 End Class

@@ -154,8 +154,7 @@ Partial Public Class ClsServicios
         Dim dialogo = ""
 
         Dim precio As String
-        Dim toPrice As Decimal
-        Dim gala As String = ""
+        Dim total As Decimal
         Dim ordenActual = Orden
         dialogo = "Nueva Orden de Trabajo Nro.: " & ordenActual.nro_orden
 
@@ -167,20 +166,20 @@ Partial Public Class ClsServicios
         End If
 
         precio = ""
-        toPrice = 0
+        total = 0
         '- Fornituras
         For Each fornitura As orden_producto_stk In ordenActual.lst_OrdenProducto_stk.FindAll(Function(x) x.tipo.ToUpper.Contains("FORNITURA"))
             If fornitura.EstadoFila <> "D" Then
                 ' The hyphen is written only when there is a barcode.
                 precio &= $"{fornitura.v_ProdCodBar}{IIf(String.IsNullOrWhiteSpace(fornitura.v_ProdCodBar), "", "-")}{fornitura.v_ProdDescripcion}: {String.Format("{0:N2}", Math.Round(fornitura.vSubTotal, 2))}{Environment.NewLine}"
-                toPrice += Math.Round(fornitura.vSubTotal, 2)
+                total += Math.Round(fornitura.vSubTotal, 2)
             End If
         Next
 
         For Each trabajo As orden_trabajo In ordenActual.lst_OrdenTrabajo
             If trabajo.EstadoFila <> "D" Then
                 precio &= $"{trabajo.v_codigoTrab}-{trabajo.v_trabajoObservacion}: {String.Format("{0:N2}", Math.Round(trabajo.vSubTotalPrecio, 2))}{Environment.NewLine}"
-                toPrice += Math.Round(trabajo.vSubTotalPrecio, 2)
+                total += Math.Round(trabajo.vSubTotalPrecio, 2)
             End If
 
         Next
@@ -191,7 +190,7 @@ Partial Public Class ClsServicios
             If Not material.pertenece.ToUpper.Contains("CLIENTE") Then
                 If material.EstadoFila <> "D" Then
                     precio &= $"{material.cantidad}-{material.v_material}-{material.pertenece}: {String.Format("{0:N2}", Math.Round(material.vSubTotal, 2))}{Environment.NewLine}"
-                    toPrice += Math.Round(material.vSubTotal, 2)
+                    total += Math.Round(material.vSubTotal, 2)
                 End If
             End If
 
@@ -201,19 +200,17 @@ Partial Public Class ClsServicios
 
             If fornitura.EstadoFila <> "D" Then
                 precio &= $"{fornitura.v_ProdCodBar}{IIf(String.IsNullOrWhiteSpace(fornitura.v_ProdCodBar), "", "-")}{fornitura.v_ProdDescripcion}: {String.Format("{0:N2}", Math.Round(fornitura.vSubTotal, 2))}{Environment.NewLine}"
-                toPrice += Math.Round(fornitura.vSubTotal, 2)
+                total += Math.Round(fornitura.vSubTotal, 2)
             End If
         Next
 
         ' Called once per group, in this order, before the price block is added.
-        gala = "PRODUCTO,PRODUCTO_STK,ESTADO"
-        CargarPropiedadesObservacion(dialogo, gala)
-        gala = "PREGUNTA"
-        CargarPropiedadesObservacion(dialogo, gala)
+        CargarPropiedadesObservacion(dialogo, "PRODUCTO,PRODUCTO_STK,ESTADO")
+        CargarPropiedadesObservacion(dialogo, "PREGUNTA")
         dialogo &= $"{Environment.NewLine}PRECIO: {Environment.NewLine}"
         dialogo &= $"{precio}"
         dialogo &= $"---------------------------------------------------{Environment.NewLine}"
-        dialogo &= $"TOTAL: {String.Format("{0:N2}", Math.Round(toPrice, 2))}"
+        dialogo &= $"TOTAL: {String.Format("{0:N2}", Math.Round(total, 2))}"
 
         Return dialogo
     End Function
@@ -229,7 +226,6 @@ Partial Public Class ClsServicios
         ordenBase.FillByorden(Orden.id, ClsVariablesSesion.Instancia.getConn)
 
         Dim dialogoGeneral As String = ""
-        Dim gala As String = ""
 
         With Orden
 
@@ -259,8 +255,8 @@ Partial Public Class ClsServicios
             Next
 
             '- Productos
-            Dim noOrden As String = ""
-            Dim toPrice As Decimal = 0
+            Dim precio As String = ""
+            Dim total As Decimal = 0
             For Each producto As orden_producto_stk In .lst_OrdenProducto_stk
                 If producto.EstadoFila = "N" Then
                     dialogoGeneral &= "Se agregó el producto " & producto.v_ProdCodBar & " " & producto.v_ProdDescripcion & "." & vbCrLf
@@ -289,8 +285,8 @@ Partial Public Class ClsServicios
                     If prodBase.vSubTotal <> producto.vSubTotal Then dialogoGeneral &= producto.v_ProdCodBar & "-" & producto.v_ProdDescripcion & " - Precio: " & String.Format("{0:c}", prodBase.vSubTotal) & " --> " & String.Format("{0:c}", producto.vSubTotal) & "." & vbCrLf
                     If prodBase.vPromocionImp <> producto.vPromocionImp Then dialogoGeneral &= producto.v_ProdCodBar & "-" & producto.v_ProdDescripcion & ": " & prodBase.vPromocionImp & " --> " & producto.vPromocionImp & "." & vbCrLf
                     If producto.EstadoFila <> "D" Then
-                        noOrden &= $"{producto.v_ProdCodBar}{IIf(String.IsNullOrWhiteSpace(producto.v_ProdCodBar), "", "-")}{producto.v_ProdDescripcion}: $ {String.Format("{0:N2}", Math.Round(producto.vSubTotal, 2))}{Environment.NewLine}"
-                        toPrice += Math.Round(producto.vSubTotal, 2)
+                        precio &= $"{producto.v_ProdCodBar}{IIf(String.IsNullOrWhiteSpace(producto.v_ProdCodBar), "", "-")}{producto.v_ProdDescripcion}: $ {String.Format("{0:N2}", Math.Round(producto.vSubTotal, 2))}{Environment.NewLine}"
+                        total += Math.Round(producto.vSubTotal, 2)
                     End If
                 End If
             Next
@@ -316,8 +312,8 @@ Partial Public Class ClsServicios
                 ' Price and total follow the same rule as crearDescripcionDialogoNuevo: rows
                 ' marked "D" are skipped and each line is rounded before summing.
                 If trabajo.EstadoFila <> "D" Then
-                    noOrden &= $"{trabajo.v_codigoTrab}-{trabajo.v_trabajoObservacion}: $ {String.Format("{0:N2}", Math.Round(trabajo.vSubTotalPrecio, 2))}{Environment.NewLine}"
-                    toPrice += Math.Round(trabajo.vSubTotalPrecio, 2)
+                    precio &= $"{trabajo.v_codigoTrab}-{trabajo.v_trabajoObservacion}: $ {String.Format("{0:N2}", Math.Round(trabajo.vSubTotalPrecio, 2))}{Environment.NewLine}"
+                    total += Math.Round(trabajo.vSubTotalPrecio, 2)
                 End If
 
             Next
@@ -340,40 +336,38 @@ Partial Public Class ClsServicios
 
                 If Not material.pertenece.ToUpper.Contains("CLIENTE") Then
                     If material.EstadoFila <> "D" Then
-                        noOrden &= $"{material.cantidad}-{material.v_material}-{material.pertenece}: $ {String.Format("{0:N2}", Math.Round(material.vSubTotal, 2))}{Environment.NewLine}"
-                        toPrice += Math.Round(material.vSubTotal, 2)
+                        precio &= $"{material.cantidad}-{material.v_material}-{material.pertenece}: $ {String.Format("{0:N2}", Math.Round(material.vSubTotal, 2))}{Environment.NewLine}"
+                        total += Math.Round(material.vSubTotal, 2)
                     End If
                 End If
 
             Next
 
-            For Each fated In .lst_OrdenFornitura
-                If fated.EstadoFila = "N" Then
-                    dialogoGeneral &= "Se agregó la fornitura genérica " & fated.v_ProdDescripcion & "." & vbCrLf
-                ElseIf fated.EstadoFila = "D" Then
-                    dialogoGeneral &= "Se eliminó la fornitura genérica " & fated.v_ProdDescripcion & "." & vbCrLf
+            For Each fornitura As orden_fornitura In .lst_OrdenFornitura
+                If fornitura.EstadoFila = "N" Then
+                    dialogoGeneral &= "Se agregó la fornitura genérica " & fornitura.v_ProdDescripcion & "." & vbCrLf
+                ElseIf fornitura.EstadoFila = "D" Then
+                    dialogoGeneral &= "Se eliminó la fornitura genérica " & fornitura.v_ProdDescripcion & "." & vbCrLf
                 Else
                     Dim fornituraBase As New orden_fornitura
-                    fornituraBase.FillByorden_fornitura(fated.id, getConn)
-                    If fornituraBase.v_ProdDescripcion <> fated.v_ProdDescripcion Then dialogoGeneral &= fornituraBase.v_ProdDescripcion & " --> " & fated.v_ProdDescripcion & "." & vbCrLf
-                    If fornituraBase.vPromocionImp <> fated.vPromocionImp Then dialogoGeneral &= fated.v_ProdDescripcion & ": " & fornituraBase.vPromocionImp & " --> " & fated.vPromocionImp & "." & vbCrLf
+                    fornituraBase.FillByorden_fornitura(fornitura.id, getConn)
+                    If fornituraBase.v_ProdDescripcion <> fornitura.v_ProdDescripcion Then dialogoGeneral &= fornituraBase.v_ProdDescripcion & " --> " & fornitura.v_ProdDescripcion & "." & vbCrLf
+                    If fornituraBase.vPromocionImp <> fornitura.vPromocionImp Then dialogoGeneral &= fornitura.v_ProdDescripcion & ": " & fornituraBase.vPromocionImp & " --> " & fornitura.vPromocionImp & "." & vbCrLf
                 End If
 
-                If fated.EstadoFila <> "D" Then
-                    noOrden &= $"{fated.v_ProdCodBar}{IIf(String.IsNullOrWhiteSpace(fated.v_ProdCodBar), "", "-")}{fated.v_ProdDescripcion}: $ {String.Format("{0:N2}", Math.Round(fated.vSubTotal, 2))}{Environment.NewLine}"
-                    toPrice += Math.Round(fated.vSubTotal, 2)
+                If fornitura.EstadoFila <> "D" Then
+                    precio &= $"{fornitura.v_ProdCodBar}{IIf(String.IsNullOrWhiteSpace(fornitura.v_ProdCodBar), "", "-")}{fornitura.v_ProdDescripcion}: $ {String.Format("{0:N2}", Math.Round(fornitura.vSubTotal, 2))}{Environment.NewLine}"
+                    total += Math.Round(fornitura.vSubTotal, 2)
                 End If
             Next
 
-            gala = "PRODUCTO,PRODUCTO_STK,ESTADO"
-            CargarPropiedadesObservacion(dialogoGeneral, gala, ordenBase)
-            gala = "PREGUNTA"
-            CargarPropiedadesObservacion(dialogoGeneral, gala, ordenBase)
+            CargarPropiedadesObservacion(dialogoGeneral, "PRODUCTO,PRODUCTO_STK,ESTADO", ordenBase)
+            CargarPropiedadesObservacion(dialogoGeneral, "PREGUNTA", ordenBase)
 
             dialogoGeneral &= $"{Environment.NewLine}PRECIO: {Environment.NewLine}"
-            dialogoGeneral &= $"{noOrden}"
+            dialogoGeneral &= $"{precio}"
             dialogoGeneral &= $"---------------------------------------------------{Environment.NewLine}"
-            dialogoGeneral &= $"TOTAL: $ {String.Format("{0:N2}", Math.Round(toPrice, 2))}"
+            dialogoGeneral &= $"TOTAL: $ {String.Format("{0:N2}", Math.Round(total, 2))}"
         End With
 
         ' Trim drops the leading newline of the price block when no change text precedes it.

@@ -81,32 +81,32 @@ Partial Public Class ClsServicios
     Private Function SeModificoCosto() As Boolean
         Dim existe As Boolean = False
 
-        For Each ORIGOT In Orden.lst_OrdenTrabajo
+        For Each otActual In Orden.lst_OrdenTrabajo
             Dim ot As New orden_trabajo
-            ' Here ot is the stored row reloaded by id, and ORIGOT is the in-memory line.
-            ot.FillByOrden_trabajo(ORIGOT.id, getConn)
+            ' Here ot is the stored row reloaded by id, and otActual is the in-memory line.
+            ot.FillByOrden_trabajo(otActual.id, getConn)
 
-            If ot.vSubTotalCosto <> ORIGOT.vSubTotalCosto Then
+            If ot.vSubTotalCosto <> otActual.vSubTotalCosto Then
                 existe = True
             End If
             ' A line in state "D" also counts as a change when its stored cost is above zero, even
             ' if both costs match.
-            If CStr(ORIGOT.EstadoFila) = "D" Then
+            If CStr(otActual.EstadoFila) = "D" Then
                 If ot.vSubTotalCosto > 0 Then
                     existe = True
                 End If
             End If
         Next
 
-        For Each ORIGOM In Orden.lst_OrdenMaterial
+        For Each omActual In Orden.lst_OrdenMaterial
             Dim om As New orden_material
-            om.FillByorden_material(ORIGOM.id, getConn)
+            om.FillByorden_material(omActual.id, getConn)
 
-            If om.v_costo <> ORIGOM.v_costo Then
+            If om.v_costo <> omActual.v_costo Then
                 existe = True
             End If
 
-            If CStr(ORIGOM.EstadoFila) = "D" Then
+            If CStr(omActual.EstadoFila) = "D" Then
                 If om.v_costo > 0 Then
                     existe = True
                 End If

@@ -386,8 +386,8 @@ Public Class FrmActualizacionTrabajos
             If cbxRubros.Items.Count > 0 Then
                 ' Rubros are matched case-insensitively by DescripcionModif. Clearing the text
                 ' restores the full tree.
-                Dim lstnubs = ClsEnumerados.Instancia.TreeRubros.Where(Function(r) r.DescripcionModif.ToLower.Contains(txtNombreRubro.Text.ToLower))
-                If lstnubs.Count > 0 AndAlso lstnubs IsNot Nothing Then cbxRubros.DataSource = lstnubs.ToList
+                Dim lstRubros = ClsEnumerados.Instancia.TreeRubros.Where(Function(r) r.DescripcionModif.ToLower.Contains(txtNombreRubro.Text.ToLower))
+                If lstRubros.Count > 0 AndAlso lstRubros IsNot Nothing Then cbxRubros.DataSource = lstRubros.ToList
 
             End If
         Else

@@ -350,8 +350,8 @@ Partial Public Class FrmAdmOrdenesTrabajo
         If MessageBox.Show("¿Está seguro de que desea quitar la Orden Nro " & Cls.Orden.nro_orden & " de la ubicación " & Cls.Orden.v_Estado & "? Se eliminarán todos los movimientos generados en esta ubicación.", "Atención", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
             ' This is True only when the request comes from the generic "Deshacer <estado>" item,
             ' not from the ready-for-delivery undo items.
-            Dim fuguScroll As Boolean = (sender Is btnDeshacerEstado)
-            If Cls.EliminarUltimoEstado(fuguScroll) Then
+            Dim permitirEliminarEnvios As Boolean = (sender Is btnDeshacerEstado)
+            If Cls.EliminarUltimoEstado(permitirEliminarEnvios) Then
                 BuscarOrdenes(Nothing, Nothing)
             Else
                 ' When removal fails, the grid is left as is and only the current order is

@@ -478,10 +478,10 @@ Partial Public Class FrmOrdenProducto
     ''' </summary>
     Private Sub lblCliente_Validating(sender As Object, e As CancelEventArgs) Handles lblCliente.Validating
         erpWarning.SetError(sender, Nothing)
-        Dim tdk As String = ""
+        Dim faltantes As String = ""
         If Cls.Orden.Cliente.id > 0 Then
-            If Not cliente.TieneDatosObligatorios(Cls.Orden.Cliente, tdk) Then
-                erpWarning.SetError(sender, tdk)
+            If Not cliente.TieneDatosObligatorios(Cls.Orden.Cliente, faltantes) Then
+                erpWarning.SetError(sender, faltantes)
             End If
         Else
             erpWarning.SetError(sender, Nothing)
