@@ -228,7 +228,7 @@ Public Class FrmAdmPresupuestosProductos
     ''' Runs the tab handler once when the form appears. That triggers the first search, the access
     ''' log and the hot keys.
     ''' </summary>
-    Private Sub FrmAdmOrdenesTrabajo_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub FrmAdmPresupuestosProductos_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         tbcPestanias_SelectedIndexChanged(tbpPresupuestos.Parent, New EventArgs)
     End Sub
     Private Sub tsmiSituacion_Click(sender As Object, e As EventArgs)

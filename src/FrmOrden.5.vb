@@ -381,7 +381,7 @@ Partial Public Class FrmOrden
         Next
     End Sub
 
-    Private Sub FrmOrdenTrabajo_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub FrmOrden_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             ' No is the default, so pressing Escape twice does not discard changes.
             If MessageBox.Show("¿Está seguro de que desea salir sin guardar los cambios?", "Atención", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then

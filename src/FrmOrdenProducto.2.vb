@@ -96,7 +96,7 @@ Partial Public Class FrmOrdenProducto
 
 #Region "Load Control"
 
-    Private Sub FrmOrdenVehiculo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmOrdenProducto_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         AdecuarEstilos()
 
@@ -191,7 +191,7 @@ Partial Public Class FrmOrdenProducto
 
     End Sub
 
-    Private Sub FrmOrdenVehiculo_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+    Private Sub FrmOrdenProducto_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
     End Sub
 
 #End Region

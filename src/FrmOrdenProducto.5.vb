@@ -191,7 +191,7 @@ Partial Public Class FrmOrdenProducto
         End If
         ActualizarSource()
     End Sub
-    Private Sub FrmOrdenVehiculo_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub FrmOrdenProducto_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
     End Sub
     ''' <summary>
     ''' Each grid row carries both a job and a product object. The ids (&gt; 0) decide which kind

@@ -59,7 +59,7 @@ Partial Public Class FrmAdmOrdenesProducto
     ''' run only once per form instance.
     ''' </summary>
     Public Sub Iniciar()
-        FrmAdmOrdenesTrabajo_Load(Me, Nothing)
+        FrmAdmOrdenesProducto_Load(Me, Nothing)
     End Sub
     Public ReadOnly Property Pestaña As TabPage
         Get
@@ -109,7 +109,7 @@ Partial Public Class FrmAdmOrdenesProducto
     End Sub
 
 #End Region
-    Private Sub FrmAdmOrdenesTrabajo_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+    Private Sub FrmAdmOrdenesProducto_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         If ClsVariablesSesion.Instancia.cfg.proyecto = cfg_Configuracion.cfg_proyecto.FV Then
             btnImprimeEtiqueta.Visible = True
             btnImprimeEtiqueta.Image = My.Resources.Resources.barcode
@@ -219,7 +219,7 @@ Partial Public Class FrmAdmOrdenesProducto
     End Sub
 
 #Region "Colores"
-    Private Sub FrmAdmOrdenesTrabajo_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
+    Private Sub FrmAdmOrdenesProducto_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
         ' Raising the tab change once the form is visible runs the setup for the initial tab.
         tbcPestanias_SelectedIndexChanged(Me.tbpOTrabajos.Parent, New EventArgs)
     End Sub
