@@ -283,10 +283,9 @@ Partial Public Class ClsServicios
     Public Sub FijarCalcularPrecioVtaTrabajos(ByVal filas As Windows.Forms.DataGridViewSelectedRowCollection, ByVal idListaPrecio As Integer,
                                               ByVal fijar As Boolean, ByVal lstTrabPrecioIdAdicc As List(Of Integer))
         'Abro un form para la barra de progreso
-        Dim Form As New Form
         Dim BarraProgreso As New ProgressBar
         Dim el As New Label
-        Form = FormularioProgreso(BarraProgreso, el)
+        Dim Form As Form = FormularioProgreso(BarraProgreso, el)
         BarraProgreso.Maximum = filas.Count
         Form.Show()
 
@@ -303,11 +302,9 @@ Partial Public Class ClsServicios
             Next
         End If
 
-        Dim fechaAct As Date
         If fijar Then
             For Each tp In lstTrabPrecio
                 If tp IsNot Nothing Then
-                    fechaAct = FechaHora
                     ' Only calculated prices switch to fixed. The price is frozen from cost and
                     ' margin as they stand now, or 0 when the margin is 0. Rows already fixed are
                     ' neither changed nor saved.
@@ -327,7 +324,6 @@ Partial Public Class ClsServicios
         Else
             For Each tp In lstTrabPrecio
                 If tp IsNot Nothing Then
-                    fechaAct = FechaHora
                     ' Switching back derives the margin from the fixed price, or 0 when the price
                     ' is 0. Rows already calculated are left untouched.
                     If tp.es_precio_calculado = False Then

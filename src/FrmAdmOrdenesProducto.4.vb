@@ -43,11 +43,7 @@ Partial Public Class FrmAdmOrdenesProducto
                 Dim lstC As List(Of cliente) = lst.Select(Function(x) x.Cliente).ToList
                 Dim ingClie As FrmIngresar
                 ingClie = New FrmIngresar(mnsj, "Cliente", lstC, "id", "ApeyNom", "")
-                Dim frm As Form = ingClie
-                modEstilos.ClsEstilo.AplicarEstilo(frm, ClsVariablesSesion.Instancia)
-                ' AplicarEstilo takes a Form. The assignment back restores the typed reference to
-                ' the same instance.
-                ingClie = frm
+                modEstilos.ClsEstilo.AplicarEstilo(ingClie, ClsVariablesSesion.Instancia)
                 If ingClie.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     cli = ingClie.Tag
                     ' Picking a customer skips the general customer search. Cancelling the pick
@@ -346,12 +342,11 @@ Partial Public Class FrmAdmOrdenesProducto
 
     End Sub
     Private Sub UbicarOrden(idOrden As Integer)
-        Dim idB = idOrden
         ' Ids of 0 or less do nothing.
-        If idB > 0 Then
+        If idOrden > 0 Then
             Dim filas As IEnumerable(Of DataGridViewRow) = _
                 dgvOTrabajo.Rows.Cast(Of DataGridViewRow) _
-                .Where(Function(r) DirectCast(r.DataBoundItem, orden).id = idB)
+                .Where(Function(r) DirectCast(r.DataBoundItem, orden).id = idOrden)
             ' If no row matches, the current cell stays where it was, but the selection and menu
             ' handlers still run.
             If filas.Count > 0 Then
