@@ -288,7 +288,7 @@ Public Class ClsOrdenesTrabajo
 
         ' Photos marked "D", and those whose bytes give no image, are left out here, unlike on the
         ' local path.
-        Dim listaFotoNoBaja = listaFoto.Where(Function(fo) CStr(fo.EstadoFila) <> "D").ToList
+        Dim listaFotoNoBaja = listaFoto.Where(Function(fo) fo.EstadoFila <> "D").ToList
 
         For Each foto As foto In listaFotoNoBaja
             If foto IsNot Nothing AndAlso foto.vEsImagen Then
@@ -397,18 +397,18 @@ Public Class ClsOrdenesTrabajo
 
             'Caracteristicas
             For Each o_c As orden_caracteristica In .lst_OrdenCaracteristica
-                If CStr(o_c.EstadoFila) = "D" Then
+                If o_c.EstadoFila = "D" Then
                     cambios &= "Se eliminó la característica " & o_c.Caracteristica.descripcion & "." & vbNewLine
-                ElseIf CStr(o_c.EstadoFila) <> "" AndAlso Not ordOriginal.lst_OrdenCaracteristica.Exists(Function(x) x.caracteristica_id = o_c.caracteristica_id) Then
+                ElseIf o_c.EstadoFila <> "" AndAlso Not ordOriginal.lst_OrdenCaracteristica.Exists(Function(x) x.caracteristica_id = o_c.caracteristica_id) Then
                     cambios &= "Se agregó la característica " & o_c.Caracteristica.descripcion & "." & vbNewLine
                 End If
             Next
 
             'ProductoStk
             For Each o_p_s As orden_producto_stk In .lst_OrdenProducto_stk
-                If CStr(o_p_s.EstadoFila) = "N" Then
+                If o_p_s.EstadoFila = "N" Then
                     cambios &= "Se agregó el producto " & o_p_s.v_ProdCodBar & " " & o_p_s.v_ProdDescripcion & "." & vbNewLine
-                ElseIf CStr(o_p_s.EstadoFila) = "D" Then
+                ElseIf o_p_s.EstadoFila = "D" Then
                     cambios &= "Se eliminó el producto " & o_p_s.v_ProdCodBar & " " & o_p_s.v_ProdDescripcion & "." & vbNewLine
                 Else
                     ' Rows that are neither new nor deleted are compared field by field with the
@@ -424,9 +424,9 @@ Public Class ClsOrdenesTrabajo
 
             'Trabajos
             For Each o_t As orden_trabajo In .lst_OrdenTrabajo
-                If CStr(o_t.EstadoFila) = "N" Then
+                If o_t.EstadoFila = "N" Then
                     cambios &= "Se agregó el trabajo " & o_t.vCodDescripcion & "." & vbNewLine
-                ElseIf CStr(o_t.EstadoFila) = "D" Then
+                ElseIf o_t.EstadoFila = "D" Then
                     cambios &= "Se eliminó el trabajo " & o_t.vCodDescripcion & "." & vbNewLine
                 Else
                     Dim ordenTrabajoBase As New orden_trabajo
@@ -443,9 +443,9 @@ Public Class ClsOrdenesTrabajo
 
             'Materiales
             For Each o_m As orden_material In .lst_OrdenMaterial
-                If CStr(o_m.EstadoFila) = "N" Then
+                If o_m.EstadoFila = "N" Then
                     cambios &= "Se agregó el material " & o_m.v_material & "." & vbNewLine
-                ElseIf CStr(o_m.EstadoFila) = "D" Then
+                ElseIf o_m.EstadoFila = "D" Then
                     cambios &= "Se eliminó el material " & o_m.v_material & "." & vbNewLine
                 Else
                     Dim ordenMaterialBase As New orden_material
@@ -460,9 +460,9 @@ Public Class ClsOrdenesTrabajo
 
             'Fornituras
             For Each o_f As orden_fornitura In .lst_OrdenFornitura
-                If CStr(o_f.EstadoFila) = "N" Then
+                If o_f.EstadoFila = "N" Then
                     cambios &= "Se agregó la fornitura genérica " & o_f.v_ProdDescripcion & "." & vbNewLine
-                ElseIf CStr(o_f.EstadoFila) = "D" Then
+                ElseIf o_f.EstadoFila = "D" Then
                     cambios &= "Se eliminó la fornitura genérica " & o_f.v_ProdDescripcion & "." & vbNewLine
                 Else
                     Dim of_r As New orden_fornitura
@@ -654,7 +654,7 @@ Public Class ClsOrdenesTrabajo
     Public Sub PersistirFornituraReal()
         ' The generic fornitura is deleted only when AsignarFornituraReal has marked it "D".
         If Me.OrdenFornitura.EstadoFila = "D" Then Call Me.OrdenFornitura.Delete(Me.getConn, Me.gettrn)
-        For Each opStk As orden_producto_stk In Me.Orden.lst_OrdenProducto_stk.FindAll(Function(x) CStr(x.EstadoFila) = "N").ToList
+        For Each opStk As orden_producto_stk In Me.Orden.lst_OrdenProducto_stk.FindAll(Function(x) x.EstadoFila = "N").ToList
             ' Every new item must pass isStock(0). Otherwise the exception ends the loop, and the
             ' caller rolls back everything written in its transaction, including the
             ' communication.
@@ -1298,7 +1298,7 @@ Public Class ClsOrdenesTrabajo
             End If
 
             For Each ordCar As orden_caracteristica In Me.Orden.lst_OrdenCaracteristica
-                If CStr(ordCar.EstadoFila) = "D" Then
+                If ordCar.EstadoFila = "D" Then
                     Call ordCar.Delete(Me.getConn, Me.gettrn)
                 ElseIf ordCar.EstadoFila <> Nothing Then
                     ordCar.orden_id = Me.Orden.id
@@ -1497,7 +1497,7 @@ Public Class ClsOrdenesTrabajo
             Next
             ' Deleted works are dropped from the list so a second save does not try to delete them
             ' again. Fornituras get the same treatment below.
-            Me.Orden.lst_OrdenTrabajo.RemoveAll(Function(x) CStr(x.EstadoFila) = "D")
+            Me.Orden.lst_OrdenTrabajo.RemoveAll(Function(x) x.EstadoFila = "D")
 
 
             For Each ordForn As orden_fornitura In Me.Orden.lst_OrdenFornitura
@@ -1512,7 +1512,7 @@ Public Class ClsOrdenesTrabajo
                 End Select
 
             Next
-            Me.Orden.lst_OrdenFornitura.RemoveAll(Function(x) CStr(x.EstadoFila) = "D")
+            Me.Orden.lst_OrdenFornitura.RemoveAll(Function(x) x.EstadoFila = "D")
 
             If crearTareaCliente Then Call Me.CrearTareaLlamarCliente()
 
@@ -1809,9 +1809,9 @@ Public Class ClsOrdenesTrabajo
 
     Private Sub PersistirOrdenesExtraordinarias()
         For Each ol As orden_linea In Me.Orden.lst_OrdenLinea.FindAll(Function(x) x.estado = "ENVIADA" Or x.estado = "RECIBIDA")
-            For Each oe As orden_extraordinaria In ol.lst_orden_extraordinaria.FindAll(Function(x) CStr(x.EstadoFila) <> "")
+            For Each oe As orden_extraordinaria In ol.lst_orden_extraordinaria.FindAll(Function(x) x.EstadoFila <> "")
 
-                If CStr(oe.EstadoFila) = "D" Then
+                If oe.EstadoFila = "D" Then
                     Call oe.Delete(Me.getConn, Me.gettrn)
                 Else
                     oe.orden_linea_id = ol.id

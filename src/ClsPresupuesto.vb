@@ -210,7 +210,7 @@ Public Class ClsPresupuesto
 
             ' With the web service enabled, a reprint first tries the stored PDF. A first print,
             ' or a reprint with nothing stored, generates and uploads a new one.
-            If CInt(1) = parametro.GetValor("USA WEBSERVICE FOTOS", CStr(0), "Indica si guarda los comprobantes OT/PRESUPUESTO/RECIBO en el webService") Then
+            If 1 = parametro.GetValor("USA WEBSERVICE FOTOS", "0", "Indica si guarda los comprobantes OT/PRESUPUESTO/RECIBO en el webService") Then
                 If Not reImprimiendo Then
                     fot = SubirPDFPresupuesto(tipoReporte)
                 Else

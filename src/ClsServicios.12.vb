@@ -194,7 +194,7 @@ Partial Public Class ClsServicios
 
         ' One group per unit, skipping rows whose EstadoFila is D, so each line gets at most one
         ' correction.
-        Dim prodStkIds = Orden.lst_OrdenProducto_stk.Where(Function(x) x.producto_stk_id > 0 AndAlso CStr(x.EstadoFila) <> "D").GroupBy(Function(x) x.producto_stk_id).ToList
+        Dim prodStkIds = Orden.lst_OrdenProducto_stk.Where(Function(x) x.producto_stk_id > 0 AndAlso x.EstadoFila <> "D").GroupBy(Function(x) x.producto_stk_id).ToList
 
         For Each lineasUnidad In prodStkIds
             Dim ps As New modEntities.producto_stk

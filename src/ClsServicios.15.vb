@@ -107,7 +107,7 @@ Partial Public Class ClsServicios
                                 'Verifico si el el producto es de algún cliente diferente a la empresa.
                                 '(Los productos que pertenecen a clientes no se controla el stock, por lo cual no se deben reubicar.)
                                 If Orden.Cliente.entidad_id = ClsVariablesSesion.Instancia.Sucursal.entidad_id AndAlso subOrdenProducto_stk.Producto_stk.isStock(subOrdenProducto_stk.Producto_stk.vUltimoDeposito) = False Then
-                                    Throw New Exception("El producto " & CType(subOrdenProducto_stk.Producto_stk, modEntities.producto).descripcion & " Cod: " & CType(subOrdenProducto_stk.Producto_stk, modEntities.producto).cod_bar & " ha sido movido del déposito" & " " & subOrdenProducto_stk.Producto_stk.vUltimoDeposito.nombre & " y no hay mas stock en este depósito. Por favor verifique nuevamente la disponibilidad. ")
+                                    Throw New Exception("El producto " & subOrdenProducto_stk.Producto_stk.descripcion & " Cod: " & subOrdenProducto_stk.Producto_stk.cod_bar & " ha sido movido del déposito" & " " & subOrdenProducto_stk.Producto_stk.vUltimoDeposito.nombre & " y no hay mas stock en este depósito. Por favor verifique nuevamente la disponibilidad. ")
                                 End If
                                 'Los ingresos de prductos de clientes no se reubican porque pertenecen al cliente
                                 If .Producto_stk.EstadoFila = "U" Then

@@ -53,7 +53,7 @@ Partial Public Class ClsServicios
         If frm.ShowDialog = DialogResult.OK Then
             With ordenCaracteristica
                 .fin = FechaHora
-                .usuario_fin_id = CType(ClsVariablesSesion.Instancia.Usuario, entidad).id
+                .usuario_fin_id = ClsVariablesSesion.Instancia.Usuario.id
                 .observacion_fin = frm.Tag
                 ' With persistir False only the object changes and True is returned; the caller
                 ' must save it inside its own transaction.
@@ -67,7 +67,7 @@ Partial Public Class ClsServicios
                         lineaComunicacion.motivo_id = motivo.getMotivoId("FINALIZA " & .Caracteristica.tipo, motivo.getMotivoId("ORDEN DE TRABAJO", 0, ""), "INTERNA")
                         lineaComunicacion.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id
                         lineaComunicacion.valoracion = "MUY BUENA"
-                        lineaComunicacion.usuario_id = CType(ClsVariablesSesion.Instancia.Usuario, entidad).id
+                        lineaComunicacion.usuario_id = ClsVariablesSesion.Instancia.Usuario.id
                         lineaComunicacion.observaciones = "*" & .Caracteristica.descripcion.Trim & "*" & vbCrLf & vbCrLf & "Detalle: " & .observacion_fin.Trim
                     End If
                     Dim ok As Boolean = False
@@ -108,7 +108,7 @@ Partial Public Class ClsServicios
             .recibida = False
 
             If .usuario_id = 0 Then
-                .usuario_id = CType(ClsVariablesSesion.Instancia.Usuario, entidad).id
+                .usuario_id = ClsVariablesSesion.Instancia.Usuario.id
             End If
             ' Other methods treat the line with the greatest fechahora as the latest, so this
             ' offset decides which of several lines saved at once counts as last.
@@ -140,10 +140,10 @@ Partial Public Class ClsServicios
                 .comunicacion_linea_id = Orden.lst_OrdenLinea.OrderBy(Function(x) x.fechahora).Last.comunicacion_linea_id
             End If
             .entidad_id = .Entidad.id
-            .usuario_id_registro = CType(ClsVariablesSesion.Instancia.Usuario, entidad).id
+            .usuario_id_registro = ClsVariablesSesion.Instancia.Usuario.id
 
             'Asigna un favor al que está llevando a cabo la acción.
-            .usuario_id_responsable = CType(ClsVariablesSesion.Instancia.Usuario, entidad).id
+            .usuario_id_responsable = ClsVariablesSesion.Instancia.Usuario.id
             .tarea_categoria_id = tarea_categoria.getTareaCategoriaId("LLAMAR AL TITULAR", "ORDEN DE TRABAJO")
             Try
                 .Insert(getConn, gettrn)
@@ -168,7 +168,7 @@ Partial Public Class ClsServicios
                     .Orden = Orden
                     .orden_id = .Orden.id
                     .inicio = FechaHora
-                    .usuario_inicio_id = CType(ClsVariablesSesion.Instancia.Usuario, entidad).id
+                    .usuario_inicio_id = ClsVariablesSesion.Instancia.Usuario.id
                     .observacion_inicio = "Controlar Orden Nro " & Orden.nro_orden
                     If nuevoEstado = "EN LOGISTICA" Then
                         .observacion_inicio &= ": " & vbCrLf &
@@ -192,7 +192,7 @@ Partial Public Class ClsServicios
                     .Orden = Orden
                     .orden_id = .Orden.id
                     .inicio = FechaHora
-                    .usuario_inicio_id = CType(ClsVariablesSesion.Instancia.Usuario, entidad).id
+                    .usuario_inicio_id = ClsVariablesSesion.Instancia.Usuario.id
                     .observacion_inicio = "LLAMAR AL CLIENTE CUANDO LA OT. ESTE EN LISTA"
                     .Insert(getConn, gettrn)
                     Orden.lst_OrdenCaracteristica = Nothing
@@ -205,8 +205,8 @@ Partial Public Class ClsServicios
         For Each ol In Orden.lst_OrdenLinea.FindAll(Function(x) x.estado = "ENVIADA" Or x.estado = "RECIBIDA")
             ' An empty EstadoFila means the row is unchanged. "D" deletes it, and any other mark
             ' inserts or updates it under its line.
-            For Each oe As orden_extraordinaria In ol.lst_orden_extraordinaria.FindAll(Function(x) CStr(x.EstadoFila) <> "")
-                If CStr(oe.EstadoFila) = "D" Then
+            For Each oe As orden_extraordinaria In ol.lst_orden_extraordinaria.FindAll(Function(x) x.EstadoFila <> "")
+                If oe.EstadoFila = "D" Then
                     oe.Delete(getConn, gettrn)
                 Else
                     oe.orden_linea_id = ol.id
@@ -348,7 +348,7 @@ Partial Public Class ClsServicios
             Get
                 ' For example "123 Motor (línea 12, anulada) - unidad 40 (456): <Situacion> => se
                 ' reingresa la unidad a la OT."
-                Return String.Format("{0} {1} (línea {2}{3}) - unidad {4} ({5}): {6} => {7}.", OrdenProducto.v_ProdCodBar, OrdenProducto.v_ProdDescripcion, OrdenProducto.id, CStr(If(OrdenProducto.vAnulado, ", anulada", "")), ProductoStk.id, CType(ProductoStk, producto).cod_bar, Situacion, vAccion)
+                Return String.Format("{0} {1} (línea {2}{3}) - unidad {4} ({5}): {6} => {7}.", OrdenProducto.v_ProdCodBar, OrdenProducto.v_ProdDescripcion, OrdenProducto.id, CStr(If(OrdenProducto.vAnulado, ", anulada", "")), ProductoStk.id, ProductoStk.cod_bar, Situacion, vAccion)
             End Get
         End Property
     End Class
@@ -370,7 +370,7 @@ Partial Public Class ClsServicios
                         ' line's movements, because the unit was moved after the order moved it
                         ' and deleting these rows would misstate its location.
                         If m.producto_stk_id > 0 AndAlso Not .lstMovimiento.Exists(Function(x) x.id = m.Producto_stk.lst_Movimiento.OrderBy(Function(y) y.fechahora).Last.id) Then
-                            Throw New Exception("El producto " & CType(m.Producto_stk, producto).vCodDesc & " tuvo movimientos posteriores a los generados por la orden de trabajo. No puede deshacerse su ubicación.")
+                            Throw New Exception("El producto " & m.Producto_stk.vCodDesc & " tuvo movimientos posteriores a los generados por la orden de trabajo. No puede deshacerse su ubicación.")
                         End If
                         m.Delete(getConn, gettrn)
                     Next

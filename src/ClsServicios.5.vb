@@ -79,7 +79,7 @@ Partial Public Class ClsServicios
 
 
                             'VALIDO QUE LA UNIDAD ELEGIDA NO YA ESTE ASIGNADA EN UNA LINEA DE LA ORDEN
-                            Dim pes2 As npProductoExistencia = lstPSaCargar.Find(Function(x) x.producto_stk_id > 0 AndAlso CType(x.ProductoStk, modEntities.producto).cod_bar = op.Producto_stk.cod_bar)
+                            Dim pes2 As npProductoExistencia = lstPSaCargar.Find(Function(x) x.producto_stk_id > 0 AndAlso x.ProductoStk.cod_bar = op.Producto_stk.cod_bar)
                             ' If a selected unit's barcode matches the one on this line, nothing
                             ' is changed and the call returns False.
                             If Not pes2 Is Nothing Then

@@ -91,7 +91,7 @@ Partial Public Class ClsServicios
             End If
             ' A line in state "D" also counts as a change when its stored cost is above zero, even
             ' if both costs match.
-            If CStr(otActual.EstadoFila) = "D" Then
+            If otActual.EstadoFila = "D" Then
                 If ot.vSubTotalCosto > 0 Then
                     existe = True
                 End If
@@ -106,7 +106,7 @@ Partial Public Class ClsServicios
                 existe = True
             End If
 
-            If CStr(omActual.EstadoFila) = "D" Then
+            If omActual.EstadoFila = "D" Then
                 If om.v_costo > 0 Then
                     existe = True
                 End If

@@ -259,7 +259,7 @@ Partial Public Class FrmOrden
             btnModificarProd.Enabled = Cls.Orden_producto_stk.Producto.id = 0
             btnModifPreguntas.Enabled = modificacionOFacturado
 
-            If CType(Cls.Orden_producto_stk.Producto_stk, modEntities.producto).externo Then
+            If Cls.Orden_producto_stk.Producto_stk.externo Then
                 btnModifPropProd.Enabled = True
             Else
                 btnModifPropProd.Enabled = False

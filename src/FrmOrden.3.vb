@@ -72,7 +72,7 @@ Partial Public Class FrmOrden
             Cls.Orden_producto_stk.Producto_stk.DatosFromProducto()
 
             ' The stock object is marked external too, after DatosFromProducto has run.
-            CType(Cls.Orden_producto_stk.Producto_stk, producto).externo = True
+            Cls.Orden_producto_stk.Producto_stk.externo = True
 
             ' A customer item needs both the stock properties and the questions to succeed before
             ' it is added.
@@ -288,7 +288,7 @@ Partial Public Class FrmOrden
                         MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 Dim f As New FrmAutorizar(ClsVariablesSesion.Instancia, "MODIFICAR MATERIAL RECIBIDO", "")
                 '0igual aparece si ya se autorizo para no llammar al webservices 2 veces
-                If Not usuario_autorizado.EstaAutorizado("MODIFICAR MATERIAL RECIBIDO", 0) AndAlso CType(f, Form).ShowDialog() <> DialogResult.OK Then
+                If Not usuario_autorizado.EstaAutorizado("MODIFICAR MATERIAL RECIBIDO", 0) AndAlso f.ShowDialog() <> DialogResult.OK Then
                     Exit Sub
                 End If
                 resolucion = True
@@ -356,7 +356,7 @@ Partial Public Class FrmOrden
                         MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 Dim f As New FrmAutorizar(ClsVariablesSesion.Instancia, "MODIFICAR MATERIAL RECIBIDO", "")
                 '0igual aparece si ya se autorizo para no llammar al webservices 2 veces
-                If Not usuario_autorizado.EstaAutorizado("MODIFICAR MATERIAL RECIBIDO", 0) AndAlso CType(f, Form).ShowDialog() <> DialogResult.OK Then
+                If Not usuario_autorizado.EstaAutorizado("MODIFICAR MATERIAL RECIBIDO", 0) AndAlso f.ShowDialog() <> DialogResult.OK Then
                     Exit Sub
                 End If
                 ' Once the received-material authorization passes, resolucion skips the separate
@@ -372,7 +372,7 @@ Partial Public Class FrmOrden
             'autorizacion
             Dim f As New FrmAutorizar(ClsVariablesSesion.Instancia, "AGREGAR PROMOCION A MATERIAL", "")
             '0igual aparece si ya se autorizo para no llammar al webservices 2 veces
-            If resolucion OrElse usuario_autorizado.EstaAutorizado("AGREGAR PROMOCION A MATERIAL", 0) OrElse CType(f, Form).ShowDialog() = DialogResult.OK Then
+            If resolucion OrElse usuario_autorizado.EstaAutorizado("AGREGAR PROMOCION A MATERIAL", 0) OrElse f.ShowDialog() = DialogResult.OK Then
                 Dim fd As New Form
                 fd = loadForm(New DlgPromocion(Me.Cls.Orden.Cliente.Entidad, Cls.OrdenMaterial.importe,
                                                ClsVariablesSesion.Instancia, "ORDEN CLIENTE"), True)
@@ -400,7 +400,7 @@ Partial Public Class FrmOrden
         Else
             Dim f As New FrmAutorizar(ClsVariablesSesion.Instancia, "QUITAR PROMOCION A MATERIAL", "")
             '0igual aparece si ya se autorizo para no llammar al webservices 2 veces
-            If resolucion OrElse usuario_autorizado.EstaAutorizado("QUITAR PROMOCION A MATERIAL", 0) OrElse CType(f, Form).ShowDialog() = DialogResult.OK Then
+            If resolucion OrElse usuario_autorizado.EstaAutorizado("QUITAR PROMOCION A MATERIAL", 0) OrElse f.ShowDialog() = DialogResult.OK Then
                 With Cls.OrdenMaterial
                     .PromocionLinea = Nothing
                     .promocion_linea_id = 0
@@ -458,7 +458,7 @@ Partial Public Class FrmOrden
 
         Dim f As New FrmAutorizar(ClsVariablesSesion.Instancia, "ASIGNAR FORNITURA REAL", "")
         '0igual aparece si ya se autorizo para no llammar al webservices 2 veces
-        If usuario_autorizado.EstaAutorizado("ASIGNAR FORNITURA REAL", 0) OrElse CType(f, Form).ShowDialog() = DialogResult.OK Then
+        If usuario_autorizado.EstaAutorizado("ASIGNAR FORNITURA REAL", 0) OrElse f.ShowDialog() = DialogResult.OK Then
 
             Dim frm As Form = loadForm(New DlgProducto_Stk(True, False, "", "",
                     True, Cls.ArmarListaProdStk, "VENTA",

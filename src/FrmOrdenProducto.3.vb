@@ -54,13 +54,13 @@ Partial Public Class FrmOrdenProducto
     ''' Rebuilds the property table so its column count follows the new width.
     ''' </summary>
     Private Sub spcExtras_Panel1_SizeChanged(sender As Object, e As EventArgs) Handles spcExtras.SizeChanged
-        If CType(Cls.Orden.vProductoCliente.Producto_stk, producto).rubro_id > 0 Then
+        If Cls.Orden.vProductoCliente.Producto_stk.rubro_id > 0 Then
             MostrarProductoCliente()
         End If
     End Sub
 
     Private Sub btnModificarProductoCliente_Click(sender As Object, e As EventArgs) Handles btnModificarProductoCliente.Click
-        If CType(Cls.Orden.vProductoCliente.Producto_stk, producto).rubro_id > 0 Then
+        If Cls.Orden.vProductoCliente.Producto_stk.rubro_id > 0 Then
             ' The dialog gets .Clone of the product. The order's product is only replaced when the
             ' user clicks OK.
             Dim frm As Form = ClsPermisos.loadMForm(New FrmProducto(ClsVariablesSesion.Instancia, Cls.Orden.vProductoCliente.Producto_stk.Producto.Clone, True, False, True, Name, True, False))

@@ -107,7 +107,7 @@ Partial Public Class FrmOrdenProducto
         Dim dlgMotivoAnulacion As Form = New FrmIngresar("Indique el motivo de la anulación.", "Motivo", "", "V"c, 0D, True, True)
         ClsEstilo.AplicarEstilo(dlgMotivoAnulacion, ClsVariablesSesion.Instancia)
         If dlgMotivoAnulacion.ShowDialog() <> DialogResult.OK Then Exit Sub
-        Dim motivoanulacion As String = CType(dlgMotivoAnulacion, FrmIngresar).Tag
+        Dim motivoanulacion As String = dlgMotivoAnulacion.Tag
         ' This timestamp is taken once, so every unit voided in this action gets the same anulado
         ' value.
         Dim fa As Date = FechaHora
