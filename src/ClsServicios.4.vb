@@ -9,7 +9,7 @@ Partial Public Class ClsServicios
         lstTrabajo = trabajo.FillListByFilter(getConn, Rubro, IdtrabajoCat, desc, IIf(incluirBaja, Nothing, False))
 
         Dim idDefecto = parametro.GetIdListaPrecioDefecto
-        Dim listaPrecioId As Integer = IIf(IsNumeric(idDefecto), idDefecto, 0)
+        Dim listaPrecioId As Integer = idDefecto
 
         Dim lprecioId = lstPreciosId
 

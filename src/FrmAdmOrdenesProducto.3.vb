@@ -93,7 +93,7 @@ Partial Public Class FrmAdmOrdenesProducto
 
     Private Sub dtpOTrabajo_KeyPress(sender As Object, e As KeyPressEventArgs) Handles dtpHasta.KeyPress, dtpDesde.KeyPress
         ' Enter in either date picker runs the search.
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Call btnBuscar_Click(Nothing, Nothing)
         End If
     End Sub

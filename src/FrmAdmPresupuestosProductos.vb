@@ -414,7 +414,7 @@ Public Class FrmAdmPresupuestosProductos
     ''' Enter in either date picker runs the search.
     ''' </summary>
     Private Sub dtpPresup_KeyPress(sender As Object, e As KeyPressEventArgs) Handles dtpDesdePresup.KeyPress, dtpHastaPresup.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             btnBuscarPresup_Click(Nothing, Nothing)
         End If
     End Sub

@@ -49,7 +49,7 @@ Partial Public Class FrmOrden
                     Dim deposito_id As Integer = .Producto_stk.vUltimoMovimiento.deposito_id
                     ' An item is added only when property entry succeeds. Otherwise it is left out
                     ' of the order.
-                    If solicitarPropiedadesStk("PRODUCTO,PRODUCTO_STK,ESTADO", PermisoDeposito.ORDEN_CLIENTE) Then
+                    If solicitarPropiedadesStk("PRODUCTO,PRODUCTO_STK,ESTADO", 3) Then
 
                         AgregarProducto()
                     End If
@@ -76,7 +76,7 @@ Partial Public Class FrmOrden
 
             ' A customer item needs both the stock properties and the questions to succeed before
             ' it is added.
-            If solicitarPropiedadesStk("PRODUCTO,PRODUCTO_STK,ESTADO", PermisoDeposito.ORDEN_CLIENTE) Then
+            If solicitarPropiedadesStk("PRODUCTO,PRODUCTO_STK,ESTADO", 3) Then
                 'pide las preguntas de stk
                 If solicitarPropiedadesStk("PREGUNTA", 1) Then
                     AgregarProducto()
@@ -169,7 +169,7 @@ Partial Public Class FrmOrden
 
             Dim props As String = "PRODUCTO,PRODUCTO_STK,ESTADO"
 
-            If solicitarPropiedadesStk(props, PermisoDeposito.ORDEN_CLIENTE) Then
+            If solicitarPropiedadesStk(props, 3) Then
                 dgvProdOrden_SelectionChanged(Nothing, Nothing)
             End If
 

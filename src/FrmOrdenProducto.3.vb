@@ -330,8 +330,8 @@ Partial Public Class FrmOrdenProducto
         lblTotal.Text = $"Total: {Cls.Orden.v_precioTotal:c}"
         ' 1900-01-01 marks a line that is not cancelled. The column appears only if some line,
         ' deleted ones included, is cancelled.
-        colAnulado.Visible = Cls.Orden.lst_OrdenProducto_stk.Exists(Function(x) x.anulado <> CDate("1900-01-01 00:00:00")) Or
-                             Cls.Orden.lst_OrdenTrabajo.Exists(Function(x) x.anulado <> CDate("1900-01-01 00:00:00"))
+        colAnulado.Visible = Cls.Orden.lst_OrdenProducto_stk.Exists(Function(x) x.anulado <> orden_trabajo.SinAnular) Or
+                             Cls.Orden.lst_OrdenTrabajo.Exists(Function(x) x.anulado <> orden_trabajo.SinAnular)
         For Each dgvr As DataGridViewRow In dgvLineas.Rows
             ' Icons are reset on every row before the checks, since a row may no longer be missing
             ' anything.

@@ -333,7 +333,7 @@ Public Class FrmTrabajo
         ' when chkTPBaja is checked. Rows marked "D" stay hidden until they are saved. A
         ' listaPreciosId of 0 shows every price list.
         Me.bgsPrecios.DataSource = Cls.Trabajo.lst_TrabajoPrecio.FindAll(
-            Function(x) (chkTPBaja.Checked Or x.baja = "1900-01-01 00:00:00") AndAlso x.EstadoFila <> "D" AndAlso
+            Function(x) (chkTPBaja.Checked Or x.baja = trabajo_precio.BajaNula) AndAlso x.EstadoFila <> "D" AndAlso
             (listaPreciosId = 0 OrElse x.lista_precio_id = listaPreciosId))
         bgsPrecios.ResetBindings(False)
 
@@ -427,7 +427,7 @@ Public Class FrmTrabajo
     End Sub
 
     Private Sub cbxRubrosBus_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles cbxRubrosBus.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.btnBuscar_Click(sender, e)
         End If
     End Sub
@@ -887,7 +887,7 @@ Public Class FrmTrabajo
     End Sub
 
     Private Sub txtTrabBus_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtTrabBus.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.btnBuscar_Click(sender, e)
         End If
     End Sub

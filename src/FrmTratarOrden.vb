@@ -287,9 +287,9 @@ Public Class FrmTratarOrden
     End Sub
 
     Private Sub dgvOrdenes_KeyPress(sender As Object, e As KeyPressEventArgs) Handles dgvOrdenes.KeyPress
-        If e.KeyChar = ChrW(27) Then 'Cierra con ESC
+        If e.KeyChar = ChrW(Keys.Escape) Then 'Cierra con ESC
             Me.Close()
-        ElseIf e.KeyChar = ChrW(13) Then 'Selecciona la orden
+        ElseIf e.KeyChar = ChrW(Keys.Enter) Then 'Selecciona la orden
             AgregarOrden(Nothing, Nothing)
         Else
             If Not pnlNroOrden.Visible Then
@@ -325,7 +325,7 @@ Public Class FrmTratarOrden
         ' Restarting on each key keeps the search box open until 5 seconds pass without typing.
         tmrBuscar.[Stop]()
         tmrBuscar.Start()
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             If txtNroOrden.Text.Trim() <> "" Then
                 ' An apostrophe typed in the number is matched as a hyphen.
                 txtNroOrden.Text = txtNroOrden.Text.Replace("'", "-")
