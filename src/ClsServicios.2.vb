@@ -166,8 +166,8 @@ Partial Public Class ClsServicios
 
 #Region "TRABAJOS PRECIOS"
 
-    'Objetivo: Si es llamado desde la ventana ActualizarCostoMasivo.vb lstPrecioId debería ser 0.
-    '          Si es llamado desde la ventana ActualizarCostoListaPrecio.vb lstPrecioId es el ID de la lista de precio.
+    'Objetivo: Si es llamado desde la ventana FrmActualizacionTrabajos lstPrecioId debería ser 0.
+    '          Si es llamado desde la ventana FrmActualizacionTrabajosListaPrecios lstPrecioId es el ID de la lista de precio.
     Public Sub PersistirPreciosActualizados(ByVal componenteTipo As String, Optional ByVal lstPrecioId As Integer = 0)
         'DEBERIA SER 0: actualizo en trabajo_precio que cumplan los filtros.
         'DEBERIA SER > 0: genero nuevos registros en lista_trabajo_precio con los precios fijados del grupo.
