@@ -343,7 +343,7 @@ Public Class NegocioTests
                                  Dim fijo As New trabajo_precio With {.trabajo_id = t2.id, .lista_precio_id = 1, .costo = 200, .precio_vta = 300, .es_precio_calculado = False}
                                  fijo.Insert(Sesion.Conn, trn)
 
-                                 ' As Frm.ActualizacionTrabPrecios does for "Incrementar Costo" by 10% rounded up, in list 1.
+                                 ' As FrmActualizacionTrabajos does for "Incrementar Costo" by 10% rounded up, in list 1.
                                  Dim cls As New ClsServicios
                                  cls.CargarTrabajosPrecios(rub, Nothing, 1)
                                  Assert.Equal(2, cls.lstTrabajoPrecio.Count)
