@@ -338,12 +338,13 @@ Partial Public Class ClsServicios
             ClsEstilo.AplicarEstilo(frm, ClsVariablesSesion.Instancia)
 
             Dim res = frm.ShowDialog
+            Dim cantidad = frm.Tag
             frm.Dispose()
             If res = DialogResult.OK Then
                 ' A count above the number of matching jobs leaves the promotion unapplied.
                 ' Otherwise only the first jobs up to that count get it.
-                If frm.Tag <= lstOrdTrabajo.Count Then
-                    lstOrdTrabajo = lstOrdTrabajo.Take(frm.Tag).ToList
+                If cantidad <= lstOrdTrabajo.Count Then
+                    lstOrdTrabajo = lstOrdTrabajo.Take(cantidad).ToList
 
                 Else
                     Me.gettrn.Rollback()
