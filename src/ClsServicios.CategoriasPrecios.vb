@@ -174,8 +174,7 @@ Partial Public Class ClsServicios
 
         If lstPrecioId > 0 Then
             'Lista de precios.
-            Dim idListaPrecioDefecto As Integer = parametro.GetIdListaPrecioDefecto()
-            Dim listaPrecioDefecto As Integer = idListaPrecioDefecto
+            Dim listaPrecioDefecto As Integer = parametro.GetIdListaPrecioDefecto()
 
             Dim lstTrabajoIds = (From x In lstTrabajo Select x.id).Distinct.ToList
             modEntities.trabajo_precio.FillListByTrabajoIds(lstTrabajoIds, Me.getConn, False, listaPrecioDefecto, "")

@@ -8,8 +8,7 @@ Partial Public Class ClsServicios
 
         lstTrabajo = trabajo.FillListByFilter(getConn, Rubro, IdtrabajoCat, desc, IIf(incluirBaja, Nothing, False))
 
-        Dim idDefecto = parametro.GetIdListaPrecioDefecto
-        Dim listaPrecioId As Integer = idDefecto
+        Dim listaPrecioId As Integer = parametro.GetIdListaPrecioDefecto
 
         Dim lprecioId = lstPreciosId
 
