@@ -74,12 +74,9 @@ Partial Public Class FrmAdmOrdenesProducto
         If desde = Date.MinValue Then
             desde = Cls.FirstDay(ClsMain.FechaHoy.AddMonths(-1))
             hasta = Cls.LastDay(ClsMain.FechaHoy.AddDays(1))
-            Me.dtpDesde.Value = desde
-            Me.dtpHasta.Value = hasta
-        Else
-            Me.dtpDesde.Value = desde
-            Me.dtpHasta.Value = hasta
         End If
+        Me.dtpDesde.Value = desde
+        Me.dtpHasta.Value = hasta
     End Sub
 
     ''' <summary>
