@@ -38,10 +38,11 @@ Partial Public Class ClsServicios
 
                     'OBTENGO LA CANTIDAD FALTANTE QUE DESEO ASIGNAR
                     If SoloUnaVez Then
-                        ' This is the total of every line in lstOP, not only the lines for this
-                        ' product. It caps what the dialog may select and is the base for the
+                        ' This is the total of the lines in lstOP of this product still without
+                        ' stock. It caps what the dialog may select and is the base for the
                         ' remainder line.
-                        Dim cant As Decimal = lstOP.Sum(Function(x) x.cantidad)
+                        Dim lstSinStock = lstOP.FindAll(Function(x) x.producto_id = op.producto_id AndAlso x.deposito_id = 0 AndAlso x.producto_stk_id = 0)
+                        Dim cant As Decimal = lstSinStock.Sum(Function(x) x.cantidad)
 
 
                         Dim blackList As New List(Of modEntities.npProductoExistencia)
@@ -61,6 +62,7 @@ Partial Public Class ClsServicios
                             'CON EL STOCK ELEGIDO, HAGO LAS VALIDACIONES DE ANTES DE PROSEGUIR
                             Dim lstPSaCargar As List(Of npProductoExistencia) = DirectCast(frmStk.Tag, List(Of npProductoExistencia)).FindAll(Function(x) x.producto_id = op.producto_id)
                             Dim cantPSaCargar As Decimal = lstPSaCargar.Sum(Function(x) x.cantidad)
+                            Dim lstRestos As New List(Of orden_producto_stk)
 
                             ' Selecting more than the order needs is rejected before any line is
                             ' changed.
@@ -155,18 +157,16 @@ Partial Public Class ClsServicios
                                                 opNew.EstadoFila = "N"c
                                                 opNew.deposito_id = 0
                                                 ' The remainder is the selection total subtracted
-                                                ' from the total of all lines. For example, 10
+                                                ' from cant above. For example, 10
                                                 ' ordered and 6 selected gives a new line of 4. With
                                                 ' deposito_id 0 that line still passes the
                                                 ' unassigned guard, so stock can be assigned to it
                                                 ' later.
                                                 opNew.cantidad = cant - cantPSaCargar
 
-                                                ' The insert runs as soon as the line is split, on
-                                                ' the session connection and transaction. This
-                                                ' happens ahead of the confirmation at 166 and the
-                                                ' IniciarTrn call at 170.
-                                                If persistir Then opNew.Insert(modEntities.ClsVariablesSesion.Instancia.getConn, modEntities.ClsVariablesSesion.Instancia.getTrn)
+                                                ' When saving, the line is inserted in the save's
+                                                ' transaction, after the confirmation.
+                                                lstRestos.Add(opNew)
                                                 Me.Orden.lst_OrdenProducto_stk.Add(opNew)
 
 
@@ -213,6 +213,7 @@ Partial Public Class ClsServicios
                                         Dim rtaG As Boolean = False
                                         IniciarTrn()
                                         Try
+                                            lstRestos.ForEach(Sub(r) r.Insert(getConn, gettrn))
                                             'SOLO AGREGO PRODUCTOS DE STOK QUE FALTEN EN DICHO STOCK Y SI NO ESTAN, SI DESAPARECEON, LOS MARCO COMO ACTUALIZAR Y GUARDO EL CAMBIO
                                             For Each pe In lstPSaCargar
                                                 Dim ProductoAdd As modEntities.orden_producto_stk = New modEntities.orden_producto_stk
@@ -232,7 +233,7 @@ Partial Public Class ClsServicios
                                                         Dim prod_id As Integer = ProductoAdd.Producto_stk.producto_id
                                                         Dim dep_id As Integer = ProductoAdd.vDepositoTomado.id
                                                         Dim prodstk_id As modEntities.producto_stk = modEntities.producto_stk.BuscarProductoEnStockDeposito(prod_id, dep_id, _
-                                                                                                                      Orden.lst_OrdenProducto_stk.Select(Function(x) x.producto_stk_id).ToList)
+                                                                                                                      lstOP2.lst_OrdenProducto_stk.Select(Function(x) x.producto_stk_id).ToList)
                                                         If Not prodstk_id Is Nothing AndAlso prodstk_id.id > 0 Then
                                                             ProductoAdd.Producto_stk = prodstk_id
                                                             ProductoAdd.producto_stk_id = prodstk_id.id
@@ -245,7 +246,7 @@ Partial Public Class ClsServicios
                                                     End If
                                                     ProductoAdd.Update(getConn, gettrn)
                                                 Else
-                                                    Dim opc As List(Of orden_producto_stk) = lstOP.FindAll(Function(x) x.producto_id = pe.producto_id AndAlso x.deposito_id = pe.deposito_id)
+                                                    Dim opc As List(Of orden_producto_stk) = lstSinStock.FindAll(Function(x) x.producto_id = pe.producto_id AndAlso x.deposito_id = pe.deposito_id)
                                                     'aca hago el arme de la lista
                                                     For Each da As orden_producto_stk In opc
 
@@ -574,9 +575,12 @@ Partial Public Class ClsServicios
                     If op.producto_stk_id > 0 Then
                         op.producto_stk_id = 0
                         op.Producto_stk = Nothing
-                        Return True
+                    ElseIf op.deposito_id > 0 Then
+                        op.deposito_id = 0
+                        op.ProductoCantidad = Nothing
                     End If
                 Next
+                Return True
 
             End If
 

@@ -63,8 +63,8 @@ Public Class OrdenesProductoTests
             tp.Insert(Sesion.Conn, trn)
             cls.Orden.lst_OrdenTrabajo.Add(New orden_trabajo With {.trabajo_precio_id = tp.id, .Trabajo_precio = tp, .costo_pactado = tp.costo, .precio_pactado = tp.precio, .EstadoFila = "N"})
             If unidad IsNot Nothing Then cls.AgregarLinea(Nothing, unidad.Producto, unidad, 1)
-            If tomada IsNot Nothing Then cls.AgregarLinea(Nothing, tomada.Producto, Nothing, 1, tomada)
             If sinAsignar IsNot Nothing Then cls.AgregarLinea(Nothing, sinAsignar, Nothing, 1, Nothing, New npProductoExistencia With {.cantidad = 1})
+            If tomada IsNot Nothing Then cls.AgregarLinea(Nothing, tomada.Producto, Nothing, 1, tomada)
             With cls.Orden
                 .sucursal_id = Suc()
                 .nro_orden = "OP-" & Guid.NewGuid.ToString("N").Substring(0, 8)
@@ -1077,6 +1077,90 @@ Public Class OrdenesProductoTests
             frm.Close()
         End Try
         Assert.Equal(unidad.id, Cargar(id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = unidad.producto_id).producto_stk_id)
+    End Sub
+
+    <Fact>
+    Public Sub AsignarStockDesdeLaListaTomaOtraUnidadSiLaElegidaSalioDeSuDeposito()
+        Dim unidad As producto_stk = Nothing, otra As producto_stk = Nothing, dep As deposito = Nothing
+        Dim id = Guardado(Function(trn)
+                              dep = DepositoVenta(trn)
+                              unidad = UnidadEnStock(trn, dep)
+                              otra = New producto_stk With {.producto_id = unidad.producto_id, .cod_bar = unidad.cod_bar & "2"}
+                              otra.Insert(Sesion.Conn, trn)
+                              Call New movimiento With {.producto_stk_id = otra.id, .deposito_id = dep.id, .fechahora = ClsMain.FechaHora.AddMinutes(-5),
+                                                         .movimiento_estado_id = movimiento_estado.getIdEstado("INGRESO", "INGRESO")}.Insert(Sesion.Conn, trn)
+                              Return NuevaOrden(trn, sinAsignar:=unidad.Producto).Orden.id
+                          End Function)
+        Dim frm = Lista(Cargar(id))
+        Try
+            Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
+            dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing AndAlso r.Cells("colOrdenProducto").Value.producto_id = unidad.producto_id).Cells("colDescripcion")
+            MenuLinea(frm)
+            ' The chosen unit is sold from its deposit while the dialog is open.
+            Dialogos.Responder(Of modStock.DlgProductoExistencias)(Sub(f)
+                                                                       Dim existencias = Dialogos.Controles(Of DataGridView)(f).First
+                                                                       existencias.ClearSelection()
+                                                                       Dim fila = existencias.Rows.Cast(Of DataGridViewRow).Single(Function(r) r.DataBoundItem.Existencia.producto_stk_id = unidad.id)
+                                                                       fila.Selected = True
+                                                                       Call New movimiento With {.producto_stk_id = unidad.id, .deposito_id = dep.id, .fechahora = ClsMain.FechaHora,
+                                                                                                  .movimiento_estado_id = movimiento_estado.getIdEstado("VENTA", "EGRESO")}.Insert(Sesion.Conn, Nothing)
+                                                                       fila.DataBoundItem.Existencia.ProductoStk.lst_Movimiento = Nothing
+                                                                       Dialogos.Pulsar(f)
+                                                                   End Sub)
+            Dialogos.Mensaje(DialogResult.Yes)
+            Dialogos.Mensaje(texto:="guardaron correctamente")
+            Dialogos.Durante(Sub() frm.btnAsignarStock.PerformClick())
+        Finally
+            frm.Close()
+        End Try
+        Assert.Equal(otra.id, Cargar(id).lst_OrdenProducto_stk.Single(Function(x) x.producto_id = unidad.producto_id).producto_stk_id)
+    End Sub
+
+    ''' <summary>Asignar Stock on the order's row of the product, taking from the sales deposit the quantity given (or all it shows, for 0) and answering the confirmation.</summary>
+    Private Shared Sub AsignarCantidad(id As Integer, prod As producto, cantidad As Decimal, confirmar As DialogResult)
+        Dim frm = Lista(Cargar(id))
+        Try
+            Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
+            dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing AndAlso r.Cells("colOrdenProducto").Value.producto_id = prod.id).Cells("colDescripcion")
+            MenuLinea(frm)
+            Dialogos.Responder(Of modStock.DlgProductoExistencias)(Sub(f) Dialogos.Pulsar(f))
+            If cantidad > 0 Then Dialogos.Responder(Of modStock.FrmCantidad)(Sub(f)
+                                                             Dialogos.Controles(Of NumericUpDown)(f).First.Value = cantidad
+                                                             Dialogos.Pulsar(f)
+                                                         End Sub)
+            Dialogos.Mensaje(confirmar)
+            If confirmar = DialogResult.Yes Then Dialogos.Mensaje(texto:="guardaron correctamente")
+            Dialogos.Durante(Sub() frm.btnAsignarStock.PerformClick())
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AsignarCantidadDesdeLaListaCuentaSoloLoQueFaltaYNoGuardaElRestoSinConfirmar()
+        Dim prod As producto = Nothing
+        Dim enDeposito = Function(o As Integer) Cargar(o).lst_OrdenProducto_stk.FindAll(Function(x) x.producto_id = prod.id).Select(Function(x) CInt(x.cantidad) & "@" & x.deposito_id).ToList
+        ' The row groups a line still without stock and one that took 2 already: the 1 left in the deposit is all it needs, and only that 1 leaves it.
+        Dim dep As deposito = Nothing
+        Dim id = Guardado(Function(trn)
+                              dep = DepositoVenta(trn)
+                              prod = New producto With {.descripcion = "Aceite", .cod_bar = "A" & Guid.NewGuid.ToString("N").Substring(0, 8)}
+                              prod.Insert(Sesion.Conn, trn)
+                              modStock.ClsProductoCantidad.ActualizarStock("INGRESO", "INGRESO", False, New List(Of producto_cantidad) From {New producto_cantidad With {.producto_id = prod.id, .deposito_id = dep.id, .cantidad = 5}}, Nothing, Nothing, Nothing, False, 0, Nothing)
+                              Return NuevaOrden(trn, tomada:=New producto_cantidad With {.producto_id = prod.id, .deposito_id = dep.id, .cantidad = 2}, sinAsignar:=prod).Orden.id
+                          End Function)
+        AsignarCantidad(id, prod, 0, DialogResult.Yes)
+        Assert.Equal({"1@" & dep.id, "2@" & dep.id}, enDeposito(id))
+        Assert.Equal(2D, CDec(modStock.ClsProductoCantidad.Existencia(prod.id, dep.id, Sesion.Conn, Nothing)))
+        ' Taking 1 of a line of 2 splits it; declining to save leaves the order as it was.
+        Dim otra = Guardado(Function(trn)
+                                Dim o = NuevaOrden(trn, sinAsignar:=prod).Orden
+                                o.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).cantidad = 2
+                                o.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).Update(Sesion.Conn, trn)
+                                Return o.id
+                            End Function)
+        AsignarCantidad(otra, prod, 1, DialogResult.No)
+        Assert.Equal({"2@0"}, enDeposito(otra))
     End Sub
 
     <Fact>
