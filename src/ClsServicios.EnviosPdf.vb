@@ -417,7 +417,7 @@ Partial Public Class ClsServicios
             For Each OM In F.lst_OrdenMaterial
                 LD = New libro_diario
                 LD.cuenta_id = 62100001 'INSUMOS
-                LD.debe = M.CotizarDePeso(OM.Material.Moneda.Cotizar(OM.cantidad))
+                LD.debe = M.CotizarDePeso(OM.Material.Moneda.Cotizar(OM.importe))
                 LD.haber = 0
                 LD.proceso_id = F.proceso_id
                 LD.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id
@@ -432,7 +432,7 @@ Partial Public Class ClsServicios
                 ' not among the loaded accounts.
                 LD.cuenta_id = (From x In ClsEnumerados.Instancia.Cuentas Where x.id = OM.Material.cuenta_ingreso_id).First.id
                 LD.debe = 0
-                LD.haber = M.CotizarDePeso(OM.Material.Moneda.Cotizar(OM.cantidad))
+                LD.haber = M.CotizarDePeso(OM.Material.Moneda.Cotizar(OM.importe))
                 LD.proceso_id = F.proceso_id
                 LD.sucursal_id = ClsVariablesSesion.Instancia.Sucursal.id
                 LD.entidad_id = Prov.entidad_id
