@@ -452,6 +452,8 @@ Partial Public Class ClsServicios
                         Return True
                     End If
                 Else
+                    .EstadoFila = "N"c
+                    Presupuesto.lst_PresupuestoCaracteristica.Add(presupuesto_caracteristica)
                     Return True
                 End If
             End With
