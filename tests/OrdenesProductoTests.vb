@@ -1055,6 +1055,13 @@ Public Class OrdenesProductoTests
                                                                End Sub)
     End Sub
 
+    ''' <summary>The order's row of the product made current and its menu opened, as the user right-clicks it.</summary>
+    Private Shared Sub MenuDelProducto(frm As FrmAdmOrdenesProducto, productoId As Integer)
+        Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
+        dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing AndAlso r.Cells("colOrdenProducto").Value.producto_id = productoId).Cells("colDescripcion")
+        MenuLinea(frm)
+    End Sub
+
     <Fact>
     Public Sub AsignarStockDesdeLaListaLlevaLaUnidadAlDepositoDeOrdenes()
         Dim unidad As producto_stk = Nothing
@@ -1064,9 +1071,7 @@ Public Class OrdenesProductoTests
                           End Function)
         Dim frm = Lista(Cargar(id))
         Try
-            Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
-            dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing AndAlso r.Cells("colOrdenProducto").Value.producto_id = unidad.producto_id).Cells("colDescripcion")
-            MenuLinea(frm)
+            MenuDelProducto(frm, unidad.producto_id)
             ElegirUnidad(unidad)
             Dialogos.Mensaje(DialogResult.Yes)
             Dialogos.Mensaje()
@@ -1093,9 +1098,7 @@ Public Class OrdenesProductoTests
                           End Function)
         Dim frm = Lista(Cargar(id))
         Try
-            Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
-            dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing AndAlso r.Cells("colOrdenProducto").Value.producto_id = unidad.producto_id).Cells("colDescripcion")
-            MenuLinea(frm)
+            MenuDelProducto(frm, unidad.producto_id)
             ' The chosen unit is sold from its deposit while the dialog is open.
             Dialogos.Responder(Of modStock.DlgProductoExistencias)(Sub(f)
                                                                        Dim existencias = Dialogos.Controles(Of DataGridView)(f).First
@@ -1120,9 +1123,7 @@ Public Class OrdenesProductoTests
     Private Shared Sub AsignarCantidad(id As Integer, prod As producto, cantidad As Decimal, confirmar As DialogResult)
         Dim frm = Lista(Cargar(id))
         Try
-            Dim dgv = Privado(Of DataGridView)(frm, "_dgvOTrabLinea")
-            dgv.CurrentCell = dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colOrdenProducto").Value IsNot Nothing AndAlso r.Cells("colOrdenProducto").Value.producto_id = prod.id).Cells("colDescripcion")
-            MenuLinea(frm)
+            MenuDelProducto(frm, prod.id)
             Dialogos.Responder(Of modStock.DlgProductoExistencias)(Sub(f) Dialogos.Pulsar(f))
             If cantidad > 0 Then Dialogos.Responder(Of modStock.FrmCantidad)(Sub(f)
                                                              Dialogos.Controles(Of NumericUpDown)(f).First.Value = cantidad
