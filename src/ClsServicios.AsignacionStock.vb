@@ -157,11 +157,10 @@ Partial Public Class ClsServicios
                                                 opNew.EstadoFila = "N"c
                                                 opNew.deposito_id = 0
                                                 ' The remainder is the selection total subtracted
-                                                ' from cant above. For example, 10
-                                                ' ordered and 6 selected gives a new line of 4. With
-                                                ' deposito_id 0 that line still passes the
-                                                ' unassigned guard, so stock can be assigned to it
-                                                ' later.
+                                                ' from cant. For example, 10 ordered and 6 selected
+                                                ' gives a new line of 4. With deposito_id 0 that
+                                                ' line still passes the unassigned guard, so stock
+                                                ' can be assigned to it later.
                                                 opNew.cantidad = cant - cantPSaCargar
 
                                                 ' When saving, the line is inserted in the save's

@@ -1155,10 +1155,10 @@ Public Class OrdenesProductoTests
         Assert.Equal(2D, CDec(modStock.ClsProductoCantidad.Existencia(prod.id, dep.id, Sesion.Conn, Nothing)))
         ' Taking 1 of a line of 2 splits it; declining to save leaves the order as it was.
         Dim otra = Guardado(Function(trn)
-                                Dim o = NuevaOrden(trn, sinAsignar:=prod).Orden
-                                o.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).cantidad = 2
-                                o.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id).Update(Sesion.Conn, trn)
-                                Return o.id
+                                Dim linea = NuevaOrden(trn, sinAsignar:=prod).Orden.lst_OrdenProducto_stk.Single(Function(x) x.producto_id = prod.id)
+                                linea.cantidad = 2
+                                linea.Update(Sesion.Conn, trn)
+                                Return linea.orden_id
                             End Function)
         AsignarCantidad(otra, prod, 1, DialogResult.No)
         Assert.Equal({"2@0"}, enDeposito(otra))
